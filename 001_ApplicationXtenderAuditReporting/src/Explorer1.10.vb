@@ -295,14 +295,6 @@ Partial Public Class Explorer1
   End Sub
 
 
-  Private Sub ContentsToolStripMenuItem_Click(sender As Object, e As EventArgs)
-    ' TrimEnd avoids a doubled backslash when StartupPath already ends in one.
-    If File.Exists((Application.StartupPath).TrimEnd("\") + "\ApplicationXtender Auditing and Retention.chm") = True Then
-      Process.Start((Application.StartupPath).TrimEnd("\") + "\ApplicationXtender Auditing and Retention.chm")
-    Else
-      MsgBox("The help file for this program could not be found.  Looking for: " + (Application.StartupPath).TrimEnd("\") + "\ApplicationXtender Auditing and Retention.chm")
-    End If
-  End Sub
 
   Private Sub ToolStripMenuItem7_Click(sender As Object, e As EventArgs)
 
@@ -557,12 +549,5 @@ Partial Public Class Explorer1
 
   End Sub
 
-  Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs)
-    Dim o As New AboutBox1()
-    o.StartPosition = FormStartPosition.CenterParent
-    o.ShowDialog()
-    ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here.
-    o.Dispose()
-  End Sub
 
 End Class

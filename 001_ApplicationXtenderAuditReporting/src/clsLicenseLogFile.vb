@@ -51,7 +51,7 @@ Public Class clsLicenseLogFile
         Dim LineNum As Integer
         Dim FileTime As String
         Dim FileDate As Date = Nothing
-        Dim sRoundedTime As String
+        Dim sRoundedTime As String = ""
         Dim dTime As Date
         Dim FileCreatedInfo As System.IO.FileInfo
 

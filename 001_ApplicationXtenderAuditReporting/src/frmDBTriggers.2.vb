@@ -31,11 +31,11 @@ Partial Public Class frmDBTriggers
 
         DBType = GetDBType()
         Select Case DBType
-            Case DBTypes.MSQL
-                RadioButton2.Checked = True
-            Case DBTypes.Oracle
+            Case DBTypes.SQL
                 RadioButton1.Checked = True
-            Case DBTypes.Postgres
+            Case DBTypes.Oracle
+                RadioButton2.Checked = True
+            Case DBTypes.MySQL
                 RadioButton3.Checked = True
             Case Else
                 MsgBox("An unsupported database type was detected.")

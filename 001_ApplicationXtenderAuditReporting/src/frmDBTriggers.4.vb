@@ -248,7 +248,7 @@ Partial Public Class frmDBTriggers
         If Not modMain.DoesTableExist("im_config") Then
             Dim strSQL As String
             Select Case DBType
-                Case DBTypes.MSSQL
+                Case DBTypes.SQL
 
                     strSQL = "CREATE TABLE [IM_Config] ("
                     ' IDENTITY (1, 1) gives ids 1, 2, 3 and so on as rows are inserted.
@@ -330,7 +330,7 @@ Partial Public Class frmDBTriggers
         If Not modMain.DoesTableExist("im_appflags") Then
             Dim strSQL As String
             Select Case DBType
-                Case DBTypes.MSSQL
+                Case DBTypes.SQL
 
                     strSQL = "CREATE TABLE [IM_AppFlags] ("
                     strSQL = strSQL & "[ID] [numeric](18, 0) IDENTITY (1, 1) NOT NULL ,"

@@ -11,7 +11,7 @@ Partial Public Class frmDBTriggers
             Dim sql As String
 
             Select Case DBType
-                Case modMain.DBTypes.SQLServer
+                Case modMain.DBTypes.SQL
                     sql = "CREATE TABLE IM_Scripts ("
                     ' numeric(18, 0) holds whole numbers of up to 18 digits, so the largest ID is
                     ' 999,999,999,999,999,999.
@@ -117,7 +117,7 @@ Partial Public Class frmDBTriggers
         If tableExists = False Then
             Dim sql As String
             Select Case DBType
-                Case modMain.DBTypes.SQLServer
+                Case modMain.DBTypes.SQL
                     sql = "CREATE TABLE IM_Workflows ("
                     sql &= " ID numeric(18, 0) NOT NULL IDENTITY (1, 1),"
                     sql &= " AppID numeric(18, 0) NOT NULL,"
@@ -213,7 +213,7 @@ Partial Public Class frmDBTriggers
         If tableExists = False Then
             Dim sql As String
             Select Case DBType
-                Case modMain.DBTypes.SQLServer
+                Case modMain.DBTypes.SQL
                     sql = "CREATE TABLE IM_WFTasks ("
                     sql &= " ID numeric(18, 0) NOT NULL IDENTITY (1, 1),"
                     sql &= " AppID numeric(18, 0) NOT NULL,"
@@ -299,7 +299,7 @@ Partial Public Class frmDBTriggers
         If tableExists = False Then
             Dim sql As String
             Select Case DBType
-                Case modMain.DBTypes.SQLServer
+                Case modMain.DBTypes.SQL
                     sql = "CREATE TABLE [IM_WfToCheck]("
                     sql &= " [ID] numeric(18, 0) IDENTITY(1,1) NOT NULL,"
                     sql &= " [APPID] numeric(18, 0) NOT NULL,"
@@ -383,7 +383,7 @@ Partial Public Class frmDBTriggers
         If tableExists = False Then
             Dim sql As String
             Select Case DBType
-                Case modMain.DBTypes.SQLServer
+                Case modMain.DBTypes.SQL
                     sql = "CREATE TABLE IM_WFAttributes ("
                     sql &= " ID numeric(18, 0) NOT NULL IDENTITY (1, 1),"
                     sql &= " WorkflowId numeric(18, 0) NOT NULL,"

@@ -21,7 +21,7 @@ Partial Public Class frmDBTriggers
 			' Only SQL Server and Oracle are handled. Any other DBType matches no case, and the
 			' method returns without creating, logging or warning.
 			Select Case DBType
-				Case DBTypes.DB_MSSQL
+				Case DBTypes.SQL
 					sSQL = "CREATE TABLE [IM_AuditSettings] ("
 					' IDENTITY (1, 1) makes the server number IDs from 1 upward, so inserts on SQL
 					' Server must leave ID out.
@@ -45,7 +45,7 @@ Partial Public Class frmDBTriggers
 				' Oracle steps run in order: table, primary key, sequence. A failure at any step
 				' stops the later ones. Because the table then exists, a later call skips this
 				' whole branch, and the key or sequence is not attempted again.
-				Case DBTypes.DB_ORACLE
+				Case DBTypes.Oracle
 					sSQL = "CREATE TABLE IM_AuditSettings ("
 					' Oracle has no IDENTITY here, so ID has no default. The IM_AuditSettings_seq
 					' sequence below is the id counter.
@@ -110,7 +110,7 @@ Partial Public Class frmDBTriggers
 		If blnTableExists = False Then
 			Dim sSQL As String		'sql command to create new table
 			Select Case DBType
-				Case DBTypes.DB_MSSQL
+				Case DBTypes.SQL
 					sSQL = "CREATE TABLE [IM_Retentions] ("
 					sSQL += "[ID] [numeric](18, 0) IDENTITY (1, 1) NOT NULL ,"
 					sSQL += "[AppID] [numeric](18, 0) NOT NULL ,"
@@ -138,7 +138,7 @@ Partial Public Class frmDBTriggers
 						MsgBox("Failed to create required table [IM_Retentions]. Description=" & ex.Message)
 						Exit Select
 					End Try
-				Case DBTypes.DB_ORACLE
+				Case DBTypes.Oracle
 					sSQL = "CREATE TABLE IM_Retentions ("
 					sSQL += "ID NUMBER(18, 0) NOT NULL ,"
 					sSQL += "AppID NUMBER(18, 0) NOT NULL ,"
@@ -201,7 +201,7 @@ Partial Public Class frmDBTriggers
 		If blnTableExists = False Then
 			Dim sSQL As String		'sql command to create new table
 			Select Case DBType
-				Case DBTypes.DB_MSSQL
+				Case DBTypes.SQL
 					sSQL = "CREATE TABLE [IM_RetentionCriteria] ("
 					sSQL += "[ID] [numeric](18, 0) IDENTITY (1, 1) NOT NULL ,"
 					sSQL += "[PolicyID] [numeric](18, 0) NOT NULL ,"
@@ -216,7 +216,7 @@ Partial Public Class frmDBTriggers
 						MsgBox("Failed to create required table [IM_RetentionCriteria]. Description=" & ex.Message)
 						Exit Select
 					End Try
-				Case DBTypes.DB_ORACLE
+				Case DBTypes.Oracle
 					sSQL = "CREATE TABLE IM_RetentionCriteria ("
 					sSQL += "ID NUMBER(18, 0) NOT NULL ,"
 					sSQL += "PolicyID NUMBER(18, 0) NOT NULL ,"
@@ -269,7 +269,7 @@ Partial Public Class frmDBTriggers
 		If blnTableExists = False Then
 			Dim sSQL As String		'sql command to create new table
 			Select Case DBType
-				Case DBTypes.DB_MSSQL
+				Case DBTypes.SQL
 					sSQL = "CREATE TABLE [IM_RetentionReview] ("
 					sSQL += "[ID] [numeric](18, 0) IDENTITY (1, 1) NOT NULL ,"
 					sSQL += "[AppID] [numeric](18, 0) NOT NULL ,"
@@ -286,7 +286,7 @@ Partial Public Class frmDBTriggers
 						MsgBox("Failed to create required table [IM_RetentionReview]. Description=" & ex.Message)
 						Exit Select
 					End Try
-				Case DBTypes.DB_ORACLE
+				Case DBTypes.Oracle
 					sSQL = "CREATE TABLE IM_RetentionReview ("
 					sSQL += "ID NUMBER(18, 0) NOT NULL ,"
 					sSQL += "AppID NUMBER(18, 0) NOT NULL ,"
@@ -335,7 +335,7 @@ Partial Public Class frmDBTriggers
 		If blnTableExists = False Then
 			Dim sSQL As String		'sql command to create new table
 			Select Case DBType
-				Case DBTypes.DB_MSSQL
+				Case DBTypes.SQL
 					sSQL = "CREATE TABLE [im_dlchecksum_" & AppId.ToString & "]("
 					' Every column allows NULL and there is no key, so rows with a repeated docid
 					' and objectid are not prevented.
@@ -354,7 +354,7 @@ Partial Public Class frmDBTriggers
 					Catch ex As Exception
 						LogEvent("Error occured creating table [im_dlchecksum_" & AppId.ToString & "]." & vbCrLf & "SQL: " & sSQL & vbCrLf & "Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.Standard)
 					End Try
-				Case DBTypes.DB_ORACLE
+				Case DBTypes.Oracle
 					sSQL = "CREATE TABLE im_dlchecksum_" & AppId.ToString & "("
 					sSQL += " docid NUMBER(18, 0) NULL,"
 					sSQL += " objectid NUMBER(18, 0) NULL,"

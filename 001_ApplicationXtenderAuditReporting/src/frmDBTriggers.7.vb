@@ -23,7 +23,7 @@ Partial Public Class frmDBTriggers
             Dim TableExists As Boolean = DoesTableExist("ae_dlsd" & AppId.ToString)
             Dim appflags As Long
             Select Case Me.DBType
-                Case modMain.DBTypes.SqlServer
+                Case modMain.DBTypes.SQL
                     If Not TableExists Then
 ' Retry on a failed CREATE jumps back here and rebuilds the whole statement. Ignore matches no
 ' case and goes on to the index step.

@@ -23,7 +23,7 @@ Partial Public Class frmDBTriggers
         Select Case DBType
             ' SQL Server FOR triggers fire once per statement, not once per row. The cursor below
             ' walks every affected row so that a multi-row delete queues one record per document.
-            Case DBTypes.SQLSERVER
+            Case DBTypes.SQL
                 _SQL = "CREATE TRIGGER IM_WfTrigger_" & AppId.ToString() & "d"
                 _SQL = _SQL & "   ON  ae_dt" & AppId.ToString()
                 _SQL = _SQL & "   FOR DELETE "
@@ -130,7 +130,7 @@ Partial Public Class frmDBTriggers
         DropTrigger("IM_WfTrigger_" & AppId.ToString() & "i")
 
         Select Case DBType
-            Case DBTypes.SQLSERVER
+            Case DBTypes.SQL
                 _SQL = "CREATE TRIGGER IM_WfTrigger_" & AppId.ToString() & "i"
                 _SQL = _SQL & "   ON  ae_dt" & AppId.ToString()
                 _SQL = _SQL & "   FOR INSERT "
@@ -221,7 +221,7 @@ Partial Public Class frmDBTriggers
         DropTrigger("IM_WfTrigger_" & AppId.ToString() & "u")
 
         Select Case DBType
-            Case DBTypes.SQLSERVER
+            Case DBTypes.SQL
                 _SQL = "CREATE TRIGGER IM_WfTrigger_" & AppId.ToString() & "u"
                 _SQL = _SQL & "   ON  ae_dt" & AppId.ToString()
                 _SQL = _SQL & "   FOR UPDATE "

@@ -32,7 +32,7 @@ Partial Public Class frmDBTriggers
         ' disabling twice is harmless.
         Dim SQL As String
         Select Case DBType
-            Case DBTypes.MSSQL
+            Case DBTypes.SQL
                 SQL = "DROP TRIGGER [IM_IndexTrigger_" & AppId.ToString() & "]"
                 Try
                     _DBCon.Execute(SQL)
@@ -55,7 +55,7 @@ Partial Public Class frmDBTriggers
         Dim Success As Boolean = False
         Dim SQL As String
         Select Case DBType
-            Case DBTypes.MSSQL
+            Case DBTypes.SQL
                 ' This probe names every PrevValue column up to the current field count. It fails
                 ' when the table is missing or too narrow. For example, with 12 fields against a
                 ' table built for 10, PrevValue11 is not found and the table is rebuilt.
@@ -106,7 +106,7 @@ Partial Public Class frmDBTriggers
         If Tblexists = True Then
             Dim TableExists As Boolean = DoesTableExist("im_indexmod_" & AppId.ToString())
             Select Case DBType
-                Case DBTypes.MSSQL
+                Case DBTypes.SQL
                     If TableExists = True Then
                         Try
                             ' The old table is kept under a suffix built from
@@ -183,7 +183,7 @@ Partial Public Class frmDBTriggers
             End Select
         End If
         Select Case DBType
-            Case DBTypes.MSSQL
+            Case DBTypes.SQL
                 ' SQL Server CREATE TRIGGER fails if the trigger already exists, so any old one is
                 ' dropped first.
                 DropTrigger("IM_IndexTrigger_" + AppId.ToString())
@@ -272,7 +272,7 @@ Partial Public Class frmDBTriggers
 
         Dim SQL As String
         Select Case DBType
-            Case DBTypes.MSSQL
+            Case DBTypes.SQL
                 ' The trigger is always dropped first, so calling with both options off removes it
                 ' and creates nothing.
                 DropTrigger("IM_FieldTrigger_" + AppId.ToString() + "_Accessed")
@@ -368,7 +368,7 @@ Partial Public Class frmDBTriggers
     Private Sub CreateModifiedDateField(ByVal AppId As Integer, ByVal FieldId As Integer, ByVal FieldName As String)
         Dim SQL As String
         Select Case DBType
-            Case DBTypes.MSSQL
+            Case DBTypes.SQL
                 DropTrigger("IM_FieldTrigger_" + AppId.ToString() + "_Modified")
                 ' The trigger updates its own table. Without the context check below, its update
                 ' would fire it again.

@@ -60,13 +60,13 @@ Public Class frmDocumentHistory
             Dim SQL As String
 
             Select Case GetDBType()
-                Case modMain.DBTypes.MSSQL
+                Case modMain.DBTypes.SQL
                     If SearchCriteria.Length > 0 Then
                         SQL = "select top 2000 * from ae_dt" & AppID.ToString & " where " & SearchCriteria
                     Else
                         SQL = "select top 2000 * from ae_dt" & AppID.ToString
                     End If
-                Case modMain.DBTypes.OracleClient
+                Case modMain.DBTypes.Oracle
                     If SearchCriteria.Length > 0 Then
                         SQL = "select * from ae_dt" & AppID.ToString & " where " & SearchCriteria & " AND ROWNUM <=2000;"
                     Else

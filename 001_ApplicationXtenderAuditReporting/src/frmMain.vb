@@ -1,11 +1,11 @@
 Imports MigrationMaster.MigrationMasterExtension
 Imports System.DirectoryServices.AccountManagement
 
-Partial Public Class frmMain
+Partial Public Class MDIParent1
 
 
 
-    Private Sub ManageConnectionProfilesToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ManageConnectionProfilesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ManageConnectionProfilesToolStripMenuItem.Click
         Dim frm As New frmConnectionProperties()
         frm.ShowDialog()
 

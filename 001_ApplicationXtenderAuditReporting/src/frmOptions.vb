@@ -52,6 +52,7 @@ Public Class frmOptions
         End If
 
         _AuditPurgeSettings.Add(_Settings, txtApplication.Text)
+        StoreAuditSettings(CInt(_AppNamesToID(txtApplication.Text)))
 
         'set file purge vars
         ImpersonationAccount.Name = txtWinUserName.Text
@@ -198,7 +199,45 @@ Public Class frmOptions
             ' Every application gets the same _Settings value that was just saved for the selected
             ' application.
             _AuditPurgeSettings.Add(_Settings, key)
+            StoreAuditSettings(CInt(_AppNamesToID(key)))
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Stores _Settings in IM_AuditSettings under the application's id, where the service reads them.
+    ''' </summary>
+    Private Sub StoreAuditSettings(ByVal AppID As Integer)
+        StoreAuditSetting(SettingsKey.AutoPurgeRecords, AppID, _Settings.AutoPurgeRecords.ToString)
+        StoreAuditSetting(SettingsKey.Purge_Add, AppID, _Settings.Purge_Add.ToString)
+        StoreAuditSetting(SettingsKey.Purge_AdminAccess, AppID, _Settings.Purge_AdminAccess.ToString)
+        StoreAuditSetting(SettingsKey.Purge_Delete, AppID, _Settings.Purge_Delete.ToString)
+        StoreAuditSetting(SettingsKey.Purge_Hippa, AppID, _Settings.Purge_Hippa.ToString)
+        StoreAuditSetting(SettingsKey.Purge_Login, AppID, _Settings.Purge_Login.ToString)
+        StoreAuditSetting(SettingsKey.Purge_ModifyIndex, AppID, _Settings.Purge_ModifyIndex.ToString)
+        StoreAuditSetting(SettingsKey.Purge_PageView, AppID, _Settings.Purge_PageView.ToString)
+        StoreAuditSetting(SettingsKey.Purge_Retention, AppID, _Settings.Purge_Retention.ToString)
+        StoreAuditSetting(SettingsKey.purge_allothers, AppID, _Settings.Purge_AllOthers.ToString)
+        StoreAuditSetting(SettingsKey.timespan_Add, AppID, _Settings.timespan_Add.ToString)
+        StoreAuditSetting(SettingsKey.timespan_Admin, AppID, _Settings.timespan_Admin.ToString)
+        StoreAuditSetting(SettingsKey.timespan_AllOthers, AppID, _Settings.timespan_AllOthers.ToString)
+        StoreAuditSetting(SettingsKey.timespan_Delete, AppID, _Settings.timespan_Delete.ToString)
+        StoreAuditSetting(SettingsKey.timespan_Hippa, AppID, _Settings.timespan_Hippa.ToString)
+        StoreAuditSetting(SettingsKey.timespan_Login, AppID, _Settings.timespan_Login.ToString)
+        StoreAuditSetting(SettingsKey.timespan_Modify, AppID, _Settings.timespan_Modify.ToString)
+        StoreAuditSetting(SettingsKey.timespan_Retention, AppID, _Settings.timespan_Retention.ToString)
+        StoreAuditSetting(SettingsKey.timespan_View, AppID, _Settings.timespan_View.ToString)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the chosen application's purge settings; one without stored settings shows the defaults.
+    ''' </summary>
+    Private Sub txtApplication_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If _AuditPurgeSettings.Contains(txtApplication.Text) Then
+            _Settings = _AuditPurgeSettings(txtApplication.Text)
+        Else
+            _Settings = New AuditPurgeSettings(New TimeSpan(365, 0, 0, 0))
+        End If
+        RefreshDetails()
     End Sub
 
     ''' <summary>

@@ -362,7 +362,7 @@ Public Class frmPermissions
                 End Try
                 If Not TableExists Then
                     Select Case _DbType
-                        Case DBTypes.SQLServer
+                        Case DBTypes.SQL
                             SQL = "CREATE TABLE [dbo].[IM_Perms]("
                             SQL &= "[ID] [numeric](18, 0) IDENTITY(1,1) NOT NULL,"
                             SQL &= "[MemberName] [varchar](255) NOT NULL,"
@@ -412,7 +412,7 @@ Public Class frmPermissions
 
             For Each mbr As MemberList In Members
                 Select Case _DbType
-                    Case DBTypes.SQLServer
+                    Case DBTypes.SQL
                         ' Single quotes are doubled so a name such as x'y is sent as 'x''y'.
                         SQL = "insert into IM_Perms(MemberName,PermFlags) Values('" & mbr.Name.Replace("'", "''") & "'," & mbr.Perms.ToString & ")"
                     Case DBTypes.Oracle
@@ -460,7 +460,7 @@ Public Class frmPermissions
                         Dim SQL As String
                         Try
                             Select Case _DbType
-                                Case DBTypes.SQLServer
+                                Case DBTypes.SQL
                                     SQL = "CREATE TABLE [dbo].[IM_Perms]("
                                     SQL &= "[ID] [numeric](18, 0) IDENTITY(1,1) NOT NULL,"
                                     SQL &= "[MemberName] [varchar](255) NOT NULL,"

@@ -3,7 +3,7 @@ Imports ADODB
 Imports ApplicationXtender_Audit_Reporting.Explorer1
 
 Public Class frmWelcome
-    Private Sub cmdAuditReports_Click(sender As System.Object, e As System.EventArgs) Handles cmdAuditReports.Click
+    Friend Sub cmdAuditReports_Click(sender As System.Object, e As System.EventArgs) Handles cmdAuditReports.Click
         Dim nLoadReports As New Explorer1
         nLoadReports.MdiParent = ParentForm
         nLoadReports.Text = "Audit Reporting for " & CurrentDatasourceName
@@ -28,7 +28,7 @@ Public Class frmWelcome
             nLoadReports.ToolStripMenuItem8.Enabled = False
         End If
     End Sub
-    Private Sub cmdDeletedDocs_Click(sender As System.Object, e As System.EventArgs) Handles cmdDeletedDocs.Click
+    Friend Sub cmdDeletedDocs_Click(sender As System.Object, e As System.EventArgs) Handles cmdDeletedDocs.Click
         Dim nViewDeleted As New frmDeletedDocuments
         nViewDeleted.MdiParent = ParentForm
         nViewDeleted.Text = "Deleted Documents - " & CurrentDatasourceName
@@ -38,7 +38,7 @@ Public Class frmWelcome
         nViewDeleted.txtAppName.Enabled = True
         nViewDeleted.WindowState = FormWindowState.Maximized
     End Sub
-    Private Sub cmdPermissions_Click(sender As System.Object, e As System.EventArgs) Handles cmdPermissions.Click
+    Friend Sub cmdPermissions_Click(sender As System.Object, e As System.EventArgs) Handles cmdPermissions.Click
         Dim nGroupPerms As New frmPermissions
         nGroupPerms.StartPosition = FormStartPosition.CenterParent
         nGroupPerms.Location = Me.Location
@@ -47,7 +47,7 @@ Public Class frmWelcome
 
         End If
     End Sub
-    Private Sub cmdRetentionPolicies_Click(sender As System.Object, e As System.EventArgs) Handles cmdRetentionPolicies.Click
+    Friend Sub cmdRetentionPolicies_Click(sender As System.Object, e As System.EventArgs) Handles cmdRetentionPolicies.Click
         Dim nRetention As New frmRetention
         nRetention.MdiParent = ParentForm
         nRetention.Text = "Document Retention - " & CurrentDatasourceName
@@ -56,7 +56,7 @@ Public Class frmWelcome
         nRetention.Show()
         nRetention.WindowState = FormWindowState.Maximized
     End Sub
-    Private Sub cmdWorkflows_Click(sender As System.Object, e As System.EventArgs) Handles cmdWorkflows.Click
+    Friend Sub cmdWorkflows_Click(sender As System.Object, e As System.EventArgs) Handles cmdWorkflows.Click
         Try
             Dim nWorkflows As New frmWorkflows
             nWorkflows.MdiParent = ParentForm
@@ -70,7 +70,7 @@ Public Class frmWelcome
             MsgBox("There was an exception that occurred while running the database tools. Description = " & ex.Message)
         End Try
     End Sub
-    Private Sub cmdRetentionReview_Click(sender As System.Object, e As System.EventArgs) Handles cmdRetentionReview.Click
+    Friend Sub cmdRetentionReview_Click(sender As System.Object, e As System.EventArgs) Handles cmdRetentionReview.Click
         Dim nRetReview As New frmRetentionReview
         nRetReview.MdiParent = ParentForm
         nRetReview.Text = "Retention Review - " & CurrentDatasourceName
@@ -82,7 +82,7 @@ Public Class frmWelcome
     Private Sub FlowLayoutPanel1_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles FlowLayoutPanel1.Paint
 
     End Sub
-    Private Sub cmdConfigureDB_Click(sender As System.Object, e As System.EventArgs) Handles cmdConfigureDB.Click
+    Friend Sub cmdConfigureDB_Click(sender As System.Object, e As System.EventArgs) Handles cmdConfigureDB.Click
         ' Checked before frmDBTriggers is created, so an Access database never reaches the trigger
         ' setup.
         If _DbType = DBTypes.Access Then

@@ -213,8 +213,8 @@ Partial Public Class frmWorkflowProperties
         rs.Close()
         rs = Nothing
 
-        Dim engine As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.vbnet)
-        engine.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.Workflow
+        Dim engine As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
+        engine.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript
         Dim sb As New StringBuilder(8)
         ' This is the starting code shown in the editor. The class must implement
         ' ImageMentor.BasicWorkflowScript, and RunScript gets the fields dictionary ByRef.
@@ -318,8 +318,8 @@ Partial Public Class frmWorkflowProperties
     End Function
 
     Private Sub cmdConditions_EditScript_Click(sender As System.Object, e As System.EventArgs) Handles cmdConditions_EditScript.Click
-        Dim engine As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.vbnet)
-        engine.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.Workflow
+        Dim engine As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
+        engine.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript
         Try
             ' This looks for an exact name match with =, while the new-script check uses LIKE.
             Dim rs As Recordset = _AdoCon.Execute("select code from IM_Scripts where Name='" & lstConditions_Script.Text.Replace("'", "''") & "'")

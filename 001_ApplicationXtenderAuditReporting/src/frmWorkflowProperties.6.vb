@@ -53,8 +53,8 @@ Partial Public Class frmWorkflowProperties
 
         ' The starter source defines one class implementing ImageMentor.BasicWorkflowScript;
         ' RunScript receives the index fields by reference and returns a Boolean.
-        Dim script As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VisualBasic)
-        script.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflow
+        Dim script As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
+        script.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript
 
         Dim scriptBuilder As New System.Text.StringBuilder(8)
         scriptBuilder.AppendLine("Imports System")
@@ -153,8 +153,8 @@ Partial Public Class frmWorkflowProperties
     ''' below disposes the engine first.
     ''' </summary>
     Private Sub cmdExclusions_EditScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExclusions_EditScript.Click
-        Dim script As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VisualBasic)
-        script.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflow
+        Dim script As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
+        script.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript
 
         Dim rsCheck As ADODB.Recordset
         Try
@@ -227,8 +227,8 @@ Partial Public Class frmWorkflowProperties
         End While
 
         ' Same starter source as for exclusion scripts.
-        Dim script As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VisualBasic)
-        script.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflow
+        Dim script As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
+        script.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript
 
         Dim scriptBuilder As New System.Text.StringBuilder(8)
         scriptBuilder.AppendLine("Imports System")
@@ -316,8 +316,8 @@ Partial Public Class frmWorkflowProperties
     ''' Same as editing an exclusion script, using the action script name.
     ''' </summary>
     Private Sub cmdActions_EditScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdActions_EditScript.Click
-        Dim script As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VisualBasic)
-        script.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflow
+        Dim script As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
+        script.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript
 
         Dim rsCheck As ADODB.Recordset
         Try

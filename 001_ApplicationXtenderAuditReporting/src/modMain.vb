@@ -2,7 +2,7 @@ Imports MigrationMaster.Objects
 
 Module modMain
     Public ConStrings As Collection
-    Public _MyLicensing As ImageMentorLicensing.LicensingClient
+    Public _MyLicensing As New ImageMentorLicensing.LicensingClient
     Public WelcomeForm As frmWelcome
     Public _ConString As String
     Public CurrentDatasourceName As String
@@ -1296,6 +1296,22 @@ CloseRecordset:
     ''' ReadDbType returns System.Data.DbType numbers in place of these. The members must keep the
     ''' values 0 to 4 in this order.
     ''' </summary>
+    ''' <summary>
+    ''' IM_Config Key1 values of the date fields the access and modified triggers stamp.
+    ''' </summary>
+    Public Enum ConfigSettingTypes As Integer
+        DateLastAccessed = 2
+        DateLastModified = 3
+    End Enum
+
+    ''' <summary>
+    ''' Releases a COM object of the document system's client and clears the reference.
+    ''' </summary>
+    Public Sub UnloadObject(ByRef Obj As Object)
+        If Obj IsNot Nothing AndAlso Runtime.InteropServices.Marshal.IsComObject(Obj) Then Runtime.InteropServices.Marshal.ReleaseComObject(Obj)
+        Obj = Nothing
+    End Sub
+
     Public Enum DBTypes As Integer
         Unknown
         SQL

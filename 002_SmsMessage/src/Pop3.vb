@@ -201,7 +201,7 @@ Public Class Pop3
 
         If indx Then
             sHeaders = strMessage.Substring(0, indx - 1)
-            sBody = strMessage.Substring(indx + 1, strMessage.Length - sHeaders.Length - 3)
+            sBody = strMessage.Substring(indx + 3, strMessage.Length - sHeaders.Length - 4)
             msg._Body = sBody
         Else
             Throw New Exception("Invalid Message Format")

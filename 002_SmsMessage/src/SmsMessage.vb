@@ -114,7 +114,7 @@ Public Class SmsMessage
                 Dim unicodeChars(unicodeEncoder.GetCharCount(mBody, 0, mBody.Length) * 2) As Char
                 asciiEncoder.GetChars(mBody, 0, mBody.Length, unicodeChars, 0)
 
-                Dim UMsg As New String(unicodeChars)
+                Dim UMsg As New String(unicodeChars, 0, mBody.Length)
                 mBody = asciiEncoder.GetBytes(From)
                 UnicodeBytes = System.Text.Encoding.Convert(asciiEncoder, unicodeEncoder, mBody)
                 ReDim unicodeChars(unicodeEncoder.GetCharCount(mBody, 0, mBody.Length) * 2)
@@ -126,7 +126,7 @@ Public Class SmsMessage
                 ReDim unicodeChars(unicodeEncoder.GetCharCount(mBody, 0, mBody.Length) * 2)
                 asciiEncoder.GetChars(mBody, 0, mBody.Length, unicodeChars, 0)
 
-                Dim USubject As New String(unicodeChars)
+                Dim USubject As New String(unicodeChars, 0, mBody.Length)
                 mBody = asciiEncoder.GetBytes([To])
                 UnicodeBytes = System.Text.Encoding.Convert(asciiEncoder, unicodeEncoder, mBody)
                 ReDim unicodeChars(unicodeEncoder.GetCharCount(mBody, 0, mBody.Length) * 2)

@@ -124,9 +124,9 @@ Partial Public Class TimeSpanSelector
             If TotalText.Days > 0 Then
                 If _TimeSpan.Days > 1 Then
                     If ShowYears AndAlso _TimeSpan.Days > 365 Then
-                        ' Whole calendar years from now to now plus the span. Abs keeps the count
-                        ' positive for a negative span.
-                        Dim Years As Integer = Math.Abs(DateDiff(DateInterval.Year, Now, Now.Add(_TimeSpan)))
+                        ' Whole years of 365.4 days, the year the remaining days and the dialog
+                        ' count with. Abs keeps the count positive for a negative span.
+                        Dim Years As Integer = Math.Abs(Fix(_TimeSpan.Days / 365.4))
                         ' Remaining days assume 365.4 days per year, truncated. Example: 731 days
                         ' gives 2 years and Fix(731 - 730.8) = 0 days.
                         Dim Days As Integer = Fix(_TimeSpan.Days - (Years * 365.4))
@@ -184,8 +184,8 @@ Partial Public Class TimeSpanSelector
             End If
             TextBox1.Text = result
         Catch ex As Exception
-            ' A span that moves Now past the DateTime range makes Now.Add throw. The text keeps
-            ' its old content, and the TimeSpan setter writes raw form until the next render.
+            ' If formatting fails, the text keeps its old content, and the TimeSpan setter writes
+            ' raw form until the next render.
             FriendlyText = False
         End Try
         _InUpdate = False
@@ -227,7 +227,7 @@ Partial Public Class TimeSpanSelector
         ' With an empty text box the dialog keeps its own default values.
         If TextBox1.Text <> "" Then
             If ShowYears Then
-                Years = Math.Abs(DateDiff(DateInterval.Year, Now, Now.Add(_TimeSpan)))
+                Years = Math.Abs(Fix(_TimeSpan.Days / 365.4))
                 dlg.txtYears.Value = Years
                 dlg.txtDays.Value = Fix(_TimeSpan.Days - (Years * 365.4))
             Else
@@ -274,6 +274,18 @@ Partial Public Class TimeSpanSelector
         If FriendlyText Then
             FriendlyText = False
             TextBox1.Text = _TimeSpan.ToString
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A span typed in the raw form ("1.02:03:04") becomes the value and raises ValueChanged.
+    ''' </summary>
+    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If _InUpdate OrElse FriendlyText Then Exit Sub
+        Dim t As TimeSpan
+        If System.TimeSpan.TryParse(TextBox1.Text, t) AndAlso t <> _TimeSpan Then
+            _TimeSpan = t
+            RaiseEvent ValueChanged()
         End If
     End Sub
 

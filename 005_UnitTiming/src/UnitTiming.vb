@@ -12,9 +12,9 @@ Public Sub StartUnit(ByVal UnitName As String, Optional ByVal EndLast As Boolean
             If (entry.UnitName = UnitName) Then
                 ' While a unit is open, TotalTicks holds its start ticks. Here it becomes elapsed
                 ' ticks: started at 1000, ended at 1500, it stores 500.
+                _ActiveUnits.Remove(entry)
                 entry.TotalTicks = Now.Ticks - entry.TotalTicks
                 _AllUnits.Add(entry)
-                _ActiveUnits.Remove(entry)
                 Exit For
             End If
         Next
@@ -75,6 +75,22 @@ Public Function GetAllUnitInfo() As UnitInfo()
         Info.Add(GetUnitInfo(Current))
     Next
     Return Info.ToArray
+End Function
+' Get the count, min, max, total and average time of one unit name
+Public Function GetUnitInfo(ByVal UnitName As String) As UnitInfo
+    Dim Info As New UnitInfo
+    Info.UnitName = UnitName.ToLower
+    For Each entry In _AllUnits
+        If (entry.UnitName = Info.UnitName) Then
+            Dim Time = TimeSpan.FromTicks(entry.TotalTicks)
+            If (Info.NumberOf = 0 OrElse Time < Info.MinTime) Then Info.MinTime = Time
+            If (Time > Info.MaxTime) Then Info.MaxTime = Time
+            Info.TotalTime += Time
+            Info.NumberOf += 1
+        End If
+    Next
+    If (Info.NumberOf > 0) Then Info.AverageTime = TimeSpan.FromTicks(Info.TotalTime.Ticks \ Info.NumberOf)
+    Return Info
 End Function
 ' Get the number of units currently recorded
 Public ReadOnly Property NumberUnits As Long

@@ -18,6 +18,52 @@ Partial Public Class AXAR_Service
 
 #Region "Windows Service Events and Methods"
     ''' <summary>
+    ''' Once per RetentionCheckFrequency for each data source, hands the documents of each
+    ''' application with retention to the idle runners, up to TrickleSize documents a pass from the
+    ''' last DocID handed on (LastDocIds), each locked first, and waits for the runners.
+    ''' </summary>
+    Private Sub RunDbRetentions(ByVal DbConfigItem As DbConfig)
+        If LastScanTime(DbConfigItem.Name) IsNot Nothing AndAlso Date.Parse(LastScanTime(DbConfigItem.Name)).Add(RetentionCheckFrequency) > Now Then Return
+        If DbConfigItem.DbCon Is Nothing OrElse DbConfigItem.DbCon.State = 0 Then
+            DbConfigItem.DbCon = New ADODB.Connection
+            DbConfigItem.DbCon.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+            DbConfigItem.DbCon.CommandTimeout = 0
+            DbConfigItem.DbCon.Open(CType(ConStrings.Item(DbConfigItem.Name), AdoConnection).ConString)
+        End If
+        Dim AllDone As Boolean = True
+        For Each AppID As Integer In DbConfigItem._AppsWithRetention
+            Dim Key As String = DbConfigItem.Name & ":" & AppID.ToString
+            Dim Docs As ADODB.Recordset = DbConfigItem.DbCon.Execute("select top " & TrickleSize.ToString & " docid from ae_dt" & AppID.ToString & " where docid>" & If(LastDocIds(Key), "0") & " order by docid")
+            Dim Count As Integer = 0
+            Do Until Docs.EOF OrElse ShouldStop
+                Dim t As Integer = -1
+                Do While t < 0 AndAlso Not ShouldStop
+                    t = Array.FindIndex(ThreadClasses, Function(r) Not r.WorkPending)
+                    If t < 0 Then Thread.Sleep(1)
+                Loop
+                If t < 0 Then Exit Do
+                Dim DocID As Integer = CInt(Docs.Fields("docid").Value)
+                ThreadClasses(t).Config = DbConfigItem
+                ThreadClasses(t).AppID = AppID
+                ThreadClasses(t).DocID = DocID
+                ThreadClasses(t).HasLock = LockDocument(DbConfigItem, AppID, DocID)
+                LastIds(t) = Key & ":" & DocID.ToString
+                ThreadClasses(t).WorkPending = True
+                LastDocIds(Key) = DocID.ToString
+                Count += 1
+                Docs.MoveNext()
+            Loop
+            Docs.Close()
+            ' A pass shorter than TrickleSize reached the last document: the next scan starts over.
+            If Count < TrickleSize AndAlso Not ShouldStop Then LastDocIds.Remove(Key) Else AllDone = False
+        Next
+        While Array.Exists(ThreadClasses, Function(r) r.WorkPending)
+            Thread.Sleep(1)
+        End While
+        If AllDone Then LastScanTime(DbConfigItem.Name) = Now.ToString("o")
+    End Sub
+
+    ''' <summary>
     ''' Applies one document's retention decision. First it unlocks or locks the document. Then it
     ''' either backs up and purges the document, or it queues the document for review. An unhandled
     ''' database error in the purge or review statements propagates to the caller.

@@ -538,7 +538,7 @@ Partial Public Class AXAR_Service
                 ' Trailing spaces are trimmed before decryption.
                 ReturnValue = rst.Fields("Value").Value.ToString.TrimEnd
                 If Encrypted Then
-                    ReturnValue = DecryptString(ReturnValue, "<ENCRYPTION_KEY>")
+                    ReturnValue = DecryptString(ReturnValue, "ENCRYPTION_KEY_PLACEHOLDER")
                 End If
                 Return ReturnValue
             Else

@@ -329,7 +329,7 @@ Partial Public Class AXAR_Service
             SearchValue = adoRecordset.Fields(data.FieldName).Value.ToString
 
             Select Case data.Type
-                Case MigrationMaster.Objects.QueryType.Equals
+                Case MigrationMaster.Objects.QueryType.EqualTo
                     ' Dates are compared by calendar day only, so a time part on either side is
                     ' ignored.
                     If IsDate(SearchValue) And IsDate(data.QueryData(0)) Then

@@ -60,7 +60,7 @@ Partial Public Class AXAR_Service
         Me.CanHandleSessionChangeEvent = True
         Me.CanPauseAndContinue = True
         Me.CanShutdown = True
-        Me.ServiceName = "ImageMentor AXAR Service"
+        Me.ServiceName = "VelraTo_Service"
 
     End Sub
 
@@ -149,6 +149,33 @@ Partial Public Class AXAR_Service
     End Sub
 
     ''' <summary>
+    ''' I am called when the service starts: the settings, the licence client, the unit timer, the
+    ''' retention runners (one thread each) and the worker timer, whose ticks do the work.
+    ''' </summary>
+    Protected Overrides Sub OnStart(ByVal args() As String)
+        TimerDelay = 10000
+        AuditPurgeFrequency = New TimeSpan(1, 0, 0, 0)
+        RetentionCheckFrequency = New TimeSpan(1, 0, 0, 0)
+        ' Minutes back from now: running tasks not checked in since then are stale.
+        WorkflowActionTimeout = -30
+        SetLogLevel(LogLevel.Standard)
+        _MyLicensing = New LicensingClient
+        MyTester = New Unit_Timing.UnitTiming
+        ReDim Threads(ThreadCount - 1), ThreadClasses(ThreadCount - 1), LastIds(ThreadCount - 1)
+        For t As Integer = 0 To ThreadCount - 1
+            Dim Runner As New clsDocRetentionRunner
+            AddHandler Runner.DocNeedsRetention, AddressOf HandleDocRetention
+            AddHandler Runner.UnlockDocument, Sub(AppId As Integer, DocId As Long) UnlockDocument(Runner.Config.DbCon, AppId, DocId)
+            ThreadClasses(t) = Runner
+            Threads(t) = New Thread(AddressOf Runner.RunThread) With {.IsBackground = True}
+            Threads(t).Start()
+        Next
+        LogEvent("***  Starting AXAR service.  ***", LogLevel.ErrorOnly)
+        WorkerTimer = New System.Timers.Timer(TimerDelay)
+        WorkerTimer.Start()
+    End Sub
+
+    ''' <summary>
     ''' I am called when the service is asked to stop.
     ''' </summary>
     ''' <remarks></remarks>
@@ -225,7 +252,7 @@ Partial Public Class AXAR_Service
             NeedsTitle = Not My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\stat_details.csv")
             Using OutStream As New IO.StreamWriter(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\stat_details.csv", True)
                 Dim NumUnits As Integer
-                Dim CUnit As UnitTiming.UnitTiming
+                Dim CUnit As UnitTiming.UnitTimingEntry
                 NumUnits = MyTester.NumberUnits
                 For i As Integer = 0 To NumUnits
                     CUnit = MyTester.UnitTimingData(i)

@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports MigrationMaster.Objects
 Imports ADODB
-Imports AXAR_Service
+Imports VelraTo.AXAR_Service
 ''' <summary>
 ''' Evaluates one document (AppID, DocID) against the retention policies in Config. It exposes the
 ''' outcome through the Should* and Backup flags and the DocNeedsRetention and UnlockDocument
@@ -382,7 +382,7 @@ Public Class clsDocRetentionRunner
                             Return False
                         End If
                     End If
-                Case QueryType.In
+                Case QueryType.InList
 
                     ' Matches if the field equals any listed value, using the same date-or-text
                     ' rule as EqualTo.

@@ -75,8 +75,8 @@ Partial Public Class ScriptEditorObject
         End If
     End Sub
     ''' <summary>
-    ''' With no file name nothing is written here; the save is only flagged to the host through
-    ''' _WantsSaved.
+    ''' With no file name nothing is written here; the save is flagged to the host through
+    ''' _WantsSaved and the code is handed back as its ScriptCode.
     ''' </summary>
     Public Sub SaveFile(Optional ByVal strFilename As String = "")
 
@@ -85,6 +85,7 @@ Partial Public Class ScriptEditorObject
         Else
             With myHost
                 ._WantsSaved = True
+                .ScriptCode = TextEditorControl1.Text
             End With
         End If
     End Sub
@@ -213,15 +214,14 @@ Partial Public Class ScriptEditorObject
                 TryCast(pcs, ReflectionProjectContent).InitializeReferences()
             End If
         Next name
-        ' Host assemblies are read from the application directory so scripts get completion on
-        ' host types.
-        pcs = pcRegistry.GetProjectContentForReference("MigrationMaster", My.Application.Info.DirectoryPath.TrimEnd("\") & "\MigrationMaster.dll")
+        ' The loaded host assemblies are read so scripts get completion on host types.
+        pcs = pcRegistry.GetProjectContentForReference("MigrationMaster", GetType(FieldFormat).Assembly.Location)
         myProjectContent.AddReferencedContent(pcs)
         If TypeOf pcs Is ReflectionProjectContent Then
             TryCast(pcs, ReflectionProjectContent).InitializeReferences()
         End If
 
-        pcs = pcRegistry.GetProjectContentForReference("Scripting", My.Application.Info.DirectoryPath.TrimEnd("\") & "\Scripting.dll")
+        pcs = pcRegistry.GetProjectContentForReference("Scripting", GetType(IHost).Assembly.Location)
         myProjectContent.AddReferencedContent(pcs)
         If TypeOf pcs Is ReflectionProjectContent Then
             TryCast(pcs, ReflectionProjectContent).InitializeReferences()
@@ -355,7 +355,7 @@ Partial Public Class ScriptEditorObject
             ' Run script for testing
             StatusLabel1.Text = "Running Script."
             Try
-                myHost.RunScript(True, False)
+                myHost.RunScript(Nothing, True)
                 ' Errors.Count includes warnings, so any warning also reports the run as
                 ' failed.
                 If myHost.CompilerResults.Errors.Count > 0 Then

@@ -95,7 +95,7 @@ Public Class ScriptEngine
     ''' <summary>
     ''' Variables shared with scripts by name; a missing name reads as Nothing.
     ''' </summary>
-    Private Property Item(ByVal strName As String) As String Implements IHost.Item
+    Private Property Item(ByVal strName As String) As String Implements IHost.CollectionVariable
         Get
             Return _Variables(strName)
         End Get
@@ -176,7 +176,8 @@ Public Class ScriptEngine
 
     End Sub
     ''' <summary>
-    ''' Opens a modal editor; ScriptCode is updated only when the dialog returns OK.
+    ''' Opens a modal editor showing ScriptCode; ScriptCode is updated by the editor's Save or when the
+    ''' dialog returns OK.
     ''' </summary>
     Public Sub ShowEditor(Optional ByVal strTemplateListFile As String = "")
         Dim frm As New Form
@@ -227,6 +228,7 @@ Public Class ScriptEngine
         If System.IO.File.Exists(My.Application.Info.DirectoryPath.TrimEnd("\") & "\spelling.dat") Then
         End If
         ed.Filename = strFilename
+        ed.TextEditorControl1.Text = _Source
         If System.IO.File.Exists(Filename) Then
             ed.TextEditorControl1.LoadFile(Filename, True, True)
         End If
@@ -345,17 +347,19 @@ Public Class ScriptEngine
             If Not .ReferencedAssemblies.Contains("System.dll") Then
                 .ReferencedAssemblies.Add("System.dll")
             End If
-            ' The host assemblies are taken from the executable's folder with a trailing
-            ' backslash, so "C:\App" becomes "C:\App\scripting.dll".
-            strImageMentorPath = IO.Path.GetDirectoryName(Application.ExecutablePath)
-            If Not strImageMentorPath.EndsWith("\") Then
-                strImageMentorPath &= "\"
+            ' The host assemblies are the loaded ones that declare the script interfaces, so a
+            ' script's class casts to them.
+            strImageMentorPath = GetType(IHost).Assembly.Location
+            If Not .ReferencedAssemblies.Contains(strImageMentorPath) Then
+                .ReferencedAssemblies.Add(strImageMentorPath)
             End If
-            If Not .ReferencedAssemblies.Contains(strImageMentorPath & "scripting.dll") Then
-                .ReferencedAssemblies.Add(strImageMentorPath & "scripting.dll")
+            strImageMentorPath = GetType(FieldFormat).Assembly.Location
+            If Not .ReferencedAssemblies.Contains(strImageMentorPath) Then
+                .ReferencedAssemblies.Add(strImageMentorPath)
             End If
-            If Not .ReferencedAssemblies.Contains(strImageMentorPath & "MigrationMaster.dll") Then
-                .ReferencedAssemblies.Add(strImageMentorPath & "MigrationMaster.dll")
+            ' VB scripts name the interfaces ImageMentor.*: the same types as BelmeTec.*.
+            If _Language = ScriptLanguage.VB AndAlso Not .CompilerOptions Like "*/imports:ImageMentor=BelmeTec*" Then
+                .CompilerOptions &= " /imports:ImageMentor=BelmeTec"
             End If
         End With
         ' The build targets memory only; nothing is written to disk.
@@ -373,6 +377,8 @@ Public Class ScriptEngine
                     _compiledScript = CType(FindInterface(myCompilerResults.CompiledAssembly, "ImportScript"), ImportScript)
                 Case ScriptTypeEnum.DocProcessScript
                     _compiledScript = CType(FindInterface(myCompilerResults.CompiledAssembly, "DocProcessScript"), DocProcessScript)
+                Case ScriptTypeEnum.BasicWorkflowScript
+                    _compiledScript = CType(FindInterface(myCompilerResults.CompiledAssembly, "BasicWorkflowScript"), BasicWorkflowScript)
             End Select
             If Not _compiledScript Is Nothing Then
                 _IsCompiled = True
@@ -487,9 +493,20 @@ Public Class ScriptEngine
                     End Try
                 Case ScriptTypeEnum.BasicFileScript
                     Try
-                        _compiledScript.processfile(Me)
+                        _compiledScript.processfile(strFilename, Me)
                     Catch ex As Exception
                         UpdateLog("Error '" & ex.Message & "' occured within the BasicFileScript.", True)
+                    End Try
+                Case ScriptTypeEnum.BasicWorkflowScript
+                    ' Arguments("Fields") is the field dictionary; the script's return value is
+                    ' LastReturnValue and its Fields are put back under the same key.
+                    Try
+                        Dim fields As Dictionary(Of String, String) = CType(_Arguments("Fields"), Dictionary(Of String, String))
+                        ReturnValue = _compiledScript.RunScript(fields)
+                        _Arguments.Remove("Fields")
+                        _Arguments.Add(fields, "Fields")
+                    Catch ex As Exception
+                        UpdateLog("Error '" & ex.Message & "' occured within the BasicWorkflowScript.", True)
                     End Try
 
                 Case ScriptTypeEnum.IndexFileLine 'Generate index values on a generic file
@@ -505,9 +522,9 @@ Public Class ScriptEngine
                             myCompilerResults.Errors.Add(New CompilerError(strFilename, 0, 0, CStr(-101), "Must pass [LineData] argument."))
                             Exit Function
                         ElseIf _Arguments.Count < 3 Then
-                            _Arguments.Add("Filename")
-                            _Arguments.Add("FormType")
-                            _Arguments.Add("NewLineData")
+                            _Arguments.Add("", "Filename")
+                            _Arguments.Add("", "FormType")
+                            _Arguments.Add("", "NewLineData")
                         End If
                         ' The input line must be stored under the key "LineData".
                         tTestData = CType(_Arguments("LineData"), String)

@@ -41,3 +41,14 @@ Namespace My
         End Property
     End Class
 End Namespace
+
+Namespace My
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.Unit_Timing.My.MySettings
+            Get
+                Return Global.Unit_Timing.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace

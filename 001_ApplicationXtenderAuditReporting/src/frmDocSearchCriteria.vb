@@ -1,0 +1,71 @@
+Imports MigrationMaster.Objects
+
+''' <summary>
+''' Search criteria for one application's documents: each criterion is an index field, a comparison
+''' and its value(s) (Between takes two; a list takes its values separated by commas). OK hands them
+''' back in QueryData, which modMain.ConvertSearchToSQL turns into SQL.
+''' </summary>
+Public Class frmDocSearchCriteria
+    Inherits System.Windows.Forms.Form
+
+    Public ReadOnly Property QueryData As New List(Of QueryData)
+    Private ReadOnly FieldIds As New Dictionary(Of String, Integer)
+
+    Friend WithEvents cboField As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(12, 12), .Width = 160}
+    Friend WithEvents cboType As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(180, 12), .Width = 100}
+    Friend WithEvents txtValue1 As New TextBox With {.Location = New Point(288, 12), .Width = 110}
+    Friend WithEvents txtValue2 As New TextBox With {.Location = New Point(404, 12), .Width = 110}
+    Friend WithEvents cmdAdd As New Button With {.Text = "Add", .Location = New Point(520, 10), .Width = 60}
+    Friend WithEvents lstCriteria As New ListBox With {.Location = New Point(12, 44), .Size = New Size(568, 150)}
+    Friend WithEvents cmdRemove As New Button With {.Text = "Remove", .Location = New Point(12, 204), .Width = 75}
+    Friend WithEvents OK_Button As New Button With {.Text = "OK", .Location = New Point(424, 204), .Width = 75, .DialogResult = DialogResult.OK}
+    Friend WithEvents Cancel_Button As New Button With {.Text = "Cancel", .Location = New Point(505, 204), .Width = 75, .DialogResult = DialogResult.Cancel}
+
+    Public Sub New()
+        Me.Text = "Search Criteria"
+        Me.ClientSize = New Size(592, 240)
+        Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.StartPosition = FormStartPosition.CenterParent
+        Me.AcceptButton = OK_Button
+        Me.CancelButton = Cancel_Button
+        Me.Controls.AddRange(New Control() {cboField, cboType, txtValue1, txtValue2, cmdAdd, lstCriteria, cmdRemove, OK_Button, Cancel_Button})
+        cboType.Items.AddRange(New Object() {QueryType.EqualTo, QueryType.GreaterThan, QueryType.LessThan, QueryType.Between, QueryType.SelectFrom})
+        cboType.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>Lists the index fields (ae_adefs) of the named application.</summary>
+    Public Sub LoadFields(ByVal AppName As String)
+        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = "select coldesc, colnum from ae_adefs where appid=? order by colnum"}
+        cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, CInt(_AppNamesToID(AppName))))
+        Dim rs As ADODB.Recordset = cmd.Execute()
+        Do Until rs.EOF
+            FieldIds(Trim(rs.Fields("coldesc").Value)) = CInt(rs.Fields("colnum").Value)
+            cboField.Items.Add(Trim(rs.Fields("coldesc").Value))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        If cboField.Items.Count > 0 Then cboField.SelectedIndex = 0
+    End Sub
+
+    Private Sub cboType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboType.SelectedIndexChanged
+        txtValue2.Enabled = (cboType.SelectedItem = QueryType.Between)
+    End Sub
+
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles cmdAdd.Click
+        If cboField.SelectedItem Is Nothing Then Exit Sub
+        Dim qd As New QueryData With {.Type = cboType.SelectedItem, .FieldName = cboField.Text, .FieldID = FieldIds(cboField.Text)}
+        Select Case qd.Type
+            Case QueryType.Between : qd.QueryData = New Object() {txtValue1.Text, txtValue2.Text}
+            Case QueryType.SelectFrom : qd.QueryData = txtValue1.Text.Split(","c).Select(Function(v) CObj(v.Trim)).ToArray
+            Case Else : qd.QueryData = New Object() {txtValue1.Text}
+        End Select
+        QueryData.Add(qd)
+        lstCriteria.Items.Add(qd.FieldName & " " & qd.Type.ToString & " " & String.Join(", ", qd.QueryData))
+    End Sub
+
+    Private Sub cmdRemove_Click(sender As Object, e As EventArgs) Handles cmdRemove.Click
+        If lstCriteria.SelectedIndex < 0 Then Exit Sub
+        QueryData.RemoveAt(lstCriteria.SelectedIndex)
+        lstCriteria.Items.RemoveAt(lstCriteria.SelectedIndex)
+    End Sub
+End Class

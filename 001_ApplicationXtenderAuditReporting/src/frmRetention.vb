@@ -1,0 +1,55 @@
+''' <summary>
+''' The retention policies (IM_Retentions) of the applications that have retention, each with its
+''' search criteria (IM_RetentionCriteria).
+''' </summary>
+Public Class frmRetention
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtAppName As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Dock = DockStyle.Top}
+    Friend WithEvents ListView1 As New ListView With {.View = View.Details, .FullRowSelect = True, .Dock = DockStyle.Fill}
+
+    Public Sub New()
+        Me.ClientSize = New Size(800, 500)
+        Me.Controls.Add(ListView1)
+        Me.Controls.Add(txtAppName)
+        For Each Col As String In {"Policy", "Field", "Enabled", "Lock After", "Delete After", "Review", "Search Criteria"}
+            ListView1.Columns.Add(Col, 110)
+        Next
+    End Sub
+
+    ''' <summary>Lists the applications that have retention enabled.</summary>
+    Public Sub RefreshAppList()
+        txtAppName.Items.Clear()
+        For Each AppID In _AppsWithRetention
+            txtAppName.Items.Add(_AppIDsToName(AppID.ToString))
+        Next
+        If txtAppName.Items.Count > 0 Then txtAppName.SelectedIndex = 0
+    End Sub
+
+    Private Sub txtAppName_SelectedIndexChanged(sender As Object, e As EventArgs) Handles txtAppName.SelectedIndexChanged
+        ListView1.Items.Clear()
+        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = "select * from IM_Retentions where AppID=?"}
+        cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, CInt(_AppNamesToID(txtAppName.Text))))
+        Dim rs As ADODB.Recordset = cmd.Execute()
+        Do Until rs.EOF
+            Dim item As ListViewItem = ListView1.Items.Add(rs.Fields("PolicyName").Value.ToString.Trim)
+            item.SubItems.Add(rs.Fields("LinkedFieldName").Value.ToString.Trim)
+            item.SubItems.Add(IIf(ParseDBBoolean(rs.Fields("Enabled").Value), "Yes", "No"))
+            item.SubItems.Add(IIf(ParseDBBoolean(rs.Fields("LockDocuments").Value), rs.Fields("LockTimespan").Value.ToString.Trim, ""))
+            item.SubItems.Add(IIf(ParseDBBoolean(rs.Fields("PurgeDocuments").Value), rs.Fields("DeleteTimespan").Value.ToString.Trim, ""))
+            item.SubItems.Add(IIf(ParseDBBoolean(rs.Fields("RequireReview").Value), "Yes", "No"))
+            Dim cmd2 As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = "select * from IM_RetentionCriteria where PolicyID=?"}
+            cmd2.Parameters.Append(cmd2.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, CInt(rs.Fields("ID").Value)))
+            Dim rs2 As ADODB.Recordset = cmd2.Execute()
+            Dim Criteria As New List(Of String)
+            Do Until rs2.EOF
+                Criteria.Add(rs2.Fields("LinkedFieldName").Value.ToString.Trim & ": " & rs2.Fields("SearchCriteria").Value.ToString.Trim)
+                rs2.MoveNext()
+            Loop
+            rs2.Close()
+            item.SubItems.Add(String.Join("; ", Criteria))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+    End Sub
+End Class

@@ -1,0 +1,35 @@
+Public Class Pop3Tests
+
+    Private Const Mail As String = "From: alerts@example.org" & vbCrLf & "To: ops@example.org" & vbCrLf &
+        "Subject: Purge report" & vbCrLf & "Date: Mon, 14 Dec 2026 10:00:00 +0000" & vbCrLf & vbCrLf &
+        "3 documents purged" & vbCrLf
+
+    <Fact>
+    Public Sub ConnectGetDeleteQuit()
+        Dim msg As SmsMessage.Pop3.Message
+        Using peer = MailPeer.Pop3("+OK logged in", Mail)
+            Dim pop As New SmsMessage.Pop3 With {.ServerAddress = "127.0.0.1", .Username = "ops", .Password = "pw"}
+            Assert.Equal(2, pop.connect())
+            msg = pop.GetMessage(1)
+            Assert.Equal(11, pop.DeleteMessage(1))
+            Assert.Equal("+OK bye", pop.Quit())
+            peer.Finish()
+
+            Assert.Equal({"USER ops", "PASS pw", "STAT", "LIST", "RETR 1", "DELE 1", "QUIT"}, peer.Commands)
+        End Using
+        Assert.Equal({" alerts@example.org", " ops@example.org", " Purge report", " Mon, 14 Dec 2026 10:00:00 +0000", "3 documents purged" & vbCrLf},
+                     {msg._From, msg._To, msg._Subject, msg._Date, msg._Body})
+    End Sub
+
+    <Fact>
+    Public Sub Connect_ReturnsANegativeCodeOnRefusal()
+        Using peer = MailPeer.Pop3("-ERR bad password", Mail)
+            Dim pop As New SmsMessage.Pop3 With {.ServerAddress = "127.0.0.1", .Username = "ops", .Password = "wrong"}
+            Assert.Equal(-3, pop.connect())
+            pop.Quit()
+            peer.Finish()
+        End Using
+        Assert.Equal(-1, New SmsMessage.Pop3 With {.ServerAddress = "127.0.0.1"}.connect())
+    End Sub
+
+End Class
