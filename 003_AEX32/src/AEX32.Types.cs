@@ -97,89 +97,20 @@ namespace AEX32 {
 
         public int m_dwCookie;
 
-        public void AppQuit() {
-            if ((this.m_AppQuitDelegate != null)) {
-                this.m_AppQuitDelegate();
-            }
-        }
-
-        public void DocumentNew() {
-            if ((this.m_DocumentNewDelegate != null)) {
-                this.m_DocumentNewDelegate();
-            }
-        }
-
-        public void DocumentOpen() {
-            if ((this.m_DocumentOpenDelegate != null)) {
-                this.m_DocumentOpenDelegate();
-            }
-        }
-
-        public void QueryNew() {
-            if ((this.m_QueryNewDelegate != null)) {
-                this.m_QueryNewDelegate();
-            }
-        }
-
-        public void QueryOpen() {
-            if ((this.m_QueryOpenDelegate != null)) {
-                this.m_QueryOpenDelegate();
-            }
-        }
-
-        public void Display() {
-            if ((this.m_DisplayDelegate != null)) {
-                this.m_DisplayDelegate();
-            }
-        }
-
-        public void Export() {
-            if ((this.m_ExportDelegate != null)) {
-                this.m_ExportDelegate();
-            }
-        }
-
-        public void Print() {
-            if ((this.m_PrintDelegate != null)) {
-                this.m_PrintDelegate();
-            }
-        }
-
-        public void Index() {
-            if ((this.m_IndexDelegate != null)) {
-                this.m_IndexDelegate();
-            }
-        }
-
-        public void Page() {
-            if ((this.m_PageDelegate != null)) {
-                this.m_PageDelegate();
-            }
-        }
-
-        public void CurrentDataSource() {
-            if ((this.m_CurrentDataSourceDelegate != null)) {
-                this.m_CurrentDataSourceDelegate();
-            }
-        }
-
-        public void DataSourceOpen() {
-            if ((this.m_DataSourceOpenDelegate != null)) {
-                this.m_DataSourceOpenDelegate();
-            }
-        }
-
-        public void DataSourceClose() {
-            if ((this.m_DataSourceCloseDelegate != null)) {
-                this.m_DataSourceCloseDelegate();
-            }
-        }
-
-        public void Notify(object oldValue, object newValue) {
-            if ((this.m_NotifyDelegate != null)) {
-                this.m_NotifyDelegate(oldValue, newValue);
-            }
-        }
+        public void AppQuit() { if (this.m_AppQuitDelegate != null) this.m_AppQuitDelegate(); }
+        public void DocumentNew() { if (this.m_DocumentNewDelegate != null) this.m_DocumentNewDelegate(); }
+        public void DocumentOpen() { if (this.m_DocumentOpenDelegate != null) this.m_DocumentOpenDelegate(); }
+        public void QueryNew() { if (this.m_QueryNewDelegate != null) this.m_QueryNewDelegate(); }
+        public void QueryOpen() { if (this.m_QueryOpenDelegate != null) this.m_QueryOpenDelegate(); }
+        public void Display() { if (this.m_DisplayDelegate != null) this.m_DisplayDelegate(); }
+        public void Export() { if (this.m_ExportDelegate != null) this.m_ExportDelegate(); }
+        public void Print() { if (this.m_PrintDelegate != null) this.m_PrintDelegate(); }
+        public void Index() { if (this.m_IndexDelegate != null) this.m_IndexDelegate(); }
+        public void Page() { if (this.m_PageDelegate != null) this.m_PageDelegate(); }
+        public void CurrentDataSource() { if (this.m_CurrentDataSourceDelegate != null) this.m_CurrentDataSourceDelegate(); }
+        public void DataSourceOpen() { if (this.m_DataSourceOpenDelegate != null) this.m_DataSourceOpenDelegate(); }
+        public void DataSourceClose() { if (this.m_DataSourceCloseDelegate != null) this.m_DataSourceCloseDelegate(); }
+        public void Notify(object oldValue, object newValue) { if (this.m_NotifyDelegate != null) this.m_NotifyDelegate(oldValue, newValue); }
 
         internal ApplicationEvents_SinkHelper() {
             this.m_dwCookie = 0;

@@ -16,9 +16,10 @@ Public Class DateSelector
 
     Public Overrides Property Font() As System.Drawing.Font
         Get
-            Return DateTimePicker1.Font
+            Return MyBase.Font
         End Get
         Set(ByVal value As System.Drawing.Font)
+            MyBase.Font = value
             DateTimePicker1.Font = value
             ' Both children get the font so the empty box and the picker match.
             TextBox1.Font = value

@@ -713,7 +713,10 @@ Skip_Check:
 
                                 Do Until rsRetentionCriteria.EOF
                                     thisItem = New QueryData
-                                    thisItem.QueryData = rsRetentionCriteria.Fields("SearchCriteria").Value
+                                    ' SearchCriteria is "<QueryType name>|<value>[|<value>...]", e.g. "EqualTo|OPEN" or "Between|1|10".
+                                    Dim Criterion As String = rsRetentionCriteria.Fields("SearchCriteria").Value.ToString.TrimEnd
+                                    thisItem.Type = [Enum].Parse(GetType(QueryType), Criterion.Split("|"c)(0))
+                                    thisItem.QueryData = Criterion.Substring(Criterion.IndexOf("|"c) + 1).Split("|"c)
                                     thisItem.FieldName = rsRetentionCriteria.Fields("LinkedFieldName").Value.ToString.TrimEnd
                                     thisItem.FieldID = rsRetentionCriteria.Fields("LinkedFieldID").Value
                                     criteria.Add(thisItem)

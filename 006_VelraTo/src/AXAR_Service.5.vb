@@ -163,7 +163,7 @@ Partial Public Class AXAR_Service
                     'Loop through and create comma delimited string containing all field names. We are seperating field data with a pipe '|'
                     While Not Results.EOF()
                         For i As Integer = 0 To Results.Fields.Count - 1
-                            If Results.Fields(i).Name.Substring(0, 5).ToLower = "field" Then
+                            If Results.Fields(i).Name.ToLower.StartsWith("field") Then
                                 strFieldList &= Results.Fields(i).Value.ToString & "|"
                             End If
                         Next
@@ -222,16 +222,15 @@ Partial Public Class AXAR_Service
                                 'check for references elsewhere in the system
                                 If RetentionClass.Config._AppsWithRetention.Contains(RetentionClass.AppID.ToString) Then
                                     'retention is enabled for this applicaiton
-                                    RefResults = RetentionClass.Config.DbCon.Execute("select * from ae_dlsd" & RetentionClass.AppID.ToString & " where docid<>" & RetentionClass.DocID)
+                                    RefResults = RetentionClass.Config.DbCon.Execute("select * from ae_dlsd" & RetentionClass.AppID.ToString & " where docid<>" & RetentionClass.DocID & " and objectid=" & Results.Fields("objectid").Value.ToString)
                                 Else
                                     'Retention not enabled on this application
-                                    RefResults = RetentionClass.Config.DbCon.Execute("select * from ae_dl" & RetentionClass.AppID.ToString & " where docid<>" & RetentionClass.DocID)
+                                    RefResults = RetentionClass.Config.DbCon.Execute("select * from ae_dl" & RetentionClass.AppID.ToString & " where docid<>" & RetentionClass.DocID & " and objectid=" & Results.Fields("objectid").Value.ToString)
                                 End If
 
-                                ' The reference query does not filter on objectid. The file is
-                                ' scheduled for deletion only when the table has no rows at all
-                                ' for any other document. Files skipped because they were already
-                                ' backed up are never scheduled.
+                                ' The file is scheduled for deletion only when no other document's
+                                ' page refers to its objectid. Files skipped because they were
+                                ' already backed up are never scheduled.
                                 If RefResults.EOF Then
                                     'Schedule Bin For deletion
                                     VarBin.Add(SourceBin)

@@ -262,6 +262,7 @@ Partial Public Class AXAR_Service
                     Dim ImageFileName As String
                     Dim VersionRef As String
                     For i As Integer = 0 To NumPages - 1
+                        ImageFileName = DocPageList.Items(i).FileName
                         Dim FileData As New AxImageFileData
                         FileData.DataType = AxImageFileData.DataTypes.Native
                         FileData.VersionReference = (VersionRef = ax.GetImageFile(UserTicket, ImageFileName))
@@ -445,8 +446,8 @@ Partial Public Class AXAR_Service
 
         GetColumnDef.Close()
         GetColumnDef = Nothing
-        ' Add NumPages.
-        ColumnNames.Add("NumPages", "numobjects")
+        ' Add the page count, under the name GetAxVariables gives it.
+        ColumnNames.Add("PageCount", "numobjects")
 
         'AxField will always be a field.
         GetColumnDef = DbConnection.DbCon.Execute("select colname from ae_adefs where appid=" & AppId.ToString & " and coldesc='" & Replace(ColumnDesc, "'", "''") & "'")
@@ -511,7 +512,31 @@ Partial Public Class AXAR_Service
         End If
     End Sub
 
+    ''' <summary>
+    ''' Runs the named IM_Scripts script, compiled once per pass as a BasicWorkflowScript (kept in
+    ''' _Scripts), on a copy of the document's variables, and writes each AxField value it changed
+    ''' back as Set Field Value does.
+    ''' </summary>
     Private Sub RunScriptOnAxDoc(ByRef DbConnection As DbConfig, ByVal ScriptName As String, ByVal AppId As String, ByVal DocId As String, ByRef Variables As Dictionary(Of String, String))
+        If DbConnection._Scripts Is Nothing Then DbConnection._Scripts = New Collection
+        If Not DbConnection._Scripts.Contains(ScriptName) Then
+            Dim Cmd As New ADODB.Command With {.ActiveConnection = DbConnection.DbCon, .CommandText = "select Code from IM_Scripts where Name=?"}
+            Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, ScriptName.Length), ScriptName))
+            Dim rs As ADODB.Recordset = Cmd.Execute()
+            If rs.EOF Then Throw New Exception("Script '" & ScriptName & "' not found.")
+            Dim Engine As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
+            If Not Engine.CompileScript(BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript, rs.Fields("Code").Value.ToString) Then Throw New Exception("Script '" & ScriptName & "' does not compile as a BasicWorkflowScript.")
+            rs.Close()
+            DbConnection._Scripts.Add(New DbConfig.ScriptItem With {.Name = ScriptName, .Assembly = Engine.CompiledScript}, ScriptName)
+        End If
+        Dim Fields As New Dictionary(Of String, String)(Variables, StringComparer.OrdinalIgnoreCase)
+        CType(DbConnection._Scripts(ScriptName), DbConfig.ScriptItem).Assembly.RunScript(Fields)
+        For Each Key As String In Fields.Keys
+            If Key.StartsWith("AxField:") AndAlso Fields(Key) <> Variables(Key) Then
+                SetAxFieldValue(DbConnection, AppId, DocId, Variables, New Dictionary(Of String, String) From {{"Field", Key.Substring(8)}, {"Value", "'" & Fields(Key) & "'"}})
+                Variables(Key) = Fields(Key)
+            End If
+        Next
     End Sub
 
 #End Region

@@ -85,13 +85,13 @@ Public Class clsDocRetentionRunner
             _ShouldDelete = value
         End Set
     End Property
-    Private _ShouldPurge As Boolean
+    ''' <summary>The delete decision (ShouldDelete) under the name HandleDocRetention reads.</summary>
     Public Property ShouldPurge() As Boolean
         Get
-            Return _ShouldPurge
+            Return _ShouldDelete
         End Get
         Set(ByVal value As Boolean)
-            _ShouldPurge = value
+            _ShouldDelete = value
         End Set
     End Property
     Private _Backup As Boolean
@@ -261,7 +261,8 @@ Public Class clsDocRetentionRunner
                                     _ShouldReview = True
                                     bDocNeedsLocking = True
                                 Else
-                                    If lResultPolicy.BackupBeforePurge Then _Backup = True
+                                    ' The backup goes where the policy says (LoadData falls back to PurgeBackupFolder).
+                                    If lResultPolicy.BackupBeforePurge Then _Backup = True : _Config.PurgeBackupFolder = lResultPolicy.BackupFolder
                                     _ShouldReview = False
                                     _ShouldDelete = True
                                 End If

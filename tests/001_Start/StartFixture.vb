@@ -44,9 +44,12 @@ Namespace StartTests
         End Sub
 
         ' Answers each message box with the button of the given text; the list collects their messages.
+        Private Driver As Timer
+
         Function AnswerMessageBoxes(button As String) As List(Of String)
             Dim seen As New List(Of String)
-            Dim t As New Timer With {.Interval = 200}
+            Dim t As New Timer With {.Interval = 10}
+            Driver = t
             AddHandler t.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                        If f.GetType.Name.Contains("MessageBox") AndAlso f.Visible Then
@@ -61,6 +64,7 @@ Namespace StartTests
         End Function
 
         Sub CloseAllForms()
+            If Driver IsNot Nothing Then Driver.Dispose()
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                 f.Dispose()
             Next

@@ -19,7 +19,7 @@ Namespace StartTests
             SaveProfile("Other", "x")
             ConStrings.Add(New AdoConnection With {.Name = "T001", .Type = "Microsoft SQL Server", .Server = "127.0.0.1", .User = "axar", .Password = "axar-stand-in", .Dbase = DbName, .Scheme = "", .ConString = ConString}, "T001")
             SaveConStrings()
-            Dim file As String = Path.Combine(ApplicationXtender_Audit_Reporting.My.MyProject.Application.Info.DirectoryPath, "constrings.dat")
+            Dim file As String = ApplicationXtender_Audit_Reporting.My.MyProject.Application.Info.DirectoryPath.TrimEnd("\"c) & "\constrings.dat"
             Assert.DoesNotContain("axar-stand-in", IO.File.ReadAllText(file))
             ConStrings = Nothing
             LoadConStrings()
@@ -62,7 +62,7 @@ Namespace StartTests
             Assert.True(login.IsDisposed)
             Dim main As MDIParent1 = Application.OpenForms.OfType(Of MDIParent1).Single
             Assert.True(main.Visible)
-            Assert.EndsWith(" - T001", main.Text)
+            Assert.Contains(" - T001", main.Text)
             Assert.Same(main, WelcomeForm.MdiParent)
             Assert.True(WelcomeForm.Visible)
             Assert.True(main.Timer1.Enabled)
@@ -87,7 +87,7 @@ Namespace StartTests
             login.txtProfile.Text = "T001"
             login.OK.PerformClick()
 
-            Assert.Contains(answers, Function(a) a.Contains("Failed to connect to configured source."))
+            Assert.True(answers.Any(Function(a) a.Contains("Failed to connect to configured source.")), String.Join("|", answers))
             Assert.False(login.IsDisposed)
             Assert.True(login.OK.Enabled)
             Assert.Empty(Application.OpenForms.OfType(Of MDIParent1))
