@@ -1293,10 +1293,6 @@ CloseRecordset:
 #End Region
 
     ''' <summary>
-    ''' ReadDbType returns System.Data.DbType numbers in place of these. The members must keep the
-    ''' values 0 to 4 in this order.
-    ''' </summary>
-    ''' <summary>
     ''' IM_Config Key1 values of the date fields the access and modified triggers stamp.
     ''' </summary>
     Public Enum ConfigSettingTypes As Integer
@@ -1312,6 +1308,10 @@ CloseRecordset:
         Obj = Nothing
     End Sub
 
+    ''' <summary>
+    ''' ReadDbType returns System.Data.DbType numbers in place of these. The members must keep the
+    ''' values 0 to 4 in this order.
+    ''' </summary>
     Public Enum DBTypes As Integer
         Unknown
         SQL

@@ -139,10 +139,13 @@ Public Class CycleTests
     ''' </summary>
     <Fact>
     Public Sub Retention_DeletesWhatIsDue_QueuesReview_UnlocksTheRest()
+        Assert.True(Type.GetType("Mono.Runtime") Is Nothing OrElse Environment.GetEnvironmentVariable("MONO_IOMAP") = "all", "The service names page and backup files with backslashes: run the tests with MONO_IOMAP=all.")
         Dim dir As String = TempDir()
         Dim db As String = "axdocs_retention" & Process.GetCurrentProcess().Id
         Dim cn As ADODB.Connection = Fresh(db, Path.Combine(dir, "pages"))
         Dim backup As String = Directory.CreateDirectory(Path.Combine(dir, "backup")).FullName
+        ' Claim 1's second page is claim 3's page file (shared).
+        cn.Execute("insert into ae_dlsd1 (docid, pagenum, subpagenum, pagever, objectid, pathid) values (1, 2, 1, 1, 1004, 1)")
         For Each d In {1, 2, 3}
             Exec(cn, "update ae_dt1 set field3=? where docid=" & d, Today.AddDays(If(d = 3, -10, -400)).ToString("yyyy-MM-dd"))
         Next
@@ -158,9 +161,12 @@ Public Class CycleTests
         Dim count As Func(Of String, Integer) = Function(sql) CInt(StandInDb.Scalar(cn, "select count(*) from " & sql))
         Dim month As String = Now.ToString("yyyy-MMM")
         Dim app As String = "CLAIMS - Insurance Claims"
-        ' Claim 1: rows and page file gone, page file and index text in the policy's backup folder.
+        ' Claim 1: rows and own page file gone (the one claim 3 shares kept), page files and index
+        ' text in the policy's backup folder.
         Assert.Equal(0, count("ae_dt1 where docid=1") + count("ae_dlsd1 where docid=1"))
         Assert.False(File.Exists(Path.Combine(dir, "pages", app, "0", "0", "1001.bin")))
+        Assert.True(File.Exists(Path.Combine(dir, "pages", app, "0", "0", "1004.bin")))
+        Assert.True(File.Exists(Path.Combine(backup, app, month, "1004.bin")))
         Assert.True(File.Exists(Path.Combine(backup, app, month, "1001.bin")))
         Assert.StartsWith("C-1001|ACME LTD|" & Today.AddDays(-400).ToString("yyyy-MM-dd") & "|CLOSED" & vbCrLf & "@@", File.ReadAllText(Path.Combine(backup, "AXAR-" & app & "-" & month & ".txt")))
         ' Claim 2: locked (iscom 136) and queued for review (reason 3), its pages kept.
@@ -184,6 +190,8 @@ Public Class CycleTests
     ''' </summary>
     <Fact>
     Public Sub Workflows_StartFromTheQueue_RunEachActionUnderALock()
+        ' The script engine's VB compiles run vbnc from PATH: the repository's stand-in.
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(StandInDb.RepoRoot(), "stubs", "vbnc") & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
         Dim dir As String = TempDir()
         Dim db As String = "axdocs_workflow" & Process.GetCurrentProcess().Id
         Dim cn As ADODB.Connection = Fresh(db, Path.Combine(dir, "pages"))
