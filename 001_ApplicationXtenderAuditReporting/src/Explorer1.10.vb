@@ -160,8 +160,7 @@ Partial Public Class Explorer1
         Y += f.Height + 2
         Dim c As Short = 1
         For Each s In _CurrentReport.ApplicationsToInclude
-          ' CShort throws for text that is not a whole number within Short range.
-          Dim TsOrder As Short = CShort(s)
+          Dim TsOrder As String = s
           g.DrawRectangle(Pens.Black, New Rectangle((150 * c) + X, CInt(Y + (f.Height / 2) - 3), 5, 5))
           g.DrawString(TsOrder.ToString, ListView1.Font, Brushes.Black, (150 * c) + (X + 10), Y)
           c += 1

@@ -56,7 +56,7 @@ Partial Public Class Explorer1
             Else
                 ' Group entries are added to the same usrid IN list as the selected users.
                 For Each _Group As Integer In tmpReport.GroupsToInclude
-                    _SQL = _SQL & _UserIdsInGroupID(_Group).ToString & ","
+                    _SQL = _SQL & _UserIdsInGroupID(_Group.ToString).ToString & ","
                 Next
                 _SQL = _SQL.TrimEnd(",")
                 _SQL = _SQL & ") and "
@@ -64,7 +64,7 @@ Partial Public Class Explorer1
         ElseIf Not tmpReport.GroupsToInclude Is Nothing Then
             _SQL = _SQL & " usrid in("
             For Each _Group As Integer In tmpReport.GroupsToInclude
-                _SQL = _SQL & _UserIdsInGroupID(_Group).ToString & ","
+                _SQL = _SQL & _UserIdsInGroupID(_Group.ToString).ToString & ","
             Next
             _SQL = _SQL.TrimEnd(",")
             _SQL = _SQL & ") and "
@@ -80,7 +80,7 @@ Partial Public Class Explorer1
         End If
         If Not tmpReport.ApplicationsToInclude Is Nothing Then
             _SQL = _SQL & " AppID in("
-            For Each _App As Integer In tmpReport.ApplicationsToInclude
+            For Each _App As String In tmpReport.ApplicationsToInclude
                 _SQL = _SQL & _AppNamesToID(_App).ToString & ","
             Next
             _SQL = _SQL.TrimEnd(",")

@@ -113,7 +113,7 @@ Partial Public Class Explorer1
         Else
             dlgProps.optAllGroups.Checked = False
             For Each GroupId As Integer In tmpReport.GroupsToInclude
-                Dim GroupName As String = _GroupIdsToName.Item(GroupId)
+                Dim GroupName As String = _GroupIdsToName.Item(GroupId.ToString)
                 For i As Integer = 0 To dlgProps.lstGroups.Items.Count - 1
                     If dlgProps.lstGroups.Items.Item(i) = GroupName Then
                         dlgProps.lstGroups.SetItemChecked(i, True)
@@ -240,6 +240,24 @@ Partial Public Class Explorer1
         Next
     End Sub
 
+    ' New Report Template: a user template in the selected user folder, kept once the properties are confirmed.
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+        Dim tmpReport As New ReportData
+        tmpReport.ID = _Reports.Max(Function(r) r.ID) + 1
+        tmpReport.IsSystemReport = False
+        tmpReport.StartDate = Now.Date.AddDays(-1)
+        tmpReport.EndDate = Now.Date
+        tmpReport.ShowDetails = True
+        Dim Folder As TreeNode = TreeView.SelectedNode
+        If Folder IsNot Nothing AndAlso Folder.Name <> "F" Then Folder = Folder.Parent
+        If Folder IsNot Nothing AndAlso Not Folder.FullPath.StartsWith("Built In Reports") Then tmpReport.TreeFolder = Folder.FullPath
+        If ShowReportProperties(tmpReport) Then
+            _Reports.Add(tmpReport)
+            LoadTree()
+            SaveReports()
+        End If
+    End Sub
+
     Private Sub SaveReports()
         'Open another text file for output of reportdata
         Dim objWriter As StreamWriter = Nothing
@@ -353,9 +371,8 @@ Partial Public Class Explorer1
                         ' Assigning Nothing resets every field, so filter lists from the previous
                         ' report never carry over into this one.
                         tmpReport = Nothing
-                        ' The ID equals the number of reports already in _Reports when this line
-                        ' is read.
-                        tmpReport.ID = _Reports.Count
+                        ' The ID follows the reports already in _Reports (built-in reports hold 1 to 14).
+                        tmpReport.ID = _Reports.Count + 1
                         tmpReport.Name = strData(1)
                         tmpReport.IsSystemReport = False
                     Case "ENDDATE"

@@ -20,6 +20,7 @@ Partial Class Explorer1
         Me.ReportPropertiesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator()
         Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuReportTemplates = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem()
@@ -53,7 +54,7 @@ Partial Class Explorer1
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.ToolStripMenuItem1, Me.ToolStripMenuItem8})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.mnuReportTemplates, Me.ToolStripMenuItem8})
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Visible = False
         '
@@ -82,12 +83,14 @@ Partial Class Explorer1
         Me.ExitToolStripMenuItem.Text = "&Close Reports"
         Me.ExitToolStripMenuItem.MergeIndex = 9
         '
-        'ToolStripMenuItem1
+        'mnuReportTemplates
         '
-        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem4, Me.ToolStripMenuItem3, Me.mnuDeleteReportTemplate})
-        Me.ToolStripMenuItem1.MergeAction = System.Windows.Forms.MergeAction.Insert
-        Me.ToolStripMenuItem1.MergeIndex = 1
-        Me.ToolStripMenuItem1.Text = "Report &Templates"
+        Me.mnuReportTemplates.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripMenuItem4, Me.ToolStripMenuItem3, Me.mnuDeleteReportTemplate})
+        Me.mnuReportTemplates.MergeAction = System.Windows.Forms.MergeAction.Insert
+        Me.mnuReportTemplates.MergeIndex = 1
+        Me.mnuReportTemplates.Text = "Report &Templates"
+        Me.ToolStripMenuItem1.Image = Global.ApplicationXtender_Audit_Reporting.My.Resources.Resources.report
+        Me.ToolStripMenuItem1.Text = "New Report Template"
         Me.ToolStripMenuItem4.Image = Global.ApplicationXtender_Audit_Reporting.My.Resources.Resources.folder1
         Me.ToolStripMenuItem4.Text = "New Folder"
         Me.ToolStripMenuItem3.Image = Global.ApplicationXtender_Audit_Reporting.My.Resources.Resources.report
@@ -191,4 +194,5 @@ Partial Class Explorer1
     Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents mnuReportTemplates As System.Windows.Forms.ToolStripMenuItem
 End Class

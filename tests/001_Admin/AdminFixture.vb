@@ -1,0 +1,64 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports ApplicationXtender_Audit_Reporting
+Imports Tests.StartTests
+
+Namespace AdminTests
+    ' The stand-in database of these tests (stubs/db/load.sh into MariaDB, which .ci/run starts),
+    ' the login through the program's own start (StartFixture's helpers) and a driver for the
+    ' dialogs the program opens with ShowDialog.
+    Friend Module AdminFixture
+        Public Const AdminDb As String = "axdocs_t006"
+        Public ReadOnly Property AdminConString As String = "Provider=SQLOLEDB.1;Data Source=127.0.0.1;Initial Catalog=" & AdminDb & ";User ID=axar;Password=axar-stand-in"
+
+        Sub LoadAdminDb(Optional sql As String = "")
+            Shell("bash", """" & Path.Combine(RepoDir(), "stubs", "db", "load.sh") & """ " & AdminDb)
+            If sql <> "" Then Shell("mariadb", AdminDb & " -e """ & sql & """")
+        End Sub
+
+        ' Rows of a query read back as root, columns joined by " " and rows by "|".
+        Function Query(sql As String) As String
+            Using p = Process.Start(New ProcessStartInfo("mariadb", "-N -B " & AdminDb & " -e """ & sql & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                Dim out As String = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                Return out.Trim().Replace(vbTab, " ").Replace(vbLf, "|")
+            End Using
+        End Function
+
+        ' Logs in through frmLogin with the one saved profile and returns the main window.
+        Function Login() As MDIParent1
+            SaveProfile("T006", AdminConString)
+            Dim frm As New frmLogin
+            frm.Show()
+            frm.txtProfile.Text = "T006"
+            frm.OK.PerformClick()
+            Return Application.OpenForms.OfType(Of MDIParent1).Single(Function(m) Not m.IsDisposed)
+        End Function
+
+        ' Opens a dialog the way the program does (open blocks in ShowDialog) and runs the script on
+        ' it from a timer once it shows; the dialog is closed afterwards, a failed assert rethrown.
+        Sub RunDialog(Of T As Form)(open As Action, script As Action(Of T))
+            Dim failure As Exception = Nothing
+            Dim tm As New Timer With {.Interval = 20}
+            AddHandler tm.Tick, Sub()
+                                    Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                    If f Is Nothing Then Return
+                                    tm.Stop()
+                                    Try
+                                        script(f)
+                                    Catch ex As Exception
+                                        failure = ex
+                                    End Try
+                                    If f.Visible Then f.Close()
+                                End Sub
+            tm.Start()
+            open()
+            tm.Dispose()
+            If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        End Sub
+
+        Function CallPrivate(target As Object, name As String, ParamArray args() As Object) As Object
+            Return target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, args)
+        End Function
+    End Module
+End Namespace
