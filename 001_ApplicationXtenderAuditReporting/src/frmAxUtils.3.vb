@@ -363,6 +363,15 @@ Partial Public Class frmAxUtils
         ShowBackPanel()
     End Sub
 
+    ''' <summary>
+    ''' New Task goes back to the task choice from any panel: ShowBackPanel from panel 0 clears the
+    ''' task and restores the size and the first panel.
+    ''' </summary>
+    Private Sub cmdNewTask_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdNewTask.Click
+        intBackPanel = 0
+        ShowBackPanel()
+    End Sub
+
 #End Region
 
     ''' <summary>

@@ -102,6 +102,10 @@ Partial Public Class frmAxUtils
         Me.Enabled = True
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
+    Private Sub optLocks_Application_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optLocks_Application.CheckedChanged
+        intLockType = 0
+        RefreshLockList()
+    End Sub
     Private Sub optLocks_XSAdmin_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optLocks_XSAdmin.CheckedChanged
         intLockType = 1
         RefreshLockList()

@@ -175,6 +175,104 @@ Partial Public Class frmAxUtils
         cmdNext.Enabled = True
     End Sub
 
+    ''' <summary>
+    ''' Task 30: copies into ae_dt the documents of the application's recovery table that ae_dt
+    ''' lacks. The panel counts docs and pages of the "DT", "DL" and "XE" tables, so the recovery
+    ''' table is named as the other two are: ae_xe plus the app ID, with the columns of ae_dt; its
+    ''' page rows, copied into ae_dl when optRecoverDLRecords is ticked, are in ae_xedl plus the app
+    ''' ID. Rows are read from the start document ID up (or down, Descending), at most
+    ''' txtXe_MaxResults of them (0 for all). A document counts as present when ae_dt has its
+    ''' docid, or with optRecover_ExcludeDocId, a row with the same index values.
+    ''' </summary>
+    Private Sub cmdRecoverFromXE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRecoverFromXE.Click
+        Dim AppId As String = colAppNames.Item(txtApplication.Text)
+        Dim XeTable As String = "ae_xe" & AppId
+        Dim StartDocId As Long = CLng(Val(txtXe_StartDocID.Text))
+        Dim MaxResults As Long = CLng(Val(txtXe_MaxResults.Text))
+        Dim lngScanned As Long = 0, lngSkipped As Long = 0, lngCopied As Long = 0
+        Dim Count = Function(sql As String) As String
+                        Dim rs As ADODB.Recordset = _AdoCon.Execute(sql)
+                        Dim Result As String = CLng(rs.Fields(0).Value).ToString("#,##0")
+                        rs.Close()
+                        Return Result
+                    End Function
+
+        Me.Cursor = Cursors.WaitCursor
+        cmdRecoverFromXE.Enabled = False
+        lbXe_Log.Items.Clear()
+        Try
+            txtXe_DtDocs.Text = Count("select count(*) from ae_dt" & AppId)
+            txtXe_DtPages.Text = Count("select coalesce(sum(numobjects),0) from ae_dt" & AppId)
+            txtXe_DlDocs.Text = Count("select count(distinct docid) from ae_dl" & AppId)
+            txtXe_DlPages.Text = Count("select count(*) from ae_dl" & AppId)
+            txtXe_XeDocs.Text = Count("select count(*) from " & XeTable)
+            txtXe_XePages.Text = Count("select coalesce(sum(numobjects),0) from " & XeTable)
+
+            Dim rsXe As ADODB.Recordset
+            If optXe_Descending.Checked Then
+                rsXe = RunXe("select * from " & XeTable & " where docid<=? or ?=0 order by docid desc", StartDocId, StartDocId)
+            Else
+                rsXe = RunXe("select * from " & XeTable & " where docid>=? order by docid", StartDocId)
+            End If
+            Do While rsXe.EOF = False And (MaxResults = 0 Or lngScanned < MaxResults)
+                Dim DocId As Long = CLng(rsXe.Fields("docid").Value)
+                Dim rsFound As ADODB.Recordset
+                If optRecover_ExcludeDocId.Checked Then
+                    Dim Where As New List(Of String), Values As New List(Of Object)
+                    For Each f As ADODB.Field In rsXe.Fields
+                        If f.Name.ToLower.StartsWith("field") Then
+                            If IsDBNull(f.Value) Then
+                                Where.Add(f.Name & " is null")
+                            Else
+                                Where.Add(f.Name & "=?")
+                                Values.Add(f.Value.ToString)
+                            End If
+                        End If
+                    Next
+                    rsFound = RunXe("select count(*) from ae_dt" & AppId & " where " & String.Join(" and ", Where), Values.ToArray)
+                Else
+                    rsFound = RunXe("select count(*) from ae_dt" & AppId & " where docid=?", DocId)
+                End If
+                lngScanned += 1
+                If CLng(rsFound.Fields(0).Value) > 0 Then
+                    lngSkipped += 1
+                    lbXe_Log.Items.Add("DocID " & DocId & ": in the DT table, skipped.")
+                Else
+                    Try
+                        RunXe("insert into ae_dt" & AppId & " select * from " & XeTable & " where docid=?", DocId)
+                        If optRecoverDLRecords.Checked Then RunXe("insert into ae_dl" & AppId & " select * from ae_xedl" & AppId & " where docid=?", DocId)
+                        lngCopied += 1
+                        lbXe_Log.Items.Add("DocID " & DocId & ": copied.")
+                    Catch ex As Exception
+                        lngSkipped += 1
+                        lbXe_Log.Items.Add("DocID " & DocId & ": failed to copy. " & ex.Message)
+                    End Try
+                End If
+                rsFound.Close()
+                txtXe_NumScanned.Text = lngScanned.ToString("#,##0")
+                txtXe_NumSkipped.Text = lngSkipped.ToString("#,##0")
+                txtXe_NumCopied.Text = lngCopied.ToString("#,##0")
+                Application.DoEvents()
+                rsXe.MoveNext()
+            Loop
+            rsXe.Close()
+            lbXe_Log.Items.Add("Done: " & lngScanned & " scanned, " & lngSkipped & " skipped, " & lngCopied & " copied.")
+        Catch ex As Exception
+            lbXe_Log.Items.Add("Error: " & ex.Message)
+        End Try
+        cmdRecoverFromXE.Enabled = True
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>Runs the recovery's SQL with its values as parameters.</summary>
+    Private Function RunXe(ByVal sql As String, ByVal ParamArray Values() As Object) As ADODB.Recordset
+        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = sql}
+        For Each v In Values
+            cmd.Parameters.Append(cmd.CreateParameter("", If(TypeOf v Is String, ADODB.DataTypeEnum.adVarChar, ADODB.DataTypeEnum.adInteger), ADODB.ParameterDirectionEnum.adParamInput, 255, v))
+        Next
+        Return cmd.Execute()
+    End Function
+
     Private Sub optModifyFieldProperties_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optModifyFieldProperties.CheckedChanged
         intCurrentTaskID = 15
         ComputePanels()

@@ -251,6 +251,99 @@ Partial Public Class frmAxUtils
 
     End Sub
 
+    ''' <summary>
+    ''' Task 2: walks the page rows (ae_dl, or ae_dlsd when there is no ae_dl) of the chosen
+    ''' application, or of all of them, and lists each page whose file is missing, or can't be
+    ''' opened when optMissingImages_OpenFiles is ticked. The file is looked for under the page's
+    ''' ae_paths root, or under each root of lstMissingImages_Paths when optFindMissingImages_UseAX is
+    ''' ticked. While it runs the button reads Cancel, and a click stops it at the next page.
+    ''' </summary>
+    Private Sub cmdFindMissingImages_Start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFindMissingImages_Start.Click
+        If IsRunningMissingImages Then
+            IsRunningMissingImages = False
+            Exit Sub
+        End If
+        IsRunningMissingImages = True
+        cmdFindMissingImages_Start.Text = "Cancel"
+        cmdNext.Enabled = False
+        cmdBack.Enabled = False
+        cmdNewTask.Enabled = False
+        Me.Cursor = Cursors.AppStarting
+        lstMissingImages.Items.Clear()
+        pbFindMissingImages.Visible = True
+
+        Dim AppNames As New List(Of String)
+        If optDoAllApps.Checked Then AppNames.AddRange(colAppNames.AllKeys) Else AppNames.Add(txtApplication.Text)
+        Dim lngChecked As Long = 0
+        For Each AppName As String In AppNames
+            If Not IsRunningMissingImages Then Exit For
+            Dim DlTable As String = "ae_dl" & colAppNames.Item(AppName)
+            Dim rsPages As ADODB.Recordset
+            Try
+                rsPages = _AdoCon.Execute("select count(*) from " & DlTable)
+            Catch ex As Exception
+                Try
+                    DlTable = "ae_dlsd" & colAppNames.Item(AppName)
+                    rsPages = _AdoCon.Execute("select count(*) from " & DlTable)
+                Catch ex2 As Exception
+                    lstMissingImages.Items.Add(New ListViewItem(New String() {AppName, "", "", "", "", "Could not locate the DL table: " & ex2.Message}))
+                    Continue For
+                End Try
+            End Try
+            pbFindMissingImages.Value = 0
+            pbFindMissingImages.Maximum = CInt(rsPages.Fields(0).Value) + 1
+            rsPages.Close()
+
+            rsPages = _AdoCon.Execute("select * from " & DlTable & " order by docid,pagenum,pagever")
+            Do While rsPages.EOF = False And IsRunningMissingImages
+                Dim Roots As New List(Of String)
+                If optFindMissingImages_UseAX.Checked Then
+                    Roots.AddRange(lstMissingImages_Paths.Items.Cast(Of String))
+                Else
+                    Roots.Add(PathsById(rsPages.Fields("pathid").Value.ToString))
+                End If
+                Dim FilePath As String = ""
+                Dim ErrorText As String = "File not found"
+                Try
+                    For Each Root As String In Roots
+                        FilePath = GetObjectPath(Root, AppName, CInt(rsPages.Fields("objectid").Value))
+                        If IO.File.Exists(FilePath) Then
+                            ErrorText = ""
+                            If optMissingImages_OpenFiles.Checked Then
+                                Try
+                                    IO.File.ReadAllBytes(FilePath)
+                                Catch ex As Exception
+                                    ErrorText = ex.Message
+                                End Try
+                            End If
+                            Exit For
+                        End If
+                    Next
+                Catch ex As Exception
+                    ErrorText = ex.Message
+                End Try
+                If ErrorText <> "" Then
+                    lstMissingImages.Items.Add(New ListViewItem(New String() {AppName, rsPages.Fields("docid").Value.ToString, rsPages.Fields("pagenum").Value.ToString, rsPages.Fields("pagever").Value.ToString, FilePath, ErrorText}))
+                End If
+                lngChecked += 1
+                pbFindMissingImages.Value += 1
+                lblMissingImages_ProgLabel2.Text = AppName & ": " & lngChecked.ToString("#,##0") & " pages checked, " & lstMissingImages.Items.Count.ToString("#,##0") & " missing"
+                Application.DoEvents()
+                rsPages.MoveNext()
+            Loop
+            rsPages.Close()
+        Next
+
+        IsRunningMissingImages = False
+        cmdFindMissingImages_Start.Text = "Start"
+        cmdNext.Enabled = True
+        cmdBack.Enabled = True
+        cmdNewTask.Enabled = True
+        Me.Cursor = Cursors.Default
+        pbFindMissingImages.Visible = False
+        MsgBox("The check is complete. " & lngChecked.ToString("#,##0") & " pages were checked and " & lstMissingImages.Items.Count.ToString("#,##0") & " missing or unreadable images were found.")
+    End Sub
+
     Private Sub optWantsToDoAllApps_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optDoAllApps.CheckedChanged
         If optDoAllApps.Checked = True Then
             txtApplication.Enabled = False
@@ -263,7 +356,8 @@ Partial Public Class frmAxUtils
 
 
     Private Sub optListDuplicatedIndexes_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optListDuplicatedIndexes.CheckedChanged
-        intCurrentTaskID = 4
+        ' A task of its own (not coded), not task 4, the delete by document ID.
+        intCurrentTaskID = 9
         ComputePanels()
         cmdNext.Enabled = True
     End Sub

@@ -12,7 +12,7 @@ INSERT INTO ae_adefs (appid, colnum, colname, coldesc, colwidth, flags) VALUES
   (1, 3, 'field3', 'CLAIM DATE', 10, 0), (1, 4, 'field4', 'STATUS', 10, 0),
   (2, 1, 'field1', 'INVOICE NUMBER', 12, 0), (2, 2, 'field2', 'VENDOR', 30, 0), (2, 3, 'field3', 'INVOICE DATE', 10, 0);
 
-INSERT INTO ae_login VALUES (1, 'ADMIN', 'Administrator', 'LOCAL'), (2, 'JSMITH', 'Jane Smith', 'LOCAL'), (3, 'BJONES', 'Bob Jones', 'LOCAL');
+INSERT INTO ae_login VALUES (1, 'ADMIN', 'Administrator', 'LOCAL', 1), (2, 'JSMITH', 'Jane Smith', 'LOCAL', 1), (3, 'BJONES', 'Bob Jones', 'LOCAL', 2);
 INSERT INTO ae_ag VALUES (1, 'claims processors'), (2, 'accounting');
 INSERT INTO ae_ags VALUES (1, 2), (2, 3);
 INSERT INTO ae_als VALUES (1, 'Administrators'), (2, 'Clerks');

@@ -17,7 +17,7 @@ CREATE TABLE ae_audit (
   appid int NOT NULL, eventid int NOT NULL, usrid int NULL, wsname varchar(64) NULL,
   docid int NULL, atdesc varchar(255) NULL, tsstamp datetime NOT NULL, KEY (appid, eventid, tsstamp));
 
-CREATE TABLE ae_login (usrid int NOT NULL PRIMARY KEY, usrnam varchar(64) NOT NULL, fullnam varchar(128) NULL, domnam varchar(64) NULL);
+CREATE TABLE ae_login (usrid int NOT NULL PRIMARY KEY, usrnam varchar(64) NOT NULL, fullnam varchar(128) NULL, domnam varchar(64) NULL, licgroup int NOT NULL DEFAULT 0);
 CREATE TABLE ae_ag (grpid int NOT NULL PRIMARY KEY, grpname varchar(64) NOT NULL);
 CREATE TABLE ae_ags (grpid int NOT NULL, usrid int NOT NULL);
 CREATE TABLE ae_als (aliasid int NOT NULL PRIMARY KEY, aliasname varchar(64) NOT NULL);
