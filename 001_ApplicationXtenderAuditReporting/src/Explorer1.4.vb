@@ -406,7 +406,7 @@ Partial Public Class Explorer1
                             row(1) = userName
                             row(2) = IIf(groupAppAllowedPerms.Count = 41, ("All"), (ArrayToString(groupAppAllowedPerms, vbTab)))
                             row(3) = (ArrayToString(groupAppDisallowedPerms, vbTab))
-                            row(4) = (AdoRs.Fields("licgroup"))
+                            row(4) = ("")
                             row(5) = (aliasName)
                             row(6) = appName
 

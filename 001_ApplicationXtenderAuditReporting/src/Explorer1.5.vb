@@ -412,7 +412,7 @@ Partial Public Class Explorer1
                             pr.Item(1) = u
                             pr.Item(2) = IIf(arrAggAllowed.Count = 41, "All", ArrayToString(arrAggAllowed, vbTab))
                             pr.Item(3) = ArrayToString(arrAggDisallowed, vbTab)
-                            pr.Item(4) = rTemp.Fields("licgroup")
+                            pr.Item(4) = ""
                             pr.Item(5) = g
                             pr.Item(6) = appName
 

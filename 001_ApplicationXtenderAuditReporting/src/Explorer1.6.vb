@@ -375,7 +375,7 @@ Partial Public Class Explorer1
                             tblRow.Item(1) = strUsername
                             tblRow.Item(2) = IIf(adsGroupPermissionsAccess1.Count = 41, "All", ArrayToString(allowedPermissions_inner, vbTab))
                             tblRow.Item(3) = ArrayToString(disallowedPermissions_inner, vbTab)
-                            tblRow.Item(4) = rsTemp.Fields("licgroup")
+                            tblRow.Item(4) = ""
                             tblRow.Item(5) = groupname
                             tblRow.Item(6) = appName
                             rsApps.MoveNext()

@@ -32,6 +32,7 @@ Partial Class Explorer1
         Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuLoadLicenseingLogFile = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SplitContainer2 = New System.Windows.Forms.SplitContainer()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.TreeView = New System.Windows.Forms.TreeView()
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
@@ -46,6 +47,9 @@ Partial Class Explorer1
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog()
         Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument()
         Me.MenuStrip1.SuspendLayout()
+        Me.SplitContainer2.Panel1.SuspendLayout()
+        Me.SplitContainer2.Panel2.SuspendLayout()
+        Me.SplitContainer2.SuspendLayout()
         Me.SplitContainer1.Panel1.SuspendLayout()
         Me.SplitContainer1.Panel2.SuspendLayout()
         Me.SplitContainer1.SuspendLayout()
@@ -110,16 +114,27 @@ Partial Class Explorer1
         Me.ToolStripMenuItem9.Text = "Events per Hour (30 days)"
         Me.mnuLoadLicenseingLogFile.Text = "Load Licensing Log File"
         '
-        'SplitContainer1
+        'SplitContainer2: the report tree beside SplitContainer1
+        '
+        Me.SplitContainer2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer2.Name = "SplitContainer2"
+        Me.SplitContainer2.Panel1.Controls.Add(Me.TreeView)
+        Me.SplitContainer2.Panel2.Controls.Add(Me.SplitContainer1)
+        Me.SplitContainer2.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer2.Size = New System.Drawing.Size(900, 600)
+        Me.SplitContainer2.SplitterDistance = 220
+        '
+        'SplitContainer1: the list or report above, the chart below
         '
         Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
         Me.SplitContainer1.Name = "SplitContainer1"
-        Me.SplitContainer1.Panel1.Controls.Add(Me.TreeView)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.pnlRunningReport)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.ReportViewer1)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.pnlRunningReport)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.ReportViewer1)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.ListView1)
         Me.SplitContainer1.Panel2.Controls.Add(Me.Chart1)
-        Me.SplitContainer1.Panel2.Controls.Add(Me.ListView1)
-        Me.SplitContainer1.SplitterDistance = 220
+        Me.SplitContainer1.Size = New System.Drawing.Size(676, 600)
+        Me.SplitContainer1.SplitterDistance = 300
         '
         'TreeView
         '
@@ -177,12 +192,15 @@ Partial Class Explorer1
         'Explorer1
         '
         Me.ClientSize = New System.Drawing.Size(900, 600)
-        Me.Controls.Add(Me.SplitContainer1)
+        Me.Controls.Add(Me.SplitContainer2)
         Me.Controls.Add(Me.MenuStrip1)
         Me.MainMenuStrip = Me.MenuStrip1
         Me.Name = "Explorer1"
         Me.Text = "Explorer1"
         Me.MenuStrip1.ResumeLayout(False)
+        Me.SplitContainer2.Panel1.ResumeLayout(False)
+        Me.SplitContainer2.Panel2.ResumeLayout(False)
+        Me.SplitContainer2.ResumeLayout(False)
         Me.SplitContainer1.Panel1.ResumeLayout(False)
         Me.SplitContainer1.Panel2.ResumeLayout(False)
         Me.SplitContainer1.ResumeLayout(False)
@@ -195,4 +213,5 @@ Partial Class Explorer1
     Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents mnuReportTemplates As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
 End Class

@@ -41,7 +41,7 @@ Partial Class MDIParent1
         Me.ManageConnectionProfilesToolStripMenuItem.Image = Global.ApplicationXtender_Audit_Reporting.My.Resources.Resources.database_gear
         Me.ManageConnectionProfilesToolStripMenuItem.Text = "Manage Connection Profiles"
         Me.ExitToolStripMenuItem.Text = "E&xit"
-        Me.ViewMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.tsViewDeletedDocs, Me.tsViewRetentionReview})
+        Me.ViewMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem2, Me.tsViewDeletedDocs, Me.tsViewRetentionReview, Me.tsViewDocumentHistory})
         Me.ViewMenu.Text = "&View"
         Me.ToolStripMenuItem2.Image = Global.ApplicationXtender_Audit_Reporting.My.Resources.Resources.report
         Me.ToolStripMenuItem2.Text = "Audit Reports"
@@ -90,6 +90,7 @@ Partial Class MDIParent1
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsViewDeletedDocs As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsViewRetentionReview As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsViewDocumentHistory As New System.Windows.Forms.ToolStripMenuItem With {.Text = "Document History"}
     Friend WithEvents ToolsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsConfigureRetention As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ManageWorkflowsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

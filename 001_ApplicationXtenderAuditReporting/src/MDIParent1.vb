@@ -17,6 +17,16 @@ Partial Public Class MDIParent1
         If sender Is ToolStripMenuItem7 Then WelcomeForm.cmdConfigureDB_Click(sender, e)
     End Sub
 
+    ' The document history window, opened as the welcome panel opens the others.
+    Private Sub tsViewDocumentHistory_Click(sender As Object, e As EventArgs) Handles tsViewDocumentHistory.Click
+        Dim frm As New frmDocumentHistory
+        frm.MdiParent = Me
+        frm.Text = "Document History - " & CurrentDatasourceName
+        WelcomeForm.Hide()
+        frm.Show()
+        frm.WindowState = FormWindowState.Maximized
+    End Sub
+
     Private Sub tsConfigureAuditPurging_Click(sender As Object, e As EventArgs) Handles tsConfigureAuditPurging.Click
         Using o As New frmOptions
             o.ShowDialog()

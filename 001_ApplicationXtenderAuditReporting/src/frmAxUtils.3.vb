@@ -132,7 +132,6 @@ Partial Public Class frmAxUtils
 
                 pnlChooseTask.Visible = True
 
-                intCurrentTaskID = -1
                 ' Late-bound access: every control named with the "opt" prefix on the task panel
                 ' is unchecked, whatever its type.
                 For Each c In pnlChooseTask.Controls
@@ -140,6 +139,7 @@ Partial Public Class frmAxUtils
                         c.checked = False
                     End If
                 Next
+                intCurrentTaskID = -1
 
             Case 1      'Select Application
                 txtApplication.SelectedIndex = -1
@@ -538,7 +538,7 @@ Partial Public Class frmAxUtils
             If Not IsDBNull(adoRS.Fields("coldesc").Value) Then
                 ' The width is colwidth times the font size in points. For example, a colwidth of
                 ' 12 with a 9 pt font gives a column 108 pixels wide.
-                lstLookupDocID_Indexes.Columns.Add(Trim(adoRS.Fields("coldesc").Value), adoRS.Fields("colwidth").Value * lstLookupDocID_Indexes.Font.SizeInPoints, HorizontalAlignment.Left)
+                lstLookupDocID_Indexes.Columns.Add(Trim(adoRS.Fields("coldesc").Value), CInt(adoRS.Fields("colwidth").Value * lstLookupDocID_Indexes.Font.SizeInPoints), HorizontalAlignment.Left)
             End If
             adoRS.MoveNext()
         Loop

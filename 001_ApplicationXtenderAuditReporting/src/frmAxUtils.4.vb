@@ -203,7 +203,7 @@ Partial Public Class frmAxUtils
                                 ' Columns whose names do not start with "field" get -1 and are
                                 ' skipped. "field12" (7 characters) gives 12, "field3" gives 3 and
                                 ' "field105" gives 105.
-                                If rsField.Name.Substring(0, 5) <> "field" Then
+                                If rsField.Name.PadRight(5).Substring(0, 5) <> "field" Then
                                     intDisplayID = -1
                                 ElseIf rsField.Name.Length = 7 Then
                                     intDisplayID = CInt(rsField.Name.Substring(5, 2))
@@ -265,7 +265,7 @@ Partial Public Class frmAxUtils
                         While rsTemp.EOF = False And lngCancel = True
                             lvItem = New System.Windows.Forms.ListViewItem(CStr(rsTemp.Fields("docid").Value))
                             For Each rsField In rsTemp.Fields
-                                If rsField.Name.Substring(0, 5) <> "field" Then
+                                If rsField.Name.PadRight(5).Substring(0, 5) <> "field" Then
                                     intDisplayID = -1
                                 ElseIf rsField.Name.Length = 7 Then
                                     intDisplayID = CInt(rsField.Name.Substring(5, 2))

@@ -103,7 +103,7 @@ Partial Public Class frmAxUtils
                 ' Column names are "field" plus a number. A 7-character name such as "field12"
                 ' gives 12, and shorter ones such as "field3" give 3. The width is DefinedSize *
                 ' 10, so a 20-character field gets 200.
-                If fldFieldValue.Name.Substring(0, 5).ToLower = "field" Then
+                If fldFieldValue.Name.PadRight(5).Substring(0, 5).ToLower = "field" Then
                     If fldFieldValue.Name.Length = 7 Then
                         intFieldNum = fldFieldValue.Name.Substring(5, 2)
                     Else
@@ -119,7 +119,7 @@ Partial Public Class frmAxUtils
                 For Each fldFieldValue In recSearchResults.Fields
                     ' Non-field columns get -1 and are skipped, so the sub-items line up with the
                     ' headers added above.
-                    If Not fldFieldValue.Name.Substring(0, 5) = "field" Then
+                    If Not fldFieldValue.Name.PadRight(5).Substring(0, 5) = "field" Then
                         intFieldCount = -1
                     Else
                         If fldFieldValue.Name.Length = 7 Then
@@ -190,7 +190,7 @@ Partial Public Class frmAxUtils
 
             frmResults.lstResults.Columns.Add("DocID", 30, HorizontalAlignment.Left)
             For Each fldFieldValue In recSearchResults.Fields
-                If fldFieldValue.Name.Substring(0, 5).ToLower = "field" Then
+                If fldFieldValue.Name.PadRight(5).Substring(0, 5).ToLower = "field" Then
                     If fldFieldValue.Name.Length = 7 Then
                         intFieldNum = fldFieldValue.Name.Substring(5, 2)
                     Else
@@ -204,7 +204,7 @@ Partial Public Class frmAxUtils
             While (recSearchResults.EOF = False) And (bLoopFlag = True)
                 itmReplaceDoc = New ListViewItem(CStr(recSearchResults.Fields("docid").Value))
                 For Each fldFieldValue In recSearchResults.Fields
-                    If Not fldFieldValue.Name.Substring(0, 5) = "field" Then
+                    If Not fldFieldValue.Name.PadRight(5).Substring(0, 5) = "field" Then
                         intFieldCount = -1
                     Else
                         If fldFieldValue.Name.Length = 7 Then

@@ -1,7 +1,7 @@
 Partial Public Class frmDBTriggers
     ''' <summary>
     ''' Reverse of EnableRetentionOnApp: points the application back at an ae_dl table (made from the
-    ''' rows of its retention table when there is none) and clears the retention flags.
+    ''' rows of its retention table when there is none), clears the retention flags and drops its trigger.
     ''' </summary>
     Private Sub DisableRetentionOnApp(ByVal AppId As Integer)
         Dim sql As String = ""
@@ -16,6 +16,7 @@ Partial Public Class frmDBTriggers
             cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, Not 69632))
             cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, AppId))
             cmd.Execute()
+            DropTrigger("IM_RetentionTrigger_" & AppId.ToString)
         Catch ex As Exception
             LogEvent("Error occured disabling retention on app id " & AppId.ToString & ". " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.Standard)
             MsgBox("Failed to disable retention on app id " & AppId.ToString & ". Description=" & ex.Message)

@@ -101,7 +101,7 @@ Partial Public Class frmDBTriggers
                         s.HadChecksumMonitoring = s.FileChecksumMonitoring
                         s.HadDeleteAudititing = s.EnableDeleteAuditing
                         s.HadIndexAuditing = s.EnableIndexAuditing
-                        s.WorkflowEnabled = s.WorkflowEnabled
+                        s.HadWorkflow = s.WorkflowEnabled
                         s.HadRetention = s.RetentionEnabled
                         s.OldAccessedDateField = s.AccessedDateField
                         s.OldModifiedDateField = s.ModifyDateField

@@ -199,8 +199,6 @@ Partial Public Class frmDBTriggers
                 Dim FieldRes As ADODB.Recordset = DBCon.Execute("select * from ae_adefs where appid=" & AppId.ToString())
                 SQL = SQL & "DECLARE @DocID INT" & vbCrLf
                 For X As Short = 1 To CShort(FieldCount)
-                    Dim Fld As ADODB.Field = Rs.Fields("field" & CStr(X))
-                    Dim FieldType As ADODB.DataTypeEnum = Fld.Type
                     SQL = SQL & "DECLARE @OldVal" & CStr(X) & " as varchar(255)" & vbCrLf
                 Next
                 FieldRes.Close()

@@ -660,13 +660,13 @@ Public Class frmDeletedDocuments
                         If AppSupportRetention Then
                             SQL &= "insert into ae_dlsd" & AppID.ToString & " select docid,pagenum,subpagenum,pagever,objectid,pathid,clipid,filets,annote,formatid,annoteid,data1,data2,data3,ftoffset,ftcount from"
                         Else
-                            SQL &= "insert into ae_dl" & AppID.ToString & " select docid,pagenum,subpagenum,pagever,objectid,pathid,formatid,annote,formatid,annoteid,data1,data2,data3,ftoffset,ftcount from"
+                            SQL &= "insert into ae_dl" & AppID.ToString & " select docid,pagenum,subpagenum,pagever,objectid,pathid,annote,formatid,annoteid,data1,data2,data3,ftoffset,ftcount from"
                         End If
                         SQL &= " IM_DeleteMod_" & AppID.ToString & "_Files where Docid=" & DocID
                         _AdoCon.Execute(SQL)
 
                         SQL = "SET Context_Info 0x53535" & vbCrLf
-                        SQL &= "insert into ae_dt" & AppID.ToString & " select "
+                        SQL &= "insert into ae_dt" & AppID.ToString & "(" & String.Concat(Enumerable.Range(1, AppFieldCount).Select(Function(n) "field" & n & ",")) & "docid,numobjects,iscom" & If(_DbVersion.Major > 7, ",idxid,modts,ftts", "") & ") select "
 
                         For i As Integer = 1 To AppFieldCount
                             SQL &= "RTRIM(field" & i & "),"
@@ -1012,7 +1012,8 @@ Public Class frmDeletedDocuments
 
                 SearchString = ""
                 For Each SearchItem As MigrationMaster.Objects.QueryData In ac.QueryData
-                    SearchString &= ConvertSearchToSQL(SearchItem) & " "
+                    If SearchString <> "" Then SearchString &= " AND "
+                    SearchString &= ConvertSearchToSQL(SearchItem)
                 Next
                 RefreshDocList(SearchString)
 

@@ -59,6 +59,11 @@ Public Class frmDocSearchCriteria
             Case QueryType.SelectFrom : qd.QueryData = txtValue1.Text.Split(","c).Select(Function(v) CObj(v.Trim)).ToArray
             Case Else : qd.QueryData = New Object() {txtValue1.Text}
         End Select
+        AddCriterion(qd)
+    End Sub
+
+    ''' <summary>Adds one criterion to QueryData and to the list shown.</summary>
+    Public Sub AddCriterion(ByVal qd As QueryData)
         QueryData.Add(qd)
         lstCriteria.Items.Add(qd.FieldName & " " & qd.Type.ToString & " " & String.Join(", ", qd.QueryData))
     End Sub

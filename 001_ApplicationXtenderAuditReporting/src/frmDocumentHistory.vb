@@ -238,13 +238,13 @@ Public Class frmDocumentHistory
                     sb.AppendLine("There are not audit events found for this document." & vbCrLf)
                 End If
                 Do While Not rs.EOF
-                    If UserIDToName.ContainsKey(rs.Fields(0).Value) Then
-                        sb.Append(EventNameByID(rs.Fields(4).Value).ToString & " Occured at " & UTCtoLocal(rs.Fields(3).Value).ToString & " by user '" & UserIDToName(rs.Fields(0).Value) & "' on workstation '" & rs.Fields(2).Value.ToString & "'" & vbCrLf)
+                    If UserIDToName.ContainsKey(rs.Fields("usrid").Value) Then
+                        sb.Append(EventNameByID(rs.Fields("eventid").Value).ToString & " Occured at " & UTCtoLocal(rs.Fields("tsstamp").Value).ToString & " by user '" & UserIDToName(rs.Fields("usrid").Value) & "' on workstation '" & rs.Fields("wsname").Value.ToString & "'" & vbCrLf)
                     Else
-                        sb.Append(EventNameByID(rs.Fields(4).Value).ToString & " Occured at " & UTCtoLocal(rs.Fields(3).Value).ToString & " on workstation name '" & rs.Fields(2).Value.ToString & "'" & vbCrLf)
+                        sb.Append(EventNameByID(rs.Fields("eventid").Value).ToString & " Occured at " & UTCtoLocal(rs.Fields("tsstamp").Value).ToString & " on workstation name '" & rs.Fields("wsname").Value.ToString & "'" & vbCrLf)
                     End If
-                    If Not IsDBNull(rs.Fields(7).Value) Then
-                        sb.AppendLine(ControlChars.Tab & ControlChars.Tab & rs.Fields(7).Value.ToString)
+                    If Not IsDBNull(rs.Fields("atdesc").Value) Then
+                        sb.AppendLine(ControlChars.Tab & ControlChars.Tab & rs.Fields("atdesc").Value.ToString)
                     End If
                     sb.AppendLine()
                     rs.MoveNext()
@@ -265,17 +265,24 @@ Public Class frmDocumentHistory
                         FieldRS.Close()
                         FieldRS = Nothing
                         sb.AppendLine("Index Modification History for DocID: " & DocID.ToString)
+                        ' Each row (ID, DocID, Tsstamp, PrevValue1..n) holds the values before that
+                        ' change; the values after it are the next row's, or the document's current ones.
+                        Dim Rows As New List(Of Object())
                         Do While Not rs.EOF
-                            'Get the "orig" and "new" index value pairs from the record
-                            For i = 1 To FieldNameIndex
-                                Dim origIdx As Integer = (1 + (i * 2)),
-                                    newIdx As Integer = 2 + (i * 2)
-                                If Not ReplaceDBNull(rs.Fields(origIdx).Value, "") = ReplaceDBNull(rs.Fields(newIdx).Value, "") Then
-                                    sb.AppendLine(ControlChars.Tab & ControlChars.Tab & ModifiedFieldIndexToName(i.ToString) & " was changed from '" & rs.Fields(origIdx).Value.ToString.Trim & "' on " & rs.Fields(2).Value.ToString)
-                                End If
-                            Next i
+                            Rows.Add(Enumerable.Range(0, rs.Fields.Count).Select(Function(n) rs.Fields(n).Value).ToArray)
                             rs.MoveNext()
                         Loop
+                        Dim CurRs As ADODB.Recordset = _AdoCon.Execute("select * from ae_dt" & AppID.ToString & " where docid=" & DocID.ToString)
+                        Rows.Add(New Object() {Nothing, Nothing, Nothing}.Concat(Enumerable.Range(1, FieldNameIndex).Select(Function(n) If(CurRs.EOF, DBNull.Value, CurRs.Fields("field" & n).Value))).ToArray)
+                        CurRs.Close()
+                        For r = 0 To Rows.Count - 2
+                            For i = 1 To FieldNameIndex
+                                Dim origIdx As Integer = 2 + i
+                                If Not ReplaceDBNull(Rows(r)(origIdx), "").ToString.Trim = ReplaceDBNull(Rows(r + 1)(origIdx), "").ToString.Trim Then
+                                    sb.AppendLine(ControlChars.Tab & ControlChars.Tab & ModifiedFieldIndexToName(i.ToString) & " was changed from '" & Rows(r)(origIdx).ToString.Trim & "' on " & Rows(r)(2).ToString)
+                                End If
+                            Next i
+                        Next r
                     Else
                         sb.Append("There is no Index Modification History for DocID: " & DocID.ToString)
                     End If
@@ -304,7 +311,8 @@ Public Class frmDocumentHistory
             Dim sql As String = ""
 
             For Each qd In frm.QueryData
-                sql &= ConvertSearchToSQL(qd) & " "
+                If sql <> "" Then sql &= " AND "
+                sql &= ConvertSearchToSQL(qd)
             Next
 
             Try

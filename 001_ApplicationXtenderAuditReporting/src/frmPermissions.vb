@@ -591,7 +591,7 @@ Public Class frmPermissions
         GroupDirty = True
     End Sub
 
-    Private Sub optManageSecurity_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optManageSecurity.CheckedChanged
+    Private Sub optManageSecurity_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles optManageSecurity.CheckedChanged, optUseDbTools.CheckedChanged, optViewAuditReports.CheckedChanged, optManageWorkflows.CheckedChanged
         GroupDirty = True
     End Sub
 End Class

@@ -1,17 +1,21 @@
 ''' <summary>
 ''' The retention policies (IM_Retentions) of the applications that have retention, each with its
-''' search criteria (IM_RetentionCriteria).
+''' search criteria (IM_RetentionCriteria); Add, Edit and Delete change them (frmRetentionPolicy).
 ''' </summary>
 Public Class frmRetention
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents txtAppName As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Dock = DockStyle.Top}
     Friend WithEvents ListView1 As New ListView With {.View = View.Details, .FullRowSelect = True, .Dock = DockStyle.Fill}
+    Friend WithEvents ToolStrip1 As New ToolStrip With {.Dock = DockStyle.Top}
+    Friend WithEvents tbAdd As New ToolStripButton("Add"), tbEdit As New ToolStripButton("Edit"), tbDelete As New ToolStripButton("Delete")
 
     Public Sub New()
         Me.ClientSize = New Size(800, 500)
         Me.Controls.Add(ListView1)
         Me.Controls.Add(txtAppName)
+        ToolStrip1.Items.AddRange(New ToolStripItem() {tbAdd, tbEdit, tbDelete})
+        Me.Controls.Add(ToolStrip1)
         For Each Col As String In {"Policy", "Field", "Enabled", "Lock After", "Delete After", "Review", "Search Criteria"}
             ListView1.Columns.Add(Col, 110)
         Next
@@ -33,6 +37,7 @@ Public Class frmRetention
         Dim rs As ADODB.Recordset = cmd.Execute()
         Do Until rs.EOF
             Dim item As ListViewItem = ListView1.Items.Add(rs.Fields("PolicyName").Value.ToString.Trim)
+            item.Tag = CInt(rs.Fields("ID").Value)
             item.SubItems.Add(rs.Fields("LinkedFieldName").Value.ToString.Trim)
             item.SubItems.Add(IIf(ParseDBBoolean(rs.Fields("Enabled").Value), "Yes", "No"))
             item.SubItems.Add(IIf(ParseDBBoolean(rs.Fields("LockDocuments").Value), rs.Fields("LockTimespan").Value.ToString.Trim, ""))
@@ -51,5 +56,22 @@ Public Class frmRetention
             rs.MoveNext()
         Loop
         rs.Close()
+    End Sub
+
+    Private Sub tbAdd_Click(sender As Object, e As EventArgs) Handles tbAdd.Click, tbEdit.Click, ListView1.DoubleClick
+        If txtAppName.Text = "" OrElse (sender IsNot tbAdd AndAlso ListView1.SelectedItems.Count = 0) Then Exit Sub
+        Using frm As New frmRetentionPolicy
+            frm.LoadPolicy(txtAppName.Text, If(sender Is tbAdd, 0, CInt(ListView1.SelectedItems(0).Tag)))
+            If frm.ShowDialog(Me) = DialogResult.OK Then txtAppName_SelectedIndexChanged(Nothing, Nothing)
+        End Using
+    End Sub
+
+    Private Sub tbDelete_Click(sender As Object, e As EventArgs) Handles tbDelete.Click
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
+        If MsgBox("Are you sure you want to delete the selected retention policy?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
+        Dim ID As Integer = CInt(ListView1.SelectedItems(0).Tag)
+        frmRetentionPolicy.Query("delete from IM_RetentionCriteria where PolicyID=?", ID)
+        frmRetentionPolicy.Query("delete from IM_Retentions where ID=?", ID)
+        txtAppName_SelectedIndexChanged(Nothing, Nothing)
     End Sub
 End Class

@@ -80,7 +80,7 @@ Public Class frmRetentionReview
 
         Try
             Select Case GetDBType()
-                Case Is = DBTypes.Access
+                Case Is = DBTypes.SQL, DBTypes.Access
                     If Not SearchCrireria Is Nothing AndAlso SearchCrireria.Length > 0 Then
                         NewRs = _AdoCon.Execute("select top 2000 * from IM_RetentionReview as tbl1 inner join ae_dt" & AppId.ToString & " as tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and " & SearchCrireria)
                     Else
@@ -280,7 +280,7 @@ Public Class frmRetentionReview
 
             sql = "SET Context_Info 0x53535" & vbNewLine
 
-            sql = sql & "delete from IM_RetentionReview where Reason=2 and AppID=" & AppId.ToString & " and DocID in (" & inClause & ")"
+            sql = sql & "delete from IM_RetentionReview where Reason=3 and AppID=" & AppId.ToString & " and DocID in (" & inClause & ")"
 
             _AdoCon.Execute(sql)
 
@@ -392,7 +392,7 @@ Public Class frmRetentionReview
                     End If
 
                     While Not RsInner.EOF
-                        txtDetails.Text &= "   " & modMain.PathsById.Item(RsInner.Fields("pathid").Value.ToString) & "\" & modMain.ComputeBinPath(RsInner.Fields("objectid").Value) & vbNewLine
+                        txtDetails.Text &= "   " & modMain.PathsById.Item(RsInner.Fields("pathid").Value.ToString) & "\" & txtAppName.Text & "\" & modMain.ComputeBinPath(RsInner.Fields("objectid").Value) & vbNewLine
                         RsInner.MoveNext()
                     End While
 
@@ -426,7 +426,8 @@ Public Class frmRetentionReview
             Me.Cursor = Cursors.WaitCursor
             WhereClause = ""
             For Each SingleClause As MigrationMaster.Objects.QueryData In A.QueryData
-                WhereClause &= modMain.ConvertSearchToSQL(SingleClause) & " "
+                If WhereClause <> "" Then WhereClause &= " AND "
+                WhereClause &= modMain.ConvertSearchToSQL(SingleClause)
             Next
             RefreshDocList(WhereClause)
             lastsql = WhereClause

@@ -113,6 +113,36 @@ Public Class frmWorkflowItems
 
         InRefresh = True
 
+        ' The workflow's tasks in IM_WFTasks, the page of txtPageSize rows that txtPageNumber
+        ' shows; the page count, the page controls and the page buttons follow the number of tasks.
+        Try
+            Me.lstQueueItems.Items.Clear()
+            Dim rs As ADODB.Recordset = _AdoCon.Execute("select DocID, ActionID, Status, LastCheckin, Workstation from IM_WFTasks where WFID=" & WorkflowID.ToString & " order by ID")
+            Dim PageSize As Integer = Convert.ToInt32(Me.txtPageSize.Value)
+            Dim Row As Integer = 0
+            Do Until rs.EOF
+                If Row \ PageSize = ListPageNumber - 1 Then
+                    Dim lvI As New ListViewItem(rs.Fields("DocID").Value.ToString)
+                    For i As Integer = 1 To 4
+                        lvI.SubItems.Add(rs.Fields(i).Value.ToString.TrimEnd)
+                    Next
+                    Me.lstQueueItems.Items.Add(lvI)
+                End If
+                Row += 1
+                rs.MoveNext()
+            Loop
+            rs.Close()
+            Me.txtPageCount.Text = Math.Max(1, (Row + PageSize - 1) \ PageSize).ToString
+            For Each c As Control In New Control() {Label1, txtPageNumber, Label5, txtPageCount, Label3, txtPageSize, Label2}
+                c.Visible = True
+            Next
+            Me.cmdNextPage.Visible = ListPageNumber < Integer.Parse(Me.txtPageCount.Text)
+            Me.cmdPreviousPage.Visible = ListPageNumber > 1
+        Catch ex As Exception
+            LogEvent("Error occured loading workflow items. Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.Standard)
+            MsgBox("Failed to load workflow items. Description=" & ex.Message)
+        End Try
+
         InRefresh = False
 
     End Sub

@@ -141,7 +141,8 @@ Partial Public Class frmWorkflowProperties
         If frm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             ' Link values are encoded by their form: custom text abc becomes 'abc', a source field
             ' Name becomes {Name}, and the remaining choices are stored as their fixed labels. If
-            ' no option is checked, the value stays as it was.
+            ' no option is checked, the value stays as it was. The row is changed in place (putting
+            ' it back into the list again throws).
             If frm.optCustomText.Checked Then
                 lvI.SubItems(1).Text = "'" & frm.TextBox1.Text & "'"
             ElseIf frm.optFieldValue.Checked Then
@@ -155,8 +156,6 @@ Partial Public Class frmWorkflowProperties
             ElseIf frm.optLastAccessedBy.Checked Then
                 lvI.SubItems(1).Text = "Last Accessed By"
             End If
-
-            Me.lstAction_FieldLinks.Items(Me.lstAction_FieldLinks.SelectedIndices(0)) = lvI
         End If
     End Sub
 
@@ -455,11 +454,13 @@ Partial Public Class frmWorkflowProperties
                             ' The prefix match is case-sensitive, and Substring(10) strips the
                             ' 10-character "LinkField:" prefix, e.g. LinkField:Invoice gives
                             ' Invoice.
+                            ' The destination's row of that field gets the value (a field
+                            ' the destination lacks gets a row of its own).
                             If key.StartsWith("LinkField:") Then
                                 key = key.Substring(10)
-                                Dim lvI As New ListViewItem(key)
+                                Dim lvI As ListViewItem = Me.lstAction_FieldLinks.Items.Cast(Of ListViewItem).FirstOrDefault(Function(row) row.Text = key)
+                                If lvI Is Nothing Then lvI = Me.lstAction_FieldLinks.Items.Add(key)
                                 lvI.SubItems.Add(value)
-                                Me.lstAction_FieldLinks.Items.Add(lvI)
                             End If
                     End Select
                 Next

@@ -60,9 +60,9 @@ Partial Public Class frmWorkflowProperties
 
                 SQL &= AppID.ToString & ",'" & txtName.Text.Replace("'", "''") & "','" & txtDescription.Text.Replace("'", "''") & "',"
 
-                ' The timestamp is written as text in the local culture's short date and time
-                ' format, so it has no seconds.
-                SQL &= IIf(optEnabled.Checked, "1,", "0,") & "'" & Now.ToShortDateString & " " & Now.ToShortTimeString & "','" & My.User.Name.Replace("'", "''") & "','" & lstTrigger.Text.Replace("'", "''") & "',"
+                ' The timestamp is written in UTC, as LoadWorkflow reads it, as text in a form any
+                ' server reads (year first), with no seconds.
+                SQL &= IIf(optEnabled.Checked, "1,", "0,") & "'" & Now.ToUniversalTime.ToString("yyyy-MM-dd HH:mm") & "','" & My.User.Name.Replace("'", "''") & "','" & lstTrigger.Text.Replace("'", "''") & "',"
                 SQL &= "0)"
 
                 _AdoCon.Execute(SQL)
@@ -106,7 +106,7 @@ Partial Public Class frmWorkflowProperties
                 SQL &= "[Desc]='" & txtDescription.Text.Replace("'", "''") & "',"
 
                 SQL &= "[Enabled]=" & IIf(optEnabled.Checked, "1", "0") & ","
-                SQL &= "[LastModified]='" & Now.ToShortDateString & " " & Now.ToShortTimeString & "',"
+                SQL &= "[LastModified]='" & Now.ToUniversalTime.ToString("yyyy-MM-dd HH:mm") & "',"
                 SQL &= "[ModifiedBy]='" & My.User.Name.Replace("'", "''") & "',"
                 SQL &= "[Trigger]='" & lstTrigger.Text.Replace("'", "''") & "',"
                 ' Every save resets Active to 0, the same value a new workflow is inserted with.
@@ -138,7 +138,7 @@ Partial Public Class frmWorkflowProperties
                 ElseIf _DbType = DBTypes.Oracle Then
                     SQL = "insert into IM_WFAttributes (id,"
                 End If
-                SQL &= "workflowid,section,name,attribute,part,value) values("
+                SQL &= "workflowid,section,ParentName,AttrName,part,value) values("
 
                 If _DbType = DBTypes.Oracle Then
                     SQL &= "IM_WFAttributes_seq.NEXTVAL,"
@@ -172,7 +172,7 @@ Partial Public Class frmWorkflowProperties
                 ElseIf _DbType = DBTypes.Oracle Then
                     SQL = "insert into IM_WFAttributes (id,"
                 End If
-                SQL &= "workflowid,section,name,attribute,part,value) values("
+                SQL &= "workflowid,section,ParentName,AttrName,part,value) values("
 
                 If _DbType = DBTypes.Oracle Then
                     SQL &= "IM_WFAttributes_seq.NEXTVAL,"
@@ -209,7 +209,9 @@ Partial Public Class frmWorkflowProperties
                 SQL &= WorkflowId.ToString & ",0,'"
                 SQL &= c.Name.Replace("'", "''") & "','"
 
-                For Each kvp In c.Data
+                ' An action without options (Lock Document) is stored as one row with an empty
+                ' attribute, so that it is kept.
+                For Each kvp In If(c.Data.Count > 0, c.Data, New Dictionary(Of String, String) From {{"", ""}})
                     Try
                         _AdoCon.Execute(SQL & kvp.Key.Replace("'", "''") & "',0,'" & kvp.Value.Replace("'", "''") & "')")
                     Catch ex As Exception

@@ -16,8 +16,8 @@ Partial Public Class frmWorkflowProperties
 
         'Load basic info
         Dim sql As String = "select * from im_workflows where ID=" & ID.ToString
-        ' Each section returns on failure, so later sections stay empty and RefreshActions is not
-        ' reached. WorkflowId is -1 only when the workflow row itself could not be read.
+        ' Each section returns on failure, so later sections stay empty and the lists are not
+        ' refreshed. WorkflowId is -1 only when the workflow row itself could not be read.
         Try
             rs = _AdoCon.Execute(sql)
             If rs.EOF Then
@@ -38,6 +38,7 @@ Partial Public Class frmWorkflowProperties
             AppID = rs.Fields("appid").Value
             txtName.Text = rs.Fields("name").Value.ToString.TrimEnd
             txtDescription.Text = rs.Fields("desc").Value.ToString.TrimEnd
+            lstTrigger.Text = rs.Fields("trigger").Value.ToString.TrimEnd
             ' Only a stored value of 1 counts as enabled. Any other value leaves the box
             ' unchecked.
             optEnabled.Checked = IIf(rs.Fields("enabled").Value = 1, True, False)
@@ -182,6 +183,7 @@ Partial Public Class frmWorkflowProperties
         End Try
 
         RefreshActions()
+        RefreshConditions()
 
     End Sub
 
@@ -342,6 +344,7 @@ Partial Public Class frmWorkflowProperties
         End Try
         engine.ScriptName = lstConditions_Script.Text
         engine.ShowEditor("")
+        SaveEditedScript(engine)
         engine.Dispose()
     End Sub
 

@@ -149,8 +149,8 @@ Partial Public Class frmWorkflowProperties
     End Sub
 
     ''' <summary>
-    ''' Loads the selected script's code by exact name and opens it in the editor; every return
-    ''' below disposes the engine first.
+    ''' Loads the selected script's code by exact name, opens it in the editor and stores what the
+    ''' editor saved; every return below disposes the engine first.
     ''' </summary>
     Private Sub cmdExclusions_EditScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExclusions_EditScript.Click
         Dim script As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
@@ -189,6 +189,7 @@ Partial Public Class frmWorkflowProperties
 
         script.ScriptName = lstExclusions_Script.Text
         script.ShowEditor("")
+        SaveEditedScript(script)
         script.Dispose()
     End Sub
 
@@ -313,6 +314,27 @@ Partial Public Class frmWorkflowProperties
     End Sub
 
     ''' <summary>
+    ''' Writes an edited script's code back to IM_Scripts (by its name) when the editor was left
+    ''' with Save, stored active only when it compiled without errors, as a new script is.
+    ''' </summary>
+    Private Sub SaveEditedScript(ByVal script As BelmeTec.ScriptEngine)
+        If Not script.WantsSave Then Return
+        Try
+            Dim cmd As New ADODB.Command With {.CommandType = ADODB.CommandTypeEnum.adCmdText, .ActiveConnection = _AdoCon,
+                .CommandText = "update IM_Scripts set [Code]=?, [Active]=?, LastModified=?, ModifiedBy=? where [Name]=?"}
+            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, script.ScriptCode.Length), script.ScriptCode))
+            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 1, If(Not script.CompiledScript Is Nothing AndAlso (script.CompilerResults.Errors Is Nothing OrElse script.CompilerResults.Errors.Count < 1), 1, 0)))
+            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adDBTimeStamp, ADODB.ParameterDirectionEnum.adParamInput, 0, Now.ToUniversalTime))
+            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adChar, ADODB.ParameterDirectionEnum.adParamInput, 60, My.User.Name))
+            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adChar, ADODB.ParameterDirectionEnum.adParamInput, 60, script.ScriptName))
+            cmd.Execute()
+        Catch ex As Exception
+            LogEvent("Error occured saving script. " & vbCrLf & "Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.Standard)
+            MsgBox("Failed to save script. Description=" & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Same as editing an exclusion script, using the action script name.
     ''' </summary>
     Private Sub cmdActions_EditScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdActions_EditScript.Click
@@ -350,26 +372,28 @@ Partial Public Class frmWorkflowProperties
 
         script.ScriptName = lstAction_ScriptName.Text
         script.ShowEditor("")
+        SaveEditedScript(script)
         script.Dispose()
     End Sub
 
     ''' <summary>
-    ''' Builds a new condition from the panel and appends it to both Conditions and lstConditions.
+    ''' Builds a condition from the panel and appends it to Conditions and lstConditions, or on an
+    ''' edit puts it in place of the condition edited.
     ''' Name is the check text plus the field or script name, so check "Include" and field "Invoice"
     ''' give "Include Invoice".
     ''' </summary>
     Private Sub cmdConditions_Apply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConditions_Apply.Click
-        If InConditionAdd Then
+        If InConditionAdd Or InConditionUpdate Then
             Dim newItem As New WorkflowItemData
             Dim data As New Dictionary(Of String, String)
             newItem.Data = data
 
             newItem.Name = lstConditions_Check.Text
-            newItem.Data.Add("Check", lstConditions.Text)
+            newItem.Data.Add("Check", lstConditions_Check.Text)
 
             ' Matching is case-insensitive; only "field" and "script" add keys, and any other text
             ' leaves an entry holding Check alone.
-            Select Case lstConditions.Text.ToLower
+            Select Case lstConditions_Check.Text.ToLower
                 Case "field"
                     newItem.Name &= " " & lstConditions_Field.Text
                     newItem.Data.Add("Field", lstConditions_Field.Text)
@@ -385,15 +409,14 @@ Partial Public Class frmWorkflowProperties
                     newItem.Name &= " " & lstConditions_Script.Text
             End Select
 
-            Conditions.Add(newItem)
-            lstConditions.Items.Add(newItem.Name)
+            ' An edit replaces the condition it started on; the flags are cleared before the lists
+            ' are rebuilt, so that no selection prompt runs.
+            If InConditionAdd Then Conditions.Add(newItem) Else Conditions(intSelectedCondition) = newItem
+            InConditionAdd = False
+            InConditionUpdate = False
+            RefreshConditions()
 
             pnlConditionsOptions.Visible = False
-
-
-        ElseIf InConditionUpdate Then
-
-
         End If
     End Sub
 
@@ -415,15 +438,15 @@ Partial Public Class frmWorkflowProperties
     ''' Same as the condition Apply, for exclusions; Value2 again is kept only for "between".
     ''' </summary>
     Private Sub cmdExclusion_Apply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExclusion_Apply.Click
-        If InExclusionAdd Then
+        If InExclusionAdd Or InExclusionUpdate Then
             Dim newItem As New WorkflowItemData
             Dim data As New Dictionary(Of String, String)
             newItem.Data = data
 
             newItem.Name = lstExclusions_Check.Text
-            newItem.Data.Add("Check", lstExclusions.Text)
+            newItem.Data.Add("Check", lstExclusions_Check.Text)
 
-            Select Case lstExclusions.Text.ToLower
+            Select Case lstExclusions_Check.Text.ToLower
                 Case "field"
                     newItem.Name &= " " & lstExclusions_Field.Text
                     newItem.Data.Add("Field", lstExclusions_Field.Text)
@@ -437,8 +460,10 @@ Partial Public Class frmWorkflowProperties
                     newItem.Data.Add("Script", lstExclusions_Script.Text)
             End Select
 
-            Exclusions.Add(newItem)
-            lstExclusions.Items.Add(newItem.Name)
+            If InExclusionAdd Then Exclusions.Add(newItem) Else Exclusions(intSelectedExclusion) = newItem
+            InExclusionAdd = False
+            InExclusionUpdate = False
+            RefreshConditions()
 
             pnlExclusionOptions.Visible = False
         Else
@@ -492,11 +517,15 @@ Partial Public Class frmWorkflowProperties
     End Sub
 
     ''' <summary>
-    ''' SelectedIndex is -1 when nothing is selected, and that value is kept as the index to
-    ''' restore.
+    ''' Starts an update of the selected condition with its values shown; with nothing selected
+    ''' (SelectedIndex -1) there is nothing to edit.
     ''' </summary>
     Private Sub cmdConditions_Edit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConditions_Edit.Click
         intSelectedCondition = lstConditions.SelectedIndex
+        If intSelectedCondition < 0 Then Return
+        InConditionAdd = False
+        InConditionUpdate = True
+        ShowItemData(Conditions(intSelectedCondition).Data, lstConditions_Check, lstConditions_Field, lstConditions_Compare, lstConditions_Value1, lstConditions_Value2, lstConditions_Script)
         pnlConditionsOptions.Visible = True
     End Sub
 
@@ -526,11 +555,37 @@ Partial Public Class frmWorkflowProperties
     End Sub
 
     ''' <summary>
-    ''' Same for exclusions; -1 is kept when nothing is selected.
+    ''' Same for exclusions.
     ''' </summary>
     Private Sub cmdExclusion_Edit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExclusion_Edit.Click
         intSelectedExclusion = lstExclusions.SelectedIndex
+        If intSelectedExclusion < 0 Then Return
+        InExclusionAdd = False
+        InExclusionUpdate = True
+        ShowItemData(Exclusions(intSelectedExclusion).Data, lstExclusions_Check, lstExclusions_Field, lstExclusions_Compare, lstExclusions_Value1, lstExclusions_Value2, lstExclusions_Script)
         pnlExclusionOptions.Visible = True
+    End Sub
+
+    ''' <summary>
+    ''' Fills a condition or exclusion panel from an entry's Check, Field, Comparision, Value1,
+    ''' Value2 and Script (in that order of boxes); a key the entry lacks leaves its box empty.
+    ''' </summary>
+    Private Sub ShowItemData(ByVal Data As Dictionary(Of String, String), ByVal ParamArray Boxes() As ComboBox)
+        Dim Keys() As String = {"Check", "Field", "Comparision", "Value1", "Value2", "Script"}
+        For k As Integer = 0 To Keys.Length - 1
+            Boxes(k).Text = If(Data.ContainsKey(Keys(k)), Data(Keys(k)), "")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds the condition and exclusion lists from Conditions and Exclusions, as
+    ''' RefreshActions does for the actions.
+    ''' </summary>
+    Private Sub RefreshConditions()
+        lstConditions.Items.Clear()
+        lstConditions.Items.AddRange(Conditions.Select(Function(c) c.Name).ToArray)
+        lstExclusions.Items.Clear()
+        lstExclusions.Items.AddRange(Exclusions.Select(Function(c) c.Name).ToArray)
     End Sub
 
     ''' <summary>

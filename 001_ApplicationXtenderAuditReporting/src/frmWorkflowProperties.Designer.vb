@@ -156,7 +156,7 @@ Partial Class frmWorkflowProperties
         '
         Me.lstTrigger.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.lstTrigger.FormattingEnabled = True
-        Me.lstTrigger.Items.AddRange(New Object() {"Document Deleted", "Index Changed", "New Document"})
+        Me.lstTrigger.Items.AddRange(New Object() {"Document Deleted", "Index Modified", "New Document"})
         Me.lstTrigger.Location = New System.Drawing.Point(488, 11)
         Me.lstTrigger.Margin = New System.Windows.Forms.Padding(2, 3, 2, 3)
         Me.lstTrigger.Name = "lstTrigger"

@@ -88,6 +88,8 @@ Public Class frmWorkflows
         ' A new workflow gets -1 here, while the edit path passes the selected row's ID.
         wf.WorkflowId = -1
         wf.ShowDialog()
+        ' The list is read again, so that it shows what was saved.
+        txtAppName_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub ListView1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListView1.SelectedIndexChanged
@@ -113,9 +115,11 @@ Public Class frmWorkflows
         wf.AppID = _AppNamesToID(txtAppName.Text)
         wf.WorkflowId = Integer.Parse(ListView1.SelectedItems.Item(0).Tag)
         wf.Text = "Workflow ID " & wf.WorkflowId.ToString & " for " & txtAppName.Text
+        wf.UpdateSourceFields()
         wf.LoadWorkflow(ListView1.SelectedItems.Item(0).Tag)
 
         wf.ShowDialog()
+        txtAppName_SelectedIndexChanged(sender, e)
 
     End Sub
 
@@ -141,6 +145,7 @@ Public Class frmWorkflows
         _AdoCon.Execute(sql)
         sql = "delete from IM_Workflows where ID=" & wfId.ToString
         _AdoCon.Execute(sql)
+        txtAppName_SelectedIndexChanged(sender, e)
 
     End Sub
 

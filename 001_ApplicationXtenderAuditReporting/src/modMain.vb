@@ -251,9 +251,8 @@ Module modMain
                 oRs = _AdoCon.Execute("select pathid,path from ae_paths")
             End If
             Try
+                PathsById.Clear()
                 Do Until oRs.EOF = True
-                    ' PathsById is not recreated in this setter, so each new connection adds to
-                    ' the entries already held.
                     PathsById.Add(oRs.Fields("pathid").Value.ToString, oRs.Fields("path").Value.ToString.TrimEnd())
                     oRs.MoveNext()
                 Loop

@@ -98,11 +98,14 @@ Public Class Connection
         csb.Password = If(String.IsNullOrEmpty(Password), First(parts, "Password", "PWD"), Password)
         If ConnectionTimeout > 0 Then csb.ConnectionTimeout = CUInt(ConnectionTimeout)
         csb.AllowUserVariables = True
+        csb.NoBackslashEscapes = True
         csb.ConvertZeroDateTime = True
 
         Dim con As New MySqlConnection(csb.ConnectionString)
         con.Open()
-        Using cmd As New MySqlCommand("SET SESSION sql_mode='MSSQL'", con)
+        ' NO_BACKSLASH_ESCAPES (and NoBackslashEscapes above, for parameters): a backslash in a
+        ' T-SQL string is a plain character.
+        Using cmd As New MySqlCommand("SET SESSION sql_mode='MSSQL,NO_BACKSLASH_ESCAPES'", con)
             cmd.ExecuteNonQuery()
         End Using
         _con = con

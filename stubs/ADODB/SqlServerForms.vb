@@ -24,6 +24,8 @@ Friend Module SqlServerForms
     Private ReadOnly CreateTrigger As New Regex("^\s*create\s+trigger\s+\[?(\w+)\]?", Opt)
     Private ReadOnly DropTrigger As New Regex("^\s*drop\s+trigger\s+\[?(\w+)\]?\s*;?\s*$", Opt)
     Private ReadOnly SpRename As New Regex("^\s*sp_rename\s+'?\[?([\w\-]+)\]?'?\s*,\s*'?\[?([\w\-]+)\]?'?\s*;?\s*$", Opt)
+    ' select <columns> into <new table> from ... (SQL Server's way to create a table from a query)
+    Private ReadOnly SelectInto As New Regex("^\s*select\s+(.+?)\s+into\s+(\[?[\w\-]+\]?)\s+from\s+(.*)$", Opt)
     Private ReadOnly SelectTop As New Regex("^(\s*select\s+)top\s+(\d+)\s+(.*?)[\s;]*$", Opt)
     Private ReadOnly ContextInfo As New Regex("\bSET\s+CONTEXT_INFO\s+(0x[0-9a-f]*)\s*;?", RegexOptions.IgnoreCase)
     Private ReadOnly BracketType As New Regex("\[(numeric|decimal|int|bigint|smallint|tinyint|bit|char|nchar|varchar|nvarchar|datetime|date|text|ntext|varbinary|image|float|real)\]", RegexOptions.IgnoreCase)
@@ -32,6 +34,8 @@ Friend Module SqlServerForms
     Private ReadOnly LongChar As New Regex("\b(n?)char\s*\(\s*(\d+)\s*\)", RegexOptions.IgnoreCase)
     Private ReadOnly MaxText As New Regex("\bn?varchar\s*\(\s*max\s*\)", RegexOptions.IgnoreCase)
     Private ReadOnly MaxBinary As New Regex("\bvarbinary\s*\(\s*max\s*\)", RegexOptions.IgnoreCase)
+    ' SQL Server's default schema: CREATE TABLE [dbo].[name] makes the table in this database
+    Private ReadOnly DboSchema As New Regex("(?:\[dbo\]|\bdbo)\.", RegexOptions.IgnoreCase)
     Private ReadOnly OnPrimary As New Regex("\s*\bON\s+\[PRIMARY\]", RegexOptions.IgnoreCase)
     Private ReadOnly Collate As New Regex("\s+COLLATE\s+(?:SQL_\w+|\w+_C[IS]_A[IS]\w*)", RegexOptions.IgnoreCase)
     Private ReadOnly Clustered As New Regex("\b(?:NON)?CLUSTERED\s+", RegexOptions.IgnoreCase)
@@ -82,6 +86,8 @@ Friend Module SqlServerForms
             Return q
         End If
 
+        m = SelectInto.Match(sql)
+        If m.Success Then sql = "CREATE TABLE " & m.Groups(2).Value & " AS SELECT " & m.Groups(1).Value & " FROM " & m.Groups(3).Value
         Dim s As String = ContextInfo.Replace(sql, "SET @context_info = $1;" & vbCrLf)
         m = SelectTop.Match(s)
         If m.Success Then s = m.Groups(1).Value & m.Groups(3).Value & " LIMIT " & m.Groups(2).Value
@@ -94,6 +100,7 @@ Friend Module SqlServerForms
             ' MariaDB's CHAR stops at 255: longer fixed columns become VARCHAR.
             s = LongChar.Replace(s, Function(c) If(CInt(c.Groups(2).Value) > 255, c.Groups(1).Value & "varchar(" & c.Groups(2).Value & ")", c.Value))
             s = OnPrimary.Replace(s, "")
+            s = DboSchema.Replace(s, "")
             s = Collate.Replace(s, "")
             s = Clustered.Replace(s, "")
             s = PadIndex.Replace(s, ")")

@@ -5,8 +5,8 @@
 INSERT INTO ae_cfg VALUES (1, '8.0.0'), (30, '1');
 
 INSERT INTO ae_apps VALUES
-  (1, 'CLAIMS', 'insurance claims', 'ae_dt1', 'ae_dl1', 0),
-  (2, 'INVOICES', 'accounts payable', 'ae_dt2', 'ae_dl2', 0);
+  (1, 'CLAIMS', 'insurance claims', 'ae_dt1', 'ae_dl1', 0, UTC_TIMESTAMP() - INTERVAL 1000 DAY),
+  (2, 'INVOICES', 'accounts payable', 'ae_dt2', 'ae_dl2', 0, UTC_TIMESTAMP() - INTERVAL 500 DAY);
 INSERT INTO ae_adefs (appid, colnum, colname, coldesc, colwidth, flags) VALUES
   (1, 1, 'field1', 'CLAIM NUMBER', 12, 0), (1, 2, 'field2', 'CLAIMANT', 30, 0),
   (1, 3, 'field3', 'CLAIM DATE', 10, 0), (1, 4, 'field4', 'STATUS', 10, 0),

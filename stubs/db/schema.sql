@@ -7,7 +7,7 @@ CREATE TABLE ae_cfg (cfgid int NOT NULL PRIMARY KEY, cfgvalue varchar(255) NULL)
 
 CREATE TABLE ae_apps (
   appid int NOT NULL PRIMARY KEY, appname varchar(64) NOT NULL, appdesc varchar(255) NULL,
-  dtname varchar(32) NULL, dlname varchar(32) NULL, flags int NOT NULL DEFAULT 0);
+  dtname varchar(32) NULL, dlname varchar(32) NULL, flags int NOT NULL DEFAULT 0, tsstamp datetime NULL);
 
 CREATE TABLE ae_adefs (
   appid int NOT NULL, colnum int NOT NULL, colname varchar(32) NOT NULL, coldesc varchar(64) NOT NULL,

@@ -9,7 +9,7 @@ Namespace AdminTests
         Implements IDisposable
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            CloseAllForms()
+            EndSession()
         End Sub
 
         Private Shared Function Row(f As frmDBTriggers, app As String) As String
@@ -52,8 +52,7 @@ Namespace AdminTests
                     f.OK_Button.PerformClick()
                 End Sub)
 
-            Assert.Equal(1, answers.Count)
-            Assert.Contains("Modifications to the database are complete. Please Note", answers(0))
+            Assert.True(answers.Count = 1 AndAlso answers(0).Contains("Modifications to the database are complete. Please Note"), String.Join("|", answers))
             Assert.True(main.tsViewDeletedDocs.Enabled)
             Assert.Equal("im_appflags|im_auditsettings|im_config|im_deletemod_1_files|im_deletemod_1_index|im_dlchecksum_1|im_indexmod_1|im_retentioncriteria|im_retentionreview|im_retentions|im_scripts|im_wfattributes|im_wftasks|im_wftocheck|im_workflows",
                          Query("select lower(table_name) from information_schema.tables where table_schema=database() and table_name like 'im\\_%' order by 1"))
@@ -63,7 +62,7 @@ Namespace AdminTests
             Assert.Equal("id docid tsstamp prevvalue1 prevvalue2 prevvalue3 prevvalue4", Query("select group_concat(lower(column_name) order by ordinal_position separator ' ') from information_schema.columns where table_schema=database() and table_name='im_indexmod_1'"))
             Assert.Equal("im_deletetrigger_1_files|im_deletetrigger_1_index|im_fieldtrigger_1_accessed|im_fieldtrigger_1_modified|im_indextrigger_1|im_wftrigger_1d|im_wftrigger_1i|im_wftrigger_1u", Triggers())
             Assert.Equal("2 1 CLAIM DATE|3 1 STATUS", Query("select key1, key2, trim(value) from IM_Config where key1 in (2,3) order by key1"))
-            Assert.Equal("1 1 1 0 1 1", Query("select appid, deleteextended, indexingextended, retentionenabled, filechecksumenabled, workflowenabled from IM_AppFlags"))
+            Assert.Equal("1 1 1 0 1 1", Query("select appid, deleteextended+0, indexingextended+0, retentionenabled+0, filechecksumenabled+0, workflowenabled+0 from IM_AppFlags"))
         End Sub
 
         ' Reopened, the window shows the stored settings; turning workflow, delete auditing and the
@@ -104,7 +103,7 @@ Namespace AdminTests
             Assert.Equal("im_fieldtrigger_1_modified|im_indextrigger_1", Triggers())
             Assert.Equal("2", Query("select group_concat(appid) from IM_WfToCheck"))
             Assert.Equal("3 1 STATUS", Query("select key1, key2, trim(value) from IM_Config where key1 in (2,3)"))
-            Assert.Equal("1 0 1 0 0 0", Query("select appid, deleteextended, indexingextended, retentionenabled, filechecksumenabled, workflowenabled from IM_AppFlags"))
+            Assert.Equal("1 0 1 0 0 0", Query("select appid, deleteextended+0, indexingextended+0, retentionenabled+0, filechecksumenabled+0, workflowenabled+0 from IM_AppFlags"))
 
             answers.Clear()
             RunDialog(Of frmDBTriggers)(openTriggers, Sub(f)
@@ -114,6 +113,29 @@ Namespace AdminTests
             Assert.Equal("", Triggers())
             Assert.Contains("Do you want to disable all database triggers", answers.First())
             Assert.Contains("Done removing triggers.", answers.Last())
+        End Sub
+
+        ' At the first login without the program's tables the login offers this window; the flags
+        ' set in it are written and the program's lists follow them.
+        <Fact>
+        Public Sub FirstLoginOffersTheWindowAndTheMenuFollowsItsFlags()
+            LoadAdminDb()
+            Dim answers = AnswerMessageBoxes("Yes")
+            SaveProfile("T006", AdminConString)
+            SetPrompted("Startup-PermTable", False)
+            Dim frm As New frmLogin
+            frm.Show()
+            frm.txtProfile.Text = "T006"
+            RunDialog(Of frmDBTriggers)(Sub() frm.OK.PerformClick(),
+                Sub(f)
+                    f.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "INVOICES").Selected = True
+                    f.CheckBox2.Checked = True
+                    f.cmdApply.PerformClick()
+                    f.OK_Button.PerformClick()
+                End Sub)
+            Assert.Contains("would you like to create these tables now?", answers.First().ToLower)
+            Assert.Equal({2}, _AppsWithExtendedDeleteAuditing)
+            Assert.Equal("2 1", Query("select appid, deleteextended+0 from IM_AppFlags"))
         End Sub
 
         ' Update DB refuses while users are signed in (ae_pid rows): no table is created.

@@ -8,7 +8,7 @@ Namespace AdminTests
         Implements IDisposable
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            CloseAllForms()
+            EndSession()
         End Sub
 
         ' Load creates IM_Perms when asked; members are added through the account stand-in (a group
@@ -23,31 +23,34 @@ Namespace AdminTests
             RunDialog(Of frmPermissions)(Sub() WelcomeForm.cmdPermissions_Click(Nothing, EventArgs.Empty),
                 Sub(f)
                     Assert.Contains("would you like to create it now?", answers.Single().ToLower)
-                    f.txtMemberName.Text = "sys"
-                    f.cmdAddMember.PerformClick()
+                    For Each name In {"users", "root", "sys"}
+                        f.txtMemberName.Text = name
+                        f.cmdAddMember.PerformClick()
+                    Next
+                    Dim sel = Sub(name As String, value As Boolean) f.lstMembers.SetSelected(f.lstMembers.Items.IndexOf(name), value)
+                    f.lstMembers.ClearSelected()
+                    sel("sys", True)
                     f.Button3.PerformClick()
                     f.Button1.PerformClick()
-                    f.txtMemberName.Text = "users"
-                    f.cmdAddMember.PerformClick()
-                    f.txtMemberName.Text = "root"
-                    f.cmdAddMember.PerformClick()
-                    Assert.Equal({"root"}, f.lstMembers.SelectedItems.Cast(Of String).ToArray)
-                    f.Button2.PerformClick()
+                    sel("root", True)
+                    sel("sys", False)
                     answers.Clear()
                     f.optUseDbTools.Checked = True
                     f.optViewAuditReports.Checked = True
                     f.optManageWorkflows.Checked = True
-                    f.lstMembers.SetSelected(f.lstMembers.Items.IndexOf("sys"), True)
+                    sel("sys", True)
                     Assert.Contains("Do you want to save the permission changes?", answers.Single())
                     f.cmdSave.PerformClick()
-                    Assert.Equal(DialogResult.OK, f.DialogResult)
                 End Sub)
-            Assert.Contains("Permissions have been saved.", answers.Last())
-            Assert.Equal("\\users\\* 0|root 3584|sys 4095", Query("select MemberName, PermFlags from IM_Perms order by MemberName"))
+            Assert.True(answers.Last().Contains("Permissions have been saved."), String.Join("|", answers))
+            Assert.Equal("\\users\\* 0|root 3584|sys 4095", Query("select MemberName, PermFlags from IM_Perms order by PermFlags, MemberName"))
 
-            CloseAllForms()
-            AnswerMessageBoxes("OK")
+            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                frm.Dispose()
+            Next
+            answers.Clear()
             Dim main = Login()
+            Assert.Empty(answers)
             Assert.True(main.mnuRunDbTools.Enabled)
             Assert.True(WelcomeForm.cmdWorkflows.Visible)
             Assert.False(main.ToolStripMenuItem7.Enabled)

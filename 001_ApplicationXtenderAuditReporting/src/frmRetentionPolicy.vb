@@ -1,0 +1,159 @@
+Imports MigrationMaster.Objects
+
+''' <summary>
+''' One retention policy of an application: its IM_Retentions row (the date field the spans count
+''' from, the flags and spans) and its criteria in IM_RetentionCriteria, as the service's LoadData
+''' reads them (SearchCriteria is "QueryType|value[|value...]", with the criterion's field in
+''' LinkedFieldName / LinkedFieldID). OK writes them; PolicyID 0 adds a new policy.
+''' </summary>
+Public Class frmRetentionPolicy
+    Inherits System.Windows.Forms.Form
+
+    Public PolicyID As Integer
+    Private AppName As String
+    Public ReadOnly Criteria As New List(Of QueryData)
+    Private ReadOnly FieldIds As New Dictionary(Of String, Integer)
+
+    Friend txtPolicyName As New TextBox, cboDateField As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+    Friend chkEnabled As New CheckBox With {.Text = "Enabled", .Checked = True}, chkRequireReview As New CheckBox With {.Text = "Require review"}
+    Friend chkOverridesAll As New CheckBox With {.Text = "Overrides all"}, chkCanBeOverridden As New CheckBox With {.Text = "Can be overridden"}
+    Friend chkLockDocuments As New CheckBox With {.Text = "Lock after"}, txtLockTimespan As New TextBox
+    Friend chkPurgeDocuments As New CheckBox With {.Text = "Purge after"}, txtDeleteTimespan As New TextBox
+    Friend chkBackupDocuments As New CheckBox With {.Text = "Back up to"}, txtBackupLocation As New TextBox
+    Friend lstCriteria As New ListBox With {.Height = 80}
+    Friend WithEvents cmdCriteria As New Button With {.Text = "Criteria..."}
+    Friend WithEvents OK_Button As New Button With {.Text = "OK"}
+    Friend Cancel_Button As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel}
+
+    Public Sub New()
+        Me.Text = "Retention Policy"
+        Me.ClientSize = New Size(460, 420)
+        Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.StartPosition = FormStartPosition.CenterParent
+        Me.CancelButton = Cancel_Button
+        Dim Layout As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .AutoScroll = True}
+        Layout.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 140))
+        Layout.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
+        For Each Row In New Control()() {
+                New Control() {New Label With {.Text = "Policy name"}, txtPolicyName}, New Control() {New Label With {.Text = "Date field"}, cboDateField},
+                New Control() {chkEnabled, chkRequireReview}, New Control() {chkOverridesAll, chkCanBeOverridden},
+                New Control() {chkLockDocuments, txtLockTimespan}, New Control() {chkPurgeDocuments, txtDeleteTimespan},
+                New Control() {chkBackupDocuments, txtBackupLocation}, New Control() {cmdCriteria, lstCriteria},
+                New Control() {OK_Button, Cancel_Button}}
+            For Each c In Row
+                c.Dock = DockStyle.Fill
+                Layout.Controls.Add(c)
+            Next
+        Next
+        Me.Controls.Add(Layout)
+    End Sub
+
+    ''' <summary>Lists the application's index fields and, for an existing policy, its row and criteria.</summary>
+    Public Sub LoadPolicy(ByVal Application As String, ByVal ID As Integer)
+        AppName = Application
+        PolicyID = ID
+        Dim rs As ADODB.Recordset = Query("select coldesc, colnum from ae_adefs where appid=? order by colnum", CInt(_AppNamesToID(AppName)))
+        Do Until rs.EOF
+            FieldIds(Trim(rs.Fields("coldesc").Value)) = CInt(rs.Fields("colnum").Value)
+            cboDateField.Items.Add(Trim(rs.Fields("coldesc").Value))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        If PolicyID = 0 Then Exit Sub
+        rs = Query("select * from IM_Retentions where ID=?", PolicyID)
+        txtPolicyName.Text = rs.Fields("PolicyName").Value.ToString.Trim
+        cboDateField.Text = rs.Fields("LinkedFieldName").Value.ToString.Trim
+        For Each Flag In {chkEnabled, chkRequireReview, chkOverridesAll, chkCanBeOverridden, chkLockDocuments, chkPurgeDocuments, chkBackupDocuments}
+            Flag.Checked = ParseDBBoolean(rs.Fields(FlagColumn(Flag)).Value)
+        Next
+        txtLockTimespan.Text = rs.Fields("LockTimespan").Value.ToString.Trim
+        txtDeleteTimespan.Text = rs.Fields("DeleteTimespan").Value.ToString.Trim
+        txtBackupLocation.Text = rs.Fields("BackupLocation").Value.ToString.Trim
+        rs.Close()
+        rs = Query("select * from IM_RetentionCriteria where PolicyID=? order by ID", PolicyID)
+        Do Until rs.EOF
+            Dim Criterion As String = rs.Fields("SearchCriteria").Value.ToString.TrimEnd
+            Criteria.Add(New QueryData With {.Type = [Enum].Parse(GetType(QueryType), Criterion.Split("|"c)(0)), .QueryData = Criterion.Substring(Criterion.IndexOf("|"c) + 1).Split("|"c),
+                                             .FieldName = rs.Fields("LinkedFieldName").Value.ToString.Trim, .FieldID = CInt(rs.Fields("LinkedFieldID").Value)})
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        ShowCriteria()
+    End Sub
+
+    Private Function FlagColumn(ByVal Flag As CheckBox) As String
+        Return {"Enabled", "RequireReview", "OverridesAll", "CanBeOverridden", "LockDocuments", "PurgeDocuments", "BackupDocuments"}(
+            Array.IndexOf({chkEnabled, chkRequireReview, chkOverridesAll, chkCanBeOverridden, chkLockDocuments, chkPurgeDocuments, chkBackupDocuments}, Flag))
+    End Function
+
+    Private Sub ShowCriteria()
+        lstCriteria.Items.Clear()
+        For Each qd In Criteria
+            lstCriteria.Items.Add(qd.FieldName & " " & qd.Type.ToString & " " & String.Join(", ", qd.QueryData))
+        Next
+    End Sub
+
+    Private Sub cmdCriteria_Click(sender As Object, e As EventArgs) Handles cmdCriteria.Click
+        Using frm As New frmDocSearchCriteria
+            frm.LoadFields(AppName)
+            For Each qd In Criteria
+                frm.AddCriterion(qd)
+            Next
+            If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            Criteria.Clear()
+            Criteria.AddRange(frm.QueryData)
+        End Using
+        ShowCriteria()
+    End Sub
+
+    ''' <summary>Writes the policy row (added or updated) and replaces its criteria rows.</summary>
+    Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
+        Dim Span As TimeSpan
+        If txtPolicyName.Text.Trim = "" OrElse Not FieldIds.ContainsKey(cboDateField.Text) Then
+            MsgBox("Please enter a policy name and choose the date field.")
+            Exit Sub
+        End If
+        For Each t In {txtLockTimespan, txtDeleteTimespan}
+            If t.Text.Trim <> "" AndAlso Not TimeSpan.TryParse(t.Text.Trim, Span) Then
+                MsgBox("'" & t.Text & "' is not a time span (days.hours:minutes:seconds, e.g. 365.00:00:00).")
+                Exit Sub
+            End If
+        Next
+        Dim Values As New List(Of Object) From {txtPolicyName.Text.Trim, cboDateField.Text, FieldIds(cboDateField.Text)}
+        For Each Flag In {chkEnabled, chkRequireReview, chkOverridesAll, chkCanBeOverridden, chkLockDocuments, chkPurgeDocuments, chkBackupDocuments}
+            Values.Add(Flag.Checked)
+        Next
+        For Each t In {txtBackupLocation, txtLockTimespan, txtDeleteTimespan}
+            Values.Add(If(t.Text.Trim = "", CObj(DBNull.Value), t.Text.Trim))
+        Next
+        Dim Columns As String = "PolicyName,LinkedFieldName,LinkedFieldID,Enabled,RequireReview,OverridesAll,CanBeOverridden,LockDocuments,PurgeDocuments,BackupDocuments,BackupLocation,LockTimespan,DeleteTimespan"
+        If PolicyID = 0 Then
+            Values.Add(CInt(_AppNamesToID(AppName)))
+            Query("insert into IM_Retentions(" & Columns & ",AppID) values(" & String.Join(",", Enumerable.Repeat("?", Values.Count)) & ")", Values.ToArray)
+            Dim rs As ADODB.Recordset = Query("select max(ID) from IM_Retentions where AppID=?", CInt(_AppNamesToID(AppName)))
+            PolicyID = CInt(rs.Fields(0).Value)
+            rs.Close()
+        Else
+            Values.Add(PolicyID)
+            Query("update IM_Retentions set " & Columns.Replace(",", "=?,") & "=? where ID=?", Values.ToArray)
+            Query("delete from IM_RetentionCriteria where PolicyID=?", PolicyID)
+        End If
+        For Each qd In Criteria
+            Query("insert into IM_RetentionCriteria(PolicyID,LinkedFieldName,LinkedFieldID,SearchCriteria) values(?,?,?,?)",
+                  PolicyID, qd.FieldName, qd.FieldID, qd.Type.ToString & "|" & String.Join("|", qd.QueryData))
+        Next
+        Me.DialogResult = DialogResult.OK
+    End Sub
+
+    ''' <summary>Runs SQL with its values as parameters.</summary>
+    Friend Shared Function Query(ByVal sql As String, ByVal ParamArray Values() As Object) As ADODB.Recordset
+        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = sql}
+        For Each v In Values
+            Dim t As ADODB.DataTypeEnum = ADODB.DataTypeEnum.adVarChar
+            If TypeOf v Is Boolean Then t = ADODB.DataTypeEnum.adBoolean
+            If TypeOf v Is Integer Then t = ADODB.DataTypeEnum.adInteger
+            cmd.Parameters.Append(cmd.CreateParameter("", t, ADODB.ParameterDirectionEnum.adParamInput, 1024, v))
+        Next
+        Return cmd.Execute()
+    End Function
+End Class
