@@ -3,7 +3,7 @@ Imports MigrationMaster.Objects
 ''' <summary>
 ''' One retention policy of an application: its IM_Retentions row (the date field the spans count
 ''' from, the flags and spans) and its criteria in IM_RetentionCriteria, as the service's LoadData
-''' reads them (SearchCriteria is "QueryType|value[|value...]", with the criterion's field in
+''' reads them (SearchCriteria is "QueryType|value[|value...]", with the criterion's column (field<n>) in
 ''' LinkedFieldName / LinkedFieldID). OK writes them; PolicyID 0 adds a new policy.
 ''' </summary>
 Public Class frmRetentionPolicy
@@ -140,7 +140,7 @@ Public Class frmRetentionPolicy
         End If
         For Each qd In Criteria
             Query("insert into IM_RetentionCriteria(PolicyID,LinkedFieldName,LinkedFieldID,SearchCriteria) values(?,?,?,?)",
-                  PolicyID, qd.FieldName, qd.FieldID, qd.Type.ToString & "|" & String.Join("|", qd.QueryData))
+                  PolicyID, "field" & qd.FieldID, qd.FieldID, qd.Type.ToString & "|" & String.Join("|", qd.QueryData))
         Next
         Me.DialogResult = DialogResult.OK
     End Sub

@@ -38,9 +38,6 @@ Namespace DocToolsTests
             For Each d In Directory.GetDirectories(Path.Combine(RepoDir(), "stubs", "db", "pages"))
                 StartFixture.Shell("cp", "-r """ & d & """ """ & Path.Combine(Pages, Path.GetFileName(d).Split(" "c)(0)) & """")
             Next
-            ' The sample keeps objects 2001 and 2002 in 0\0; by the program's rule (id \ 1024) they are in 0\1.
-            Dim misplaced As String = Path.Combine(Pages, "INVOICES", "0", "0")
-            If Not Directory.Exists(Path.Combine(Pages, "INVOICES", "0", "1")) Then Directory.Move(misplaced, Path.Combine(Pages, "INVOICES", "0", "1"))
             Dim group As String
             Using p = Process.Start(New ProcessStartInfo("id", "-gn") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                 group = p.StandardOutput.ReadToEnd().Trim()

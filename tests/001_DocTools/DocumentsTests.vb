@@ -159,11 +159,11 @@ Namespace DocToolsTests
                 End Sub)
             Dim policy As String = Query("select ID from IM_Retentions")
             Assert.Equal("2 Seven years INVOICE DATE 3 1 1 0 1 0 0 NULL 2555.00:00:00", Query("select AppID, PolicyName, LinkedFieldName, LinkedFieldID, Enabled+0, RequireReview+0, LockDocuments+0, PurgeDocuments+0, BackupDocuments+0, OverridesAll+0, LockTimespan, DeleteTimespan from IM_Retentions"))
-            Assert.Equal(policy & ";VENDOR;2;EqualTo|PAPER MILL|" & policy & ";INVOICE NUMBER;1;Between|INV-100|INV-600", Query("select concat_ws(';', PolicyID, LinkedFieldName, LinkedFieldID, SearchCriteria) from IM_RetentionCriteria order by ID"))
+            Assert.Equal(policy & ";field2;2;EqualTo|PAPER MILL|" & policy & ";field1;1;Between|INV-100|INV-600", Query("select concat_ws(';', PolicyID, LinkedFieldName, LinkedFieldID, SearchCriteria) from IM_RetentionCriteria order by ID"))
             ' read as LoadData reads them
             Assert.Equal(New TimeSpan(2555, 0, 0, 0), TimeSpan.Parse(Query("select DeleteTimespan from IM_Retentions")))
             Assert.Equal(QueryType.Between, [Enum].Parse(GetType(QueryType), Query("select SearchCriteria from IM_RetentionCriteria where LinkedFieldID=1").Split("|"c)(0)))
-            Assert.Equal("Seven years INVOICE DATE Yes  2555.00:00:00 Yes VENDOR: EqualTo|PAPER MILL; INVOICE NUMBER: Between|INV-100|INV-600", Rows(f.ListView1))
+            Assert.Equal("Seven years INVOICE DATE Yes  2555.00:00:00 Yes field2: EqualTo|PAPER MILL; field1: Between|INV-100|INV-600", Rows(f.ListView1))
 
             f.ListView1.Items(0).Selected = True
             RunDialog(Of frmRetentionPolicy)(Sub() f.tbEdit.PerformClick(),
