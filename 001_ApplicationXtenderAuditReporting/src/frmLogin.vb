@@ -64,6 +64,11 @@ Public Class frmLogin
                             tTriggers.RefreshApps()
                             tTriggers.ShowDialog()
                             tTriggers.Dispose()
+                            ' the menus follow the flags the window has just set
+                            parentForm.tsViewDeletedDocs.Enabled = _AppsWithExtendedDeleteAuditing IsNot Nothing AndAlso _AppsWithExtendedDeleteAuditing.Count > 0
+                            parentForm.tsConfigureRetention.Enabled = _AppsWithRetention IsNot Nothing AndAlso _AppsWithRetention.Count > 0
+                            parentForm.tsViewRetentionReview.Enabled = parentForm.tsConfigureRetention.Enabled
+                            parentForm.ManageWorkflowsToolStripMenuItem.Enabled = _AppsWithWorkflow IsNot Nothing AndAlso _AppsWithWorkflow.Count > 0
                         End If
                         SetPrompted("Startup-PermTable", True)
                     End If

@@ -136,6 +136,7 @@ Namespace AdminTests
             Assert.Contains("would you like to create these tables now?", answers.First().ToLower)
             Assert.Equal({2}, _AppsWithExtendedDeleteAuditing)
             Assert.Equal("2 1", Query("select appid, deleteextended+0 from IM_AppFlags"))
+            Assert.True(CType(frmMaster, MDIParent1).tsViewDeletedDocs.Enabled)
         End Sub
 
         ' Update DB refuses while users are signed in (ae_pid rows): no table is created.

@@ -5,6 +5,10 @@ Imports BelmeTec.ScriptEngine
 
 Namespace BelmeTecTests
     Public Class ScriptEditorTests
+        Implements IDisposable
+        Public Sub Dispose() Implements IDisposable.Dispose
+            UiDriver.StopClosingMessageBoxes()
+        End Sub
         Private Shared Function Boxes(c As Control) As List(Of TextBox)
             Dim l As New List(Of TextBox)
             For Each child As Control In c.Controls

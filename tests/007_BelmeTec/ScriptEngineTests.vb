@@ -81,6 +81,10 @@ public class S : BelmeTec.BasicWorkflowScript { public bool RunScript(ref Dictio
     End Module
 
     Public Class ScriptEngineTests
+        Implements IDisposable
+        Public Sub Dispose() Implements IDisposable.Dispose
+            UiDriver.StopClosingMessageBoxes()
+        End Sub
         ' Job: a VB and a C# script of each type compile; the compiled object is the script type's interface.
         <Fact>
         Public Sub CompilesEachScriptTypeInVbAndCSharp()

@@ -21,6 +21,11 @@ Namespace BelmeTecTests
             Return closed
         End Function
 
+        ' Stops closing message boxes, so that later tests see their own.
+        Sub StopClosingMessageBoxes()
+            If closer IsNot Nothing Then closer.Dispose() : closer = Nothing
+        End Sub
+
         ' Answers the next file dialog with the given file name.
         Sub SaveFileAs(fileName As String)
             Dim t As New Timer With {.Interval = 300}
