@@ -38,6 +38,7 @@ Namespace ReportsTests
             SaveConStrings()
             SetPrompted("Startup-PermTable", True)
             SetPrompted("Startup-InitialPerms", True)
+            myPerms = 0
             Threading.Thread.CurrentPrincipal = New Security.Principal.WindowsPrincipal(Security.Principal.WindowsIdentity.GetCurrent())
             Answer(If(reply, New Func(Of String, String)(Function(m) "OK")))
             Dim login As New frmLogin

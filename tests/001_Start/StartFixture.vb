@@ -39,6 +39,7 @@ Namespace StartTests
             SaveConStrings()
             SetPrompted("Startup-PermTable", True)
             SetPrompted("Startup-InitialPerms", True)
+            myPerms = 0  ' as a new process has it (logout restarts the program)
             ' The program's start runs under the signed-in account (My.User), as the login reads it.
             Threading.Thread.CurrentPrincipal = New Security.Principal.WindowsPrincipal(Security.Principal.WindowsIdentity.GetCurrent())
         End Sub
