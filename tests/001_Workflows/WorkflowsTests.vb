@@ -144,7 +144,9 @@ Namespace WorkflowsTests
 
             ' The service, beside the program's saved profile, reads the same workflow (the licence
             ' stand-in refuses: the test sets the flag a licence would set).
-            IO.File.Copy(IO.Path.Combine(ApplicationXtender_Audit_Reporting.My.MyProject.Application.Info.DirectoryPath, "constrings.dat"), IO.Path.Combine(VelraTo.My.MyProject.Application.Info.DirectoryPath, "constrings.dat"), True)
+            Dim programProfiles = IO.Path.Combine(ApplicationXtender_Audit_Reporting.My.MyProject.Application.Info.DirectoryPath, "constrings.dat")
+            Dim serviceProfiles = IO.Path.Combine(VelraTo.My.MyProject.Application.Info.DirectoryPath, "constrings.dat")
+            If programProfiles <> serviceProfiles Then IO.File.Copy(programProfiles, serviceProfiles, True)
             Dim svc As New VelraTo.AXAR_Service
             GetType(VelraTo.AXAR_Service).GetField("WorkflowLicensed", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(svc, True)
             Assert.True(CBool(GetType(VelraTo.AXAR_Service).GetMethod("LoadData", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(svc, Nothing)))
