@@ -33,7 +33,9 @@ Partial Public Class AXAR_Service
         Dim AllDone As Boolean = True
         For Each AppID As Integer In DbConfigItem._AppsWithRetention
             Dim Key As String = DbConfigItem.Name & ":" & AppID.ToString
-            Dim Docs As ADODB.Recordset = DbConfigItem.DbCon.Execute("select top " & TrickleSize.ToString & " docid from ae_dt" & AppID.ToString & " where docid>" & If(LastDocIds(Key), "0") & " order by docid")
+            Dim Cmd As New ADODB.Command With {.ActiveConnection = DbConfigItem.DbCon, .CommandText = "select top " & TrickleSize.ToString & " docid from ae_dt" & AppID.ToString & " where docid>? order by docid"}
+            Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, CInt(If(LastDocIds(Key), "0"))))
+            Dim Docs As ADODB.Recordset = Cmd.Execute()
             Dim Count As Integer = 0
             Do Until Docs.EOF OrElse ShouldStop
                 Dim t As Integer = -1
@@ -147,10 +149,10 @@ Partial Public Class AXAR_Service
             'Backup
             If RetentionClass.ShouldPurge And RetentionClass.ShouldReview = False Then
                 'We don't backup stuff that went to review first
-                If RetentionClass.Backup AndAlso IO.Directory.Exists(RetentionClass.Config.PurgeBackupFolder) = False Then
+                If RetentionClass.Backup AndAlso IO.Directory.Exists(RetentionClass.BackupFolder) = False Then
                     ' No backup folder means nothing can be copied. The lock is released so the
                     ' document is not left locked by this service.
-                    LogEvent("WARNING:  {" & RetentionClass.Config.Name & "} Cannot backup document. Backup folder does not exist. Path=" & RetentionClass.Config.PurgeBackupFolder, LogLevel.ErrorOnly)
+                    LogEvent("WARNING:  {" & RetentionClass.Config.Name & "} Cannot backup document. Backup folder does not exist. Path=" & RetentionClass.BackupFolder, LogLevel.ErrorOnly)
                     If RetentionClass.HasLock Then
                         UnlockDocument(RetentionClass.Config.DbCon, RetentionClass.AppID, RetentionClass.DocID)
                     End If
@@ -183,7 +185,7 @@ Partial Public Class AXAR_Service
 
                     ' The destination is <backup folder>\<app name>\<yyyy-MMM>\. TrimEnd prevents
                     ' a doubled backslash when the configured folder already ends with one.
-                    DestFolder = RetentionClass.Config.PurgeBackupFolder.TrimEnd("\") & "\" & RetentionClass.Config._AppIDsToName(RetentionClass.AppID.ToString) & "\"
+                    DestFolder = RetentionClass.BackupFolder.TrimEnd("\") & "\" & RetentionClass.Config._AppIDsToName(RetentionClass.AppID.ToString) & "\"
                     If Not IO.Directory.Exists(DestFolder) Then
                         IO.Directory.CreateDirectory(DestFolder)
                     End If
@@ -272,7 +274,7 @@ Partial Public Class AXAR_Service
                         ' Appends to a per-app, per-month file AXAR-<app name>-<yyyy-MMM>.txt in
                         ' the backup root. strFieldList already ends with CRLF, so WriteLine
                         ' leaves a blank line between documents.
-                        Using sw As StreamWriter = New StreamWriter(RetentionClass.Config.PurgeBackupFolder.TrimEnd("\") & "\AXAR-" _
+                        Using sw As StreamWriter = New StreamWriter(RetentionClass.BackupFolder.TrimEnd("\") & "\AXAR-" _
                                     & RetentionClass.Config._AppIDsToName(RetentionClass.AppID.ToString) & "-" _
                                     & Now.ToString("yyyy-MMM") & ".txt", True)
                             sw.WriteLine(strFieldList)

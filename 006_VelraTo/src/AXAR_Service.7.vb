@@ -524,9 +524,10 @@ Partial Public Class AXAR_Service
             Cmd.Parameters.Append(Cmd.CreateParameter("", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, ScriptName.Length), ScriptName))
             Dim rs As ADODB.Recordset = Cmd.Execute()
             If rs.EOF Then Throw New Exception("Script '" & ScriptName & "' not found.")
-            Dim Engine As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
-            If Not Engine.CompileScript(BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript, rs.Fields("Code").Value.ToString) Then Throw New Exception("Script '" & ScriptName & "' does not compile as a BasicWorkflowScript.")
+            Dim Code As String = rs.Fields("Code").Value.ToString
             rs.Close()
+            Dim Engine As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
+            If Not Engine.CompileScript(BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript, Code) Then Throw New Exception("Script '" & ScriptName & "' does not compile as a BasicWorkflowScript.")
             DbConnection._Scripts.Add(New DbConfig.ScriptItem With {.Name = ScriptName, .Assembly = Engine.CompiledScript}, ScriptName)
         End If
         Dim Fields As New Dictionary(Of String, String)(Variables, StringComparer.OrdinalIgnoreCase)

@@ -104,6 +104,9 @@ Public Class clsDocRetentionRunner
         End Set
     End Property
 
+    ''' <summary>Where the backup goes: the policy's folder (LoadData falls back to PurgeBackupFolder).</summary>
+    Public Property BackupFolder As String
+
     Private _ReturnValue As String
     Public ReadOnly Property ReturnValue() As String
         Get
@@ -261,8 +264,7 @@ Public Class clsDocRetentionRunner
                                     _ShouldReview = True
                                     bDocNeedsLocking = True
                                 Else
-                                    ' The backup goes where the policy says (LoadData falls back to PurgeBackupFolder).
-                                    If lResultPolicy.BackupBeforePurge Then _Backup = True : _Config.PurgeBackupFolder = lResultPolicy.BackupFolder
+                                    If lResultPolicy.BackupBeforePurge Then _Backup = True : BackupFolder = lResultPolicy.BackupFolder
                                     _ShouldReview = False
                                     _ShouldDelete = True
                                 End If
