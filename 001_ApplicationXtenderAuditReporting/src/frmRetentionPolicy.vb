@@ -63,8 +63,8 @@ Public Class frmRetentionPolicy
         rs = Query("select * from IM_Retentions where ID=?", PolicyID)
         txtPolicyName.Text = rs.Fields("PolicyName").Value.ToString.Trim
         cboDateField.Text = rs.Fields("LinkedFieldName").Value.ToString.Trim
-        For Each Flag In {chkEnabled, chkRequireReview, chkOverridesAll, chkCanBeOverridden, chkLockDocuments, chkPurgeDocuments, chkBackupDocuments}
-            Flag.Checked = ParseDBBoolean(rs.Fields(FlagColumn(Flag)).Value)
+        For i As Integer = 0 To FlagColumns.Length - 1
+            Flags()(i).Checked = ParseDBBoolean(rs.Fields(FlagColumns(i)).Value)
         Next
         txtLockTimespan.Text = rs.Fields("LockTimespan").Value.ToString.Trim
         txtDeleteTimespan.Text = rs.Fields("DeleteTimespan").Value.ToString.Trim
@@ -81,10 +81,11 @@ Public Class frmRetentionPolicy
         ShowCriteria()
     End Sub
 
-    Private Function FlagColumn(ByVal Flag As CheckBox) As String
-        Return {"Enabled", "RequireReview", "OverridesAll", "CanBeOverridden", "LockDocuments", "PurgeDocuments", "BackupDocuments"}(
-            Array.IndexOf({chkEnabled, chkRequireReview, chkOverridesAll, chkCanBeOverridden, chkLockDocuments, chkPurgeDocuments, chkBackupDocuments}, Flag))
+    ''' <summary>The policy's flag boxes, in the order of their IM_Retentions columns (FlagColumns).</summary>
+    Private Function Flags() As CheckBox()
+        Return {chkEnabled, chkRequireReview, chkOverridesAll, chkCanBeOverridden, chkLockDocuments, chkPurgeDocuments, chkBackupDocuments}
     End Function
+    Private ReadOnly FlagColumns() As String = {"Enabled", "RequireReview", "OverridesAll", "CanBeOverridden", "LockDocuments", "PurgeDocuments", "BackupDocuments"}
 
     Private Sub ShowCriteria()
         lstCriteria.Items.Clear()
@@ -120,13 +121,13 @@ Public Class frmRetentionPolicy
             End If
         Next
         Dim Values As New List(Of Object) From {txtPolicyName.Text.Trim, cboDateField.Text, FieldIds(cboDateField.Text)}
-        For Each Flag In {chkEnabled, chkRequireReview, chkOverridesAll, chkCanBeOverridden, chkLockDocuments, chkPurgeDocuments, chkBackupDocuments}
+        For Each Flag In Flags()
             Values.Add(Flag.Checked)
         Next
         For Each t In {txtBackupLocation, txtLockTimespan, txtDeleteTimespan}
             Values.Add(If(t.Text.Trim = "", CObj(DBNull.Value), t.Text.Trim))
         Next
-        Dim Columns As String = "PolicyName,LinkedFieldName,LinkedFieldID,Enabled,RequireReview,OverridesAll,CanBeOverridden,LockDocuments,PurgeDocuments,BackupDocuments,BackupLocation,LockTimespan,DeleteTimespan"
+        Dim Columns As String = "PolicyName,LinkedFieldName,LinkedFieldID," & String.Join(",", FlagColumns) & ",BackupLocation,LockTimespan,DeleteTimespan"
         If PolicyID = 0 Then
             Values.Add(CInt(_AppNamesToID(AppName)))
             Query("insert into IM_Retentions(" & Columns & ",AppID) values(" & String.Join(",", Enumerable.Repeat("?", Values.Count)) & ")", Values.ToArray)
