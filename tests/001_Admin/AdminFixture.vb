@@ -36,29 +36,6 @@ Namespace AdminTests
             Return Application.OpenForms.OfType(Of MDIParent1).Single(Function(m) Not m.IsDisposed)
         End Function
 
-        ' Opens a dialog the way the program does (open blocks in ShowDialog) and runs the script on
-        ' it from a timer once it shows and its Load is done (not from a message box that Load
-        ' shows); the dialog is closed afterwards, a failed assert rethrown.
-        Sub RunDialog(Of T As Form)(open As Action, script As Action(Of T))
-            Dim failure As Exception = Nothing
-            Dim tm As New Timer With {.Interval = 20}
-            AddHandler tm.Tick, Sub()
-                                    Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
-                                    If f Is Nothing OrElse New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name = "OnLoad") Then Return
-                                    tm.Stop()
-                                    Try
-                                        script(f)
-                                    Catch ex As Exception
-                                        failure = ex
-                                    End Try
-                                    If f.Visible Then f.Close()
-                                End Sub
-            tm.Start()
-            open()
-            tm.Dispose()
-            If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
-        End Sub
-
         ' The program starts anew for each login (logout restarts it): the session's module state
         ' is cleared after each test, as a new process would have it.
         Sub EndSession()

@@ -60,28 +60,6 @@ Namespace DocToolsTests
             Return Application.OpenForms.OfType(Of MDIParent1).Single(Function(m) Not m.IsDisposed)
         End Function
 
-        ' Opens a dialog as the program does (open blocks in ShowDialog) and runs the script on it
-        ' from a timer once it shows; a failed assert is rethrown.
-        Sub RunDialog(Of T As Form)(open As Action, script As Action(Of T))
-            Dim failure As Exception = Nothing
-            Dim tm As New Timer With {.Interval = 20}
-            AddHandler tm.Tick, Sub()
-                                    Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
-                                    If f Is Nothing Then Return
-                                    tm.Stop()
-                                    Try
-                                        script(f)
-                                    Catch ex As Exception
-                                        failure = ex
-                                    End Try
-                                    If f.Visible Then f.Close()
-                                End Sub
-            tm.Start()
-            open()
-            tm.Dispose()
-            If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
-        End Sub
-
         Function Rows(lv As ListView) As String
             Return String.Join("|", lv.Items.Cast(Of ListViewItem).Select(Function(i) String.Join(" ", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))))
         End Function

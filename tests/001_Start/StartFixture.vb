@@ -64,6 +64,29 @@ Namespace StartTests
             Return seen
         End Function
 
+        ' Opens a dialog the way the program does (open blocks in ShowDialog) and runs the script on
+        ' it from a timer once it shows and its Load is done (not from a message box that Load
+        ' shows); the dialog is closed afterwards, a failed assert rethrown.
+        Sub RunDialog(Of T As Form)(open As Action, script As Action(Of T))
+            Dim failure As Exception = Nothing
+            Dim tm As New Timer With {.Interval = 20}
+            AddHandler tm.Tick, Sub()
+                                    Dim f As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(x) x.Visible)
+                                    If f Is Nothing OrElse New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name = "OnLoad") Then Return
+                                    tm.Stop()
+                                    Try
+                                        script(f)
+                                    Catch ex As Exception
+                                        failure = ex
+                                    End Try
+                                    If f.Visible Then f.Close()
+                                End Sub
+            tm.Start()
+            open()
+            tm.Dispose()
+            If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        End Sub
+
         Sub CloseAllForms()
             If Driver IsNot Nothing Then Driver.Dispose()
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
