@@ -32,22 +32,33 @@ Namespace DocToolsTests
             Return String.Join(",", lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(column).Text))
         End Function
 
-        ' Deleted documents (rows as the delete triggers keep them, reason 1): a search with two
-        ' criteria finds the one matching both; restore puts the document and its page back;
-        ' purge deletes the page files of the copy and the kept rows, under a lock it then removes.
+        ' Deleted documents: delete auditing turned on for CLAIMS in Configure Database Triggers, then
+        ' rows kept as its delete triggers write them (the stand-in runs no trigger body): reason 1
+        ' for doc 1, 2 (a retention purge's session) for doc 2. A search with two criteria finds the
+        ' one matching both; restore puts the document and its page back; purge deletes the page
+        ' files of the copy and the kept rows, under a lock it then removes.
         <Fact>
         Public Sub DeletedDocumentsSearchRestoreAndPurge()
-            LoadDocDb("CREATE TABLE IM_DeleteMod_1_Index AS SELECT *, UTC_TIMESTAMP() AS tsstamp, 1 AS ReasonCode FROM ae_dt1 WHERE docid IN (1,2);" &
-                      "CREATE TABLE IM_DeleteMod_1_Files AS SELECT *, UTC_TIMESTAMP() AS tsstamp, 1 AS ReasonCode FROM ae_dl1 WHERE docid IN (1,2);" &
-                      "DELETE FROM ae_dt1 WHERE docid IN (1,2); DELETE FROM ae_dl1 WHERE docid IN (1,2);")
+            LoadDocDb("UPDATE IM_AppFlags SET DeleteExtended=0 WHERE AppID=1")
             Dim answers = AnswerMessageBoxes("Yes")
             Login()
+            RunDialog(Of frmDBTriggers)(Sub() WelcomeForm.cmdConfigureDB_Click(Nothing, EventArgs.Empty),
+                Sub(t)
+                    t.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "CLAIMS").Selected = True
+                    t.CheckBox2.Checked = True
+                    t.cmdApply.PerformClick()
+                    t.OK_Button.PerformClick()
+                End Sub)
+            Query("INSERT INTO IM_DeleteMod_1_Index SELECT *, UTC_TIMESTAMP(), docid FROM ae_dt1 WHERE docid IN (1,2);" &
+                  "INSERT INTO IM_DeleteMod_1_Files SELECT *, UTC_TIMESTAMP(), docid FROM ae_dl1 WHERE docid IN (1,2);" &
+                  "DELETE FROM ae_dt1 WHERE docid IN (1,2); DELETE FROM ae_dl1 WHERE docid IN (1,2);")
+            answers.Clear()
             WelcomeForm.cmdDeletedDocs_Click(Nothing, EventArgs.Empty)
             Dim f = Application.OpenForms.OfType(Of frmDeletedDocuments).Single()
             Assert.Equal("CLAIMS", f.txtAppName.Text)
             f.ToolStripButton3.PerformClick()
             Assert.Equal("1,2", DocIds(f.ListView1, 2))
-            Assert.Equal("General Deletion", f.ListView1.Items(0).SubItems(1).Text)
+            Assert.Equal({"General Deletion", "Retention"}, {f.ListView1.Items(0).SubItems(1).Text, f.ListView1.Items(1).SubItems(1).Text})
             Search(f.ToolStripButton1, "CLAIMANT", "ACME LTD", "STATUS", "CLOSED")
             Assert.Equal("1", DocIds(f.ListView1, 2))
 
