@@ -269,11 +269,21 @@ Public Class frmDocumentHistory
                         ' change; the values after it are the next row's, or the document's current ones.
                         Dim Rows As New List(Of Object())
                         Do While Not rs.EOF
-                            Rows.Add(Enumerable.Range(0, rs.Fields.Count).Select(Function(n) rs.Fields(n).Value).ToArray)
+                            Dim Row(rs.Fields.Count - 1) As Object
+                            For n As Integer = 0 To rs.Fields.Count - 1
+                                Row(n) = rs.Fields(n).Value
+                            Next
+                            Rows.Add(Row)
                             rs.MoveNext()
                         Loop
-                        Dim CurRs As ADODB.Recordset = _AdoCon.Execute("select * from ae_dt" & AppID.ToString & " where docid=" & DocID.ToString)
-                        Rows.Add(New Object() {Nothing, Nothing, Nothing}.Concat(Enumerable.Range(1, FieldNameIndex).Select(Function(n) If(CurRs.EOF, DBNull.Value, CurRs.Fields("field" & n).Value))).ToArray)
+                        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = "select * from ae_dt" & AppID.ToString & " where docid=?"}
+                        cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, DocID))
+                        Dim CurRs As ADODB.Recordset = cmd.Execute()
+                        Dim Current(2 + FieldNameIndex) As Object
+                        For n As Integer = 1 To FieldNameIndex
+                            Current(2 + n) = If(CurRs.EOF, DBNull.Value, CurRs.Fields("field" & n).Value)
+                        Next
+                        Rows.Add(Current)
                         CurRs.Close()
                         For r = 0 To Rows.Count - 2
                             For i = 1 To FieldNameIndex

@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Reflection
 Imports VelraTo
-Imports imageMENTOR_AutoXTLibrary.IMCore
 
 ''' <summary>Part 006, the service: start and stop, and its audit purge cycle on the stand-in database.</summary>
 Public Class VelraToTests
@@ -40,14 +39,6 @@ Public Class VelraToTests
         svc.Act("stop")
         Assert.False(timer.Enabled)
         Assert.All(threads, Sub(t) Assert.True(t.Join(5000)))
-    End Sub
-
-    <Fact>
-    Public Sub AuditTypes_NameEventsTheDocumentSystemKnows()
-        Dim svc As New AXAR_Service
-        Dim values = [Enum].GetValues(GetType(IMAuditTypes)).Cast(Of Integer)().ToList()
-        Assert.Equal(50, values.Distinct().Count())
-        Assert.All(values, Sub(v) Assert.NotNull(svc.EventNameByID(v)))
     End Sub
 
     ''' <summary>

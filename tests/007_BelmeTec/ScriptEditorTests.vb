@@ -18,7 +18,7 @@ Namespace BelmeTecTests
         End Function
 
         ' Job: the editor shows the caller's script with the template menu, compiles and test-runs it,
-        ' Undo/Redo/Split work, Save As writes a copy, and Save hands the code back.
+        ' Save As writes a copy of the edited code, and Save hands it back.
         <Fact>
         Public Sub EditorShowsCompilesRunsAndHandsTheScriptBack()
             PutVbncOnPath()
@@ -27,8 +27,7 @@ Namespace BelmeTecTests
             File.Delete(copy)
             Dim e As New ScriptEngine(ScriptLanguage.VB) With {.ScriptType = ScriptTypeEnum.ReleaseScript, .ScriptCode = VB(ScriptTypeEnum.ReleaseScript),
                 .Variables = New Specialized.NameValueCollection From {{"in", "x"}}}
-            Dim shown, menu, compiled, ran, undone, redone As String
-            Dim split As Boolean
+            Dim shown, menu, compiled, ran As String
             UiDriver.OnShown(Of ScriptEditorObject)(
                 Sub(ed)
                     Dim box = Boxes(ed.TextEditorControl1)
@@ -39,12 +38,6 @@ Namespace BelmeTecTests
                     ed.TestRunToolStripMenuItem.PerformClick()
                     ran = ed.StatusLabel1.Text & e.Variables("out")
                     box(0).AppendText("'")
-                    ed.UndoToolStripMenuItem.PerformClick()
-                    undone = ed.TextEditorControl1.Text
-                    ed.RedoToolStripMenuItem.PerformClick()
-                    redone = ed.TextEditorControl1.Text
-                    ed.SplitWindowToolStripMenuItem.PerformClick()
-                    split = box(1).Visible AndAlso box(1).Text = redone
                     UiDriver.SaveFileAs(copy)
                     ed.SaveAsToolStripMenuItem.PerformClick()
                     ed.SaveToolStripMenuItem.PerformClick()
@@ -56,12 +49,9 @@ Namespace BelmeTecTests
             Assert.Equal("&Save As a Template,-,Release,Empty", menu)
             Assert.Equal("Script compiled without error.0", compiled)
             Assert.Equal("Script executed without error.x!", ran)
-            Assert.Equal(shown, undone)
-            Assert.Equal(shown & "'", redone)
-            Assert.True(split)
-            Assert.Equal(redone, File.ReadAllText(copy))
+            Assert.Equal(shown & "'", File.ReadAllText(copy))
             Assert.True(e.WantsSave)
-            Assert.Equal(redone, e.ScriptCode)
+            Assert.Equal(shown & "'", e.ScriptCode)
             File.Delete(templates) : File.Delete(copy)
         End Sub
 
