@@ -190,13 +190,6 @@ Partial Public Class frmAxUtils
         Dim StartDocId As Long = CLng(Val(txtXe_StartDocID.Text))
         Dim MaxResults As Long = CLng(Val(txtXe_MaxResults.Text))
         Dim lngScanned As Long = 0, lngSkipped As Long = 0, lngCopied As Long = 0
-        Dim Count = Function(sql As String) As String
-                        Dim rs As ADODB.Recordset = _AdoCon.Execute(sql)
-                        Dim Result As String = CLng(rs.Fields(0).Value).ToString("#,##0")
-                        rs.Close()
-                        Return Result
-                    End Function
-
         Me.Cursor = Cursors.WaitCursor
         cmdRecoverFromXE.Enabled = False
         lbXe_Log.Items.Clear()
@@ -263,6 +256,14 @@ Partial Public Class frmAxUtils
         cmdRecoverFromXE.Enabled = True
         Me.Cursor = Cursors.Default
     End Sub
+
+    ''' <summary>The recovery panel's count of a query's first value.</summary>
+    Private Function Count(ByVal sql As String) As String
+        Dim rs As ADODB.Recordset = _AdoCon.Execute(sql)
+        Dim Result As String = CLng(rs.Fields(0).Value).ToString("#,##0")
+        rs.Close()
+        Return Result
+    End Function
 
     ''' <summary>Runs the recovery's SQL with its values as parameters.</summary>
     Private Function RunXe(ByVal sql As String, ByVal ParamArray Values() As Object) As ADODB.Recordset

@@ -666,7 +666,11 @@ Public Class frmDeletedDocuments
                         _AdoCon.Execute(SQL)
 
                         SQL = "SET Context_Info 0x53535" & vbCrLf
-                        SQL &= "insert into ae_dt" & AppID.ToString & "(" & String.Concat(Enumerable.Range(1, AppFieldCount).Select(Function(n) "field" & n & ",")) & "docid,numobjects,iscom" & If(_DbVersion.Major > 7, ",idxid,modts,ftts", "") & ") select "
+                        SQL &= "insert into ae_dt" & AppID.ToString & "("
+                        For i As Integer = 1 To AppFieldCount
+                            SQL &= "field" & i & ","
+                        Next i
+                        SQL &= "docid,numobjects,iscom" & If(_DbVersion.Major > 7, ",idxid,modts,ftts", "") & ") select "
 
                         For i As Integer = 1 To AppFieldCount
                             SQL &= "RTRIM(field" & i & "),"
