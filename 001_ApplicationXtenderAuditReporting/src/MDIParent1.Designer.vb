@@ -17,6 +17,7 @@ Partial Class MDIParent1
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsViewDeletedDocs = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsViewRetentionReview = New System.Windows.Forms.ToolStripMenuItem()
+        Me.tsViewDocumentHistory = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsConfigureRetention = New System.Windows.Forms.ToolStripMenuItem()
         Me.ManageWorkflowsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -49,6 +50,7 @@ Partial Class MDIParent1
         Me.tsViewDeletedDocs.Text = "Deleted Documents"
         Me.tsViewRetentionReview.Image = Global.ApplicationXtender_Audit_Reporting.My.Resources.Resources.clock_edit
         Me.tsViewRetentionReview.Text = "Pending Retention List"
+        Me.tsViewDocumentHistory.Text = "Document History"
         Me.ToolsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsConfigureRetention, Me.ManageWorkflowsToolStripMenuItem, Me.ToolStripMenuItem10, Me.ToolStripMenuItem7, Me.mnuRunDbTools, Me.ToolStripSeparator2, Me.tsConfigureAuditPurging})
         Me.ToolsToolStripMenuItem.Text = "&Tools"
         Me.tsConfigureRetention.Text = "Manage Retention Policies"
@@ -90,7 +92,7 @@ Partial Class MDIParent1
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsViewDeletedDocs As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsViewRetentionReview As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tsViewDocumentHistory As New System.Windows.Forms.ToolStripMenuItem With {.Text = "Document History"}
+    Friend WithEvents tsViewDocumentHistory As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tsConfigureRetention As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ManageWorkflowsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

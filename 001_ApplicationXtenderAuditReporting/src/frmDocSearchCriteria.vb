@@ -6,29 +6,11 @@ Imports MigrationMaster.Objects
 ''' back in QueryData, which modMain.ConvertSearchToSQL turns into SQL.
 ''' </summary>
 Public Class frmDocSearchCriteria
-    Inherits System.Windows.Forms.Form
-
     Public ReadOnly Property QueryData As New List(Of QueryData)
     Private ReadOnly FieldIds As New Dictionary(Of String, Integer)
 
-    Friend WithEvents cboField As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(12, 12), .Width = 160}
-    Friend WithEvents cboType As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(180, 12), .Width = 100}
-    Friend WithEvents txtValue1 As New TextBox With {.Location = New Point(288, 12), .Width = 110}
-    Friend WithEvents txtValue2 As New TextBox With {.Location = New Point(404, 12), .Width = 110}
-    Friend WithEvents cmdAdd As New Button With {.Text = "Add", .Location = New Point(520, 10), .Width = 60}
-    Friend WithEvents lstCriteria As New ListBox With {.Location = New Point(12, 44), .Size = New Size(568, 150)}
-    Friend WithEvents cmdRemove As New Button With {.Text = "Remove", .Location = New Point(12, 204), .Width = 75}
-    Friend WithEvents OK_Button As New Button With {.Text = "OK", .Location = New Point(424, 204), .Width = 75, .DialogResult = DialogResult.OK}
-    Friend WithEvents Cancel_Button As New Button With {.Text = "Cancel", .Location = New Point(505, 204), .Width = 75, .DialogResult = DialogResult.Cancel}
-
     Public Sub New()
-        Me.Text = "Search Criteria"
-        Me.ClientSize = New Size(592, 240)
-        Me.FormBorderStyle = FormBorderStyle.FixedDialog
-        Me.StartPosition = FormStartPosition.CenterParent
-        Me.AcceptButton = OK_Button
-        Me.CancelButton = Cancel_Button
-        Me.Controls.AddRange(New Control() {cboField, cboType, txtValue1, txtValue2, cmdAdd, lstCriteria, cmdRemove, OK_Button, Cancel_Button})
+        InitializeComponent()
         cboType.Items.AddRange(New Object() {QueryType.EqualTo, QueryType.GreaterThan, QueryType.LessThan, QueryType.Between, QueryType.SelectFrom})
         cboType.SelectedIndex = 0
     End Sub

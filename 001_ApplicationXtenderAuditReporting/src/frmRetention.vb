@@ -3,24 +3,6 @@
 ''' search criteria (IM_RetentionCriteria); Add, Edit and Delete change them (frmRetentionPolicy).
 ''' </summary>
 Public Class frmRetention
-    Inherits System.Windows.Forms.Form
-
-    Friend WithEvents txtAppName As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Dock = DockStyle.Top}
-    Friend WithEvents ListView1 As New ListView With {.View = View.Details, .FullRowSelect = True, .Dock = DockStyle.Fill}
-    Friend WithEvents ToolStrip1 As New ToolStrip With {.Dock = DockStyle.Top}
-    Friend WithEvents tbAdd As New ToolStripButton("Add"), tbEdit As New ToolStripButton("Edit"), tbDelete As New ToolStripButton("Delete")
-
-    Public Sub New()
-        Me.ClientSize = New Size(800, 500)
-        Me.Controls.Add(ListView1)
-        Me.Controls.Add(txtAppName)
-        ToolStrip1.Items.AddRange(New ToolStripItem() {tbAdd, tbEdit, tbDelete})
-        Me.Controls.Add(ToolStrip1)
-        For Each Col As String In {"Policy", "Field", "Enabled", "Lock After", "Delete After", "Review", "Search Criteria"}
-            ListView1.Columns.Add(Col, 110)
-        Next
-    End Sub
-
     ''' <summary>Lists the applications that have retention enabled.</summary>
     Public Sub RefreshAppList()
         txtAppName.Items.Clear()

@@ -7,46 +7,10 @@ Imports MigrationMaster.Objects
 ''' LinkedFieldName / LinkedFieldID). OK writes them; PolicyID 0 adds a new policy.
 ''' </summary>
 Public Class frmRetentionPolicy
-    Inherits System.Windows.Forms.Form
-
     Public PolicyID As Integer
     Private AppName As String
     Public ReadOnly Criteria As New List(Of QueryData)
     Private ReadOnly FieldIds As New Dictionary(Of String, Integer)
-
-    Friend txtPolicyName As New TextBox, cboDateField As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
-    Friend chkEnabled As New CheckBox With {.Text = "Enabled", .Checked = True}, chkRequireReview As New CheckBox With {.Text = "Require review"}
-    Friend chkOverridesAll As New CheckBox With {.Text = "Overrides all"}, chkCanBeOverridden As New CheckBox With {.Text = "Can be overridden"}
-    Friend chkLockDocuments As New CheckBox With {.Text = "Lock after"}, txtLockTimespan As New TextBox
-    Friend chkPurgeDocuments As New CheckBox With {.Text = "Purge after"}, txtDeleteTimespan As New TextBox
-    Friend chkBackupDocuments As New CheckBox With {.Text = "Back up to"}, txtBackupLocation As New TextBox
-    Friend lstCriteria As New ListBox With {.Height = 80}
-    Friend WithEvents cmdCriteria As New Button With {.Text = "Criteria..."}
-    Friend WithEvents OK_Button As New Button With {.Text = "OK"}
-    Friend Cancel_Button As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel}
-
-    Public Sub New()
-        Me.Text = "Retention Policy"
-        Me.ClientSize = New Size(460, 420)
-        Me.FormBorderStyle = FormBorderStyle.FixedDialog
-        Me.StartPosition = FormStartPosition.CenterParent
-        Me.CancelButton = Cancel_Button
-        Dim Layout As New TableLayoutPanel With {.Dock = DockStyle.Fill, .ColumnCount = 2, .AutoScroll = True}
-        Layout.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 140))
-        Layout.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100))
-        For Each Row In New Control()() {
-                New Control() {New Label With {.Text = "Policy name"}, txtPolicyName}, New Control() {New Label With {.Text = "Date field"}, cboDateField},
-                New Control() {chkEnabled, chkRequireReview}, New Control() {chkOverridesAll, chkCanBeOverridden},
-                New Control() {chkLockDocuments, txtLockTimespan}, New Control() {chkPurgeDocuments, txtDeleteTimespan},
-                New Control() {chkBackupDocuments, txtBackupLocation}, New Control() {cmdCriteria, lstCriteria},
-                New Control() {OK_Button, Cancel_Button}}
-            For Each c In Row
-                c.Dock = DockStyle.Fill
-                Layout.Controls.Add(c)
-            Next
-        Next
-        Me.Controls.Add(Layout)
-    End Sub
 
     ''' <summary>Lists the application's index fields and, for an existing policy, its row and criteria.</summary>
     Public Sub LoadPolicy(ByVal Application As String, ByVal ID As Integer)
