@@ -38,7 +38,13 @@ Public Class frmDocSearchCriteria
         Dim qd As New QueryData With {.Type = cboType.SelectedItem, .FieldName = cboField.Text, .FieldID = FieldIds(cboField.Text)}
         Select Case qd.Type
             Case QueryType.Between : qd.QueryData = New Object() {txtValue1.Text, txtValue2.Text}
-            Case QueryType.SelectFrom : qd.QueryData = txtValue1.Text.Split(","c).Select(Function(v) CObj(v.Trim)).ToArray
+            Case QueryType.SelectFrom
+                Dim Values() As String = txtValue1.Text.Split(","c)
+                Dim Data(Values.Length - 1) As Object
+                For i As Integer = 0 To Values.Length - 1
+                    Data(i) = Values(i).Trim
+                Next
+                qd.QueryData = Data
             Case Else : qd.QueryData = New Object() {txtValue1.Text}
         End Select
         AddCriterion(qd)
