@@ -64,7 +64,7 @@ Partial Class Explorer1
         '
         'FileToolStripMenuItem
         '
-        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SaveToolStripMenuItem, Me.ToolStripMenuItem6, Me.ToolStripSeparator4, Me.PrintToolStripMenuItem, Me.ReportToolStripMenuItem, Me.PrintPreviewToolStripMenuItem, Me.ToolStripMenuItem5, Me.ReportPropertiesToolStripMenuItem, Me.ToolStripSeparator5, Me.ExitToolStripMenuItem})
+        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SaveToolStripMenuItem, Me.ToolStripMenuItem6, Me.ToolStripSeparator4, Me.PrintToolStripMenuItem, Me.ToolStripMenuItem5, Me.PrintPreviewToolStripMenuItem, Me.ToolStripSeparator5, Me.ExitToolStripMenuItem})
         Me.FileToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.MatchOnly
         Me.FileToolStripMenuItem.Text = "&File"
         Me.SaveToolStripMenuItem.Text = "&Save"
@@ -75,13 +75,14 @@ Partial Class Explorer1
         Me.ToolStripSeparator4.MergeIndex = 2
         Me.PrintToolStripMenuItem.Text = "&Print"
         Me.PrintToolStripMenuItem.MergeIndex = 3
-        Me.ReportToolStripMenuItem.Text = "Print Report"
+        Me.ReportToolStripMenuItem.Text = "Report"
         Me.ReportToolStripMenuItem.MergeIndex = 4
+        Me.PrintPreviewToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ReportToolStripMenuItem, Me.ReportPropertiesToolStripMenuItem})
         Me.PrintPreviewToolStripMenuItem.Text = "Print Pre&view"
         Me.PrintPreviewToolStripMenuItem.MergeIndex = 5
         Me.ToolStripMenuItem5.Text = "Print Report Properties"
         Me.ToolStripMenuItem5.MergeIndex = 6
-        Me.ReportPropertiesToolStripMenuItem.Text = "Report Properties Preview"
+        Me.ReportPropertiesToolStripMenuItem.Text = "Report Properties"
         Me.ReportPropertiesToolStripMenuItem.MergeIndex = 7
         Me.ToolStripSeparator5.MergeIndex = 8
         Me.ExitToolStripMenuItem.Text = "&Close Reports"

@@ -38,6 +38,16 @@ Namespace ReportsTests
             ' Its graph as PrintDocument1 prints it: the chart drawn below the header.
             Dim page As Drawing.Bitmap = PrintPage(ex, settings:=False)
             Assert.Contains(Enumerable.Range(0, 400), Function(i) page.GetPixel(400, 150 + i).ToArgb() <> Drawing.Color.White.ToArgb())
+            ' File, Print Preview, Report (the merged menu of the main window) opens it in the preview dialog.
+            Dim previewed As Boolean = False
+            AddHandler ex.PrintPreviewDialog1.Shown, Sub()
+                                                        previewed = ex.PrintPreviewDialog1.Document Is ex.PrintDocument1
+                                                        ex.PrintPreviewDialog1.Close()
+                                                    End Sub
+            Dim preview = Application.OpenForms.OfType(Of MDIParent1).Single().FileMenu.DropDownItems.OfType(Of ToolStripMenuItem).Single(Function(i) i.Text = "Print Pre&view")
+            Assert.Equal({"Report", "Report Properties"}, preview.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+            preview.DropDownItems(0).PerformClick()
+            Assert.True(previewed)
 
             RunNode(ex, "Built In Reports\Current Details")
             Assert.Contains("CLAIMS - insurance claims|Total Documents|3", ListRows(ex))
