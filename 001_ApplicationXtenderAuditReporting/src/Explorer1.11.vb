@@ -164,15 +164,13 @@ Public Partial Class Explorer1
                             ' "3->7", NewValue is 7, and that is the count used below.
                             Dim rx As New Text.RegularExpressions.Regex("(?<Count>\d+)(?:\-\>)(?<NewValue>\d+)")
                             ' ParseLogFile must return at least one line, because element 0 is
-                            ' read here. nextDay restarts at the first line of every file, but
-                            ' the per-day maxima carry over from the previous file.
+                            ' read here. nextDay restarts at the first line of every file.
                             Dim nextDay As Date = licenseLines(0).TimeStamp
                             For Each oLine In licenseLines
                                 ' Rows break only when the day-of-year number changes, so the
                                 ' year is ignored. The previous day's row is written before
                                 ' the current line is counted, so this line counts toward the
-                                ' new day. A row is only added when a later line has a
-                                ' different day.
+                                ' new day. The file's last day is written after the loop.
                                 If nextDay.DayOfYear <> oLine.TimeStamp.DayOfYear Then
                                     nRow = dt.Rows.Add
                                     nRow(0) = nextDay.Date.ToShortDateString
@@ -196,10 +194,11 @@ Public Partial Class Explorer1
                                                 ' Integer.Parse throws an OverflowException if the
                                                 ' digit run is too large for an Integer.
                                                 Dim lNumAX_USERS As Integer = Integer.Parse(oMatch.Groups("NewValue").Value)
-                                                ' Bucket mapping: hours 0 to 8 go to index 0, hours
-                                                ' 9 to 17 go to indices 1 to 9, and hours 18 to 23
+                                                ' Bucket mapping, on the hour plus one to match the
+                                                ' column headers: hours 0 to 7 go to index 0, hours
+                                                ' 8 to 16 go to indices 1 to 9, and hours 17 to 23
                                                 ' go to index 10.
-                                                Select Case oLine.TimeStamp.Hour
+                                                Select Case oLine.TimeStamp.Hour + 1
                                                     Case 0, 1, 2, 3, 4, 5, 6, 7, 8
                                                         ' lTotalConsumedLicenses is never reset, so it keeps
                                                         ' the highest count seen in this bucket across all
@@ -296,6 +295,11 @@ Public Partial Class Explorer1
                                     End Select
                                 End If
                             Next
+                            nRow = dt.Rows.Add(nextDay.Date.ToShortDateString)
+                            For iLogHourIndex = 0 To 10
+                                nRow(iLogHourIndex + 1) = lMaxLicenses(iLogHourIndex)
+                                lMaxLicenses(iLogHourIndex) = 0
+                            Next
 
                             ' Advances once per file. The maximum was set to the number of
                             ' files, so the bar reaches its end after the last file.
@@ -314,8 +318,8 @@ Public Partial Class Explorer1
                         ' element 0 is read.
                         Dim nextDay As Date = licenseLines(0).TimeStamp
                         For Each oLine In licenseLines
-                            ' As above, a day's row is written only when the day-of-year
-                            ' number changes.
+                            ' As above, a day's row is written when the day-of-year number
+                            ' changes, and the last day's after the loop.
                             If nextDay.DayOfYear <> oLine.TimeStamp.DayOfYear Then
                                 nRow = dt.Rows.Add
                                 nRow(0) = nextDay.Date.ToShortDateString
@@ -335,7 +339,7 @@ Public Partial Class Explorer1
                                             ' Integer.Parse throws an OverflowException if the
                                             ' digit run is too large for an Integer.
                                             Dim lNumAX_USERS As Integer = Integer.Parse(oMatch.Groups("NewValue").Value)
-                                            Select Case oLine.TimeStamp.Hour
+                                            Select Case oLine.TimeStamp.Hour + 1
                                                 Case 0, 1, 2, 3, 4, 5, 6, 7, 8
                                                     ' This compares against the running peak across all
                                                     ' days, as in the multi-file loop.
@@ -422,6 +426,10 @@ Public Partial Class Explorer1
                                 End Select
                             End If
                         Next
+                        nRow = dt.Rows.Add(nextDay.Date.ToShortDateString)
+                        For iLogHourIndex = 0 To 10
+                            nRow(iLogHourIndex + 1) = lMaxLicenses(iLogHourIndex)
+                        Next
                     End If
                 Else
                     ' The table is disposed only on this path. On the normal path it is handed
@@ -446,7 +454,7 @@ Public Partial Class Explorer1
         lMaxUserLicensesWorkHours = 0
         dblTotalUserLicensesWorkHours = 0
         For iLogHourIndex = 0 To 10
-            ' Work hours are indices 1 to 9, which covers hours 9 through 17. Index 0 and
+            ' Work hours are indices 1 to 9, which covers hours 8 through 16. Index 0 and
             ' index 10 count toward the all-day figures only.
             If iLogHourIndex > 0 And iLogHourIndex < 10 Then
                 If lMaxUserLicensesWorkHours < lTotalConsumedLicenses(iLogHourIndex) Then
@@ -508,7 +516,7 @@ Public Partial Class Explorer1
 
         nRow = dt2.Rows.Add
         nRow(0) = " Used after 5pm"
-        ' Index 10 holds hours 18 to 23.
+        ' Index 10 holds hours 17 to 23.
         nRow(1) = lConsumedLicenses(10)
         ShowReportGraph(dt2)
 

@@ -200,18 +200,20 @@ Namespace ReportsTests
             Assert.EndsWith(",""Open Page"",""1""", lines(1))
         End Sub
 
-        ' Licence-log analysis: the log (tests/001_Reports/lmgrd.log) gives a row per finished day with
-        ' the peak of each hour bucket, and the chart the peaks over all days.
+        ' Licence-log analysis: the log (tests/001_Reports/lmgrd.log) gives a row per day, the last
+        ' one too, with the peak of each hour bucket under its header, and the chart the peaks over all days.
         <Fact>
         Public Sub LicenceLogGivesDailyPeaksAndChart()
             Dim ex As Explorer1 = OpenAuditReports()
             FileToPick = Path.Combine(RepoDir(), "tests", "001_Reports", "lmgrd.log")
             ex.mnuLoadLicenseingLogFile.PerformClick()
-            Assert.Equal({"12/14/2026|2|3|5|0|0|0|4|0|0|0|0", "12/15/2026|0|4|0|0|0|0|0|0|0|6|0"}, ListRows(ex))
+            Assert.Equal({"12/14/2026|0|2|3|5|0|0|0|4|0|0|0", "12/15/2026|0|0|4|0|0|0|0|0|0|0|6", "12/16/2026|0|3|0|0|0|0|0|0|0|0|0"}, ListRows(ex))
+            ' The 9:20 line (2->3) under "9-10am".
+            Assert.Equal({"9-10am", "3"}, {ex.ListView1.Columns(3).Text, ex.ListView1.Items(0).SubItems(3).Text})
             Dim points = ChartPoints(ex)
             Assert.Contains("Max Used Licenses (All Day)=6", points)
-            Assert.Contains("Max Used Licenses (Work Hours)=6", points)
-            Assert.Contains(" Used between 9 and 10 am=5", points)
+            Assert.Contains("Max Used Licenses (Work Hours)=5", points)
+            Assert.Contains(" Used between 9 and 10 am=4", points)
         End Sub
     End Class
 End Namespace
