@@ -307,9 +307,12 @@ Partial Public Class ScriptEditorObject
         StatusLabel1.Text = "Compiling script"
         Try
             With myHost
-                .CompileScript(.ScriptType, TextEditorControl1.Text)
+                If .CompileScript(.ScriptType, TextEditorControl1.Text) Then
+                    StatusLabel1.Text = "Script compiled without error."
+                Else
+                    StatusLabel1.Text = "Failed to compile script."
+                End If
             End With
-            StatusLabel1.Text = "Script compiled without error."
         Catch Err As Exception
             StatusLabel1.Text = "Failed to compile script. Error: " & Err.Message
         End Try

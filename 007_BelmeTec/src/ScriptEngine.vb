@@ -499,12 +499,22 @@ Public Class ScriptEngine
                     End Try
                 Case ScriptTypeEnum.BasicWorkflowScript
                     ' Arguments("Fields") is the field dictionary; the script's return value is
-                    ' LastReturnValue and its Fields are put back under the same key.
+                    ' LastReturnValue and its Fields are put back under the same key. In debug mode
+                    ' the script runs on an empty field set and Arguments is neither read nor written.
+                    If Not IsDebug AndAlso (_Arguments Is Nothing OrElse Not _Arguments.Contains("Fields")) Then
+                        myCompilerResults.Errors.Add(New CompilerError(strFilename, 0, 0, CStr(-101), "Must pass [Fields] argument."))
+                        Exit Function
+                    End If
                     Try
-                        Dim fields As Dictionary(Of String, String) = CType(_Arguments("Fields"), Dictionary(Of String, String))
+                        Dim fields As New Dictionary(Of String, String)
+                        If Not IsDebug Then
+                            fields = CType(_Arguments("Fields"), Dictionary(Of String, String))
+                        End If
                         ReturnValue = _compiledScript.RunScript(fields)
-                        _Arguments.Remove("Fields")
-                        _Arguments.Add(fields, "Fields")
+                        If Not IsDebug Then
+                            _Arguments.Remove("Fields")
+                            _Arguments.Add(fields, "Fields")
+                        End If
                     Catch ex As Exception
                         UpdateLog("Error '" & ex.Message & "' occured within the BasicWorkflowScript.", True)
                     End Try

@@ -85,21 +85,45 @@ Namespace BelmeTecTests
             Assert.Equal(1, shown.Count)
         End Sub
 
+        ' Test Run of a workflow script runs its body, on an empty field set.
+        <Fact>
+        Public Sub EditorTestRunOfAWorkflowScriptRunsIt()
+            Dim mark As String = Path.GetTempFileName(), status As String = Nothing
+            Dim e = Engine(ScriptLanguage.VB, ScriptTypeEnum.BasicWorkflowScript, "Imports System.Collections.Generic
+Public Class S : Implements BelmeTec.BasicWorkflowScript
+    Public Function RunScript(ByRef Fields As Dictionary(Of String, String)) As Boolean Implements BelmeTec.BasicWorkflowScript.RunScript
+        System.IO.File.WriteAllText(""" & mark & """, ""fields: "" & Fields.Count) : Return True
+    End Function
+End Class")
+            UiDriver.OnShown(Of ScriptEditorObject)(
+                Sub(ed)
+                    ed.TestRunToolStripMenuItem.PerformClick()
+                    status = ed.StatusLabel1.Text
+                    ed.ExitToolStripMenuItem.PerformClick()
+                End Sub)
+            e.ShowEditor()
+            Assert.Equal("Script executed without error.", status)
+            Assert.Equal("fields: 0", File.ReadAllText(mark))
+            File.Delete(mark)
+        End Sub
+
         ' A script with errors lists them with their lines in the editor and disables Test Run.
         <Fact>
         Public Sub EditorListsCompileErrorsWithTheirLines()
             PutVbncOnPath()
             Dim e As New ScriptEngine(ScriptLanguage.CSharp) With {.ScriptType = ScriptTypeEnum.ReleaseScript, .ScriptCode = "public class S {" & vbLf & " int x = ; }"}
-            Dim line As String = Nothing, canRun As Boolean = True
+            Dim line As String = Nothing, status As String = Nothing, canRun As Boolean = True
             UiDriver.OnShown(Of ScriptEditorObject)(
                 Sub(ed)
                     ed.CompileToolStripMenuItem.PerformClick()
                     line = ed.lstErrors.Items(0).Text
+                    status = ed.StatusLabel1.Text
                     canRun = ed.TestRunToolStripMenuItem.Enabled
                     ed.ExitToolStripMenuItem.PerformClick()
                 End Sub)
             e.ShowEditor()
             Assert.Equal("2", line)
+            Assert.Equal("Failed to compile script.", status)
             Assert.False(canRun)
             Assert.False(e.WantsSave)
         End Sub

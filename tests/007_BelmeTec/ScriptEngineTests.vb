@@ -176,14 +176,17 @@ public class S : BelmeTec.BasicWorkflowScript { public bool RunScript(ref Dictio
             Next
         End Sub
 
-        ' A DocProcess run without its three arguments reports error -101 instead of running.
+        ' A DocProcess run without its three arguments, or a workflow run without Fields, reports error -101 instead of running.
         <Fact>
-        Public Sub DocProcessWithoutArgumentsReportsError101()
+        Public Sub RunsWithoutTheirArgumentsReportError101()
             Dim e = Engine(ScriptLanguage.CSharp, ScriptTypeEnum.DocProcessScript, CS(ScriptTypeEnum.DocProcessScript))
             e.Arguments = New Collection From {{"Letter", "FormType"}}
             e.RunScript("PreProcessDoc")
             Assert.Equal("-101", e.CompilerResults.Errors(0).ErrorNumber)
             Assert.Null(e.LastReturnValue)
+            e = Engine(ScriptLanguage.CSharp, ScriptTypeEnum.BasicWorkflowScript, CS(ScriptTypeEnum.BasicWorkflowScript))
+            e.RunScript()
+            Assert.Equal("-101", e.CompilerResults.Errors(0).ErrorNumber)
         End Sub
 
         ' Job: the host services a script calls reach the owner (events, variables, message box).
