@@ -55,6 +55,8 @@ Public Class Pop3
                 Server = New TcpClient(_ServerAdd, 110)
                 NetStrm = Server.GetStream()
                 RdStrm = New System.IO.StreamReader(Server.GetStream)
+                ' The server greets first; a -ERR greeting refuses the connection.
+                If RdStrm.ReadLine().StartsWith("-ERR") Then Return -1
             Catch ex As Exception
                 Return -1
             End Try
@@ -273,9 +275,9 @@ Public Class Pop3
             Dim strMsgRes As String
 
             'Messages begin with +OK MESSAGE FOLLOWS or variations... This
-            ' excludes extraneous data or status returned from the mail server
+            ' excludes extraneous data or status returned from the mail server; a -ERR reply ends it
             strMsgRes = RdStrm.ReadLine()
-            While Not (strMsgRes.Length >= 8 AndAlso strMsgRes.Substring(0, 8).ToUpper = "+OK MESS")
+            While Not (strMsgRes.Length >= 8 AndAlso strMsgRes.Substring(0, 8).ToUpper = "+OK MESS" OrElse strMsgRes.StartsWith("-ERR"))
                 Debug.WriteLine(vbTab & "(BeforeMessageStart)" & vbTab & strMsgRes)
                 strMsgRes = RdStrm.ReadLine()
             End While

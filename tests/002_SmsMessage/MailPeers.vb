@@ -75,10 +75,12 @@ Public Class MailPeer
         Return peer
     End Function
 
-    ' Answers each command with one status line, as Pop3 reads them; RETR sends the given message.
+    ' Greets, then answers each command with one status line, as Pop3 reads them; RETR sends the given
+    ' message as messages 1 and 2, and -ERR for any other.
     Public Shared Function Pop3(passReply As String, message As String) As MailPeer
         Dim peer As MailPeer = Nothing
         peer = New MailPeer(110, Sub(r, w)
+                                     w.WriteLine("+OK POP3 ready")
                                      Do
                                          Dim line = r.ReadLine()
                                          If line Is Nothing Then Exit Do
@@ -87,7 +89,7 @@ Public Class MailPeer
                                              Case "PASS" : w.WriteLine(passReply)
                                              Case "STAT" : w.WriteLine("+OK 2 " & message.Length * 2)
                                              Case "LIST" : w.WriteLine("+OK 2 messages") : w.WriteLine("1 " & message.Length) : w.WriteLine("2 " & message.Length) : w.WriteLine(".")
-                                             Case "RETR" : w.WriteLine("+OK message follows") : w.Write(message) : w.WriteLine(".")
+                                             Case "RETR" : If CInt(line.Substring(5)) > 2 Then w.WriteLine("-ERR no such message") Else w.WriteLine("+OK message follows") : w.Write(message) : w.WriteLine(".")
                                              Case "DELE" : w.WriteLine("+OK deleted")
                                              Case "QUIT" : w.WriteLine("+OK bye") : Exit Do
                                              Case Else : w.WriteLine("+OK ready")

@@ -11,11 +11,12 @@ Public Class Pop3Tests
             Dim pop As New SmsMessage.Pop3 With {.ServerAddress = "127.0.0.1", .Username = "ops", .Password = "pw"}
             Assert.Equal(2, pop.connect())
             msg = pop.GetMessage(1)
+            Assert.Equal("Invalid Message Format", Assert.Throws(Of Exception)(Function() pop.GetMessage(3)).Message)
             Assert.Equal(11, pop.DeleteMessage(1))
             Assert.Equal("+OK bye", pop.Quit())
             peer.Finish()
 
-            Assert.Equal({"USER ops", "PASS pw", "STAT", "LIST", "RETR 1", "DELE 1", "QUIT"}, peer.Commands)
+            Assert.Equal({"USER ops", "PASS pw", "STAT", "LIST", "RETR 1", "RETR 3", "DELE 1", "QUIT"}, peer.Commands)
         End Using
         Assert.Equal({" alerts@example.org", " ops@example.org", " Purge report", " Mon, 14 Dec 2026 10:00:00 +0000", "3 documents purged" & vbCrLf},
                      {msg._From, msg._To, msg._Subject, msg._Date, msg._Body})
