@@ -243,7 +243,9 @@ Partial Public Class Explorer1
     ' New Report Template: a user template in the selected user folder, kept once the properties are confirmed.
     Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         Dim tmpReport As New ReportData
-        tmpReport.ID = _Reports.Max(Function(r) r.ID) + 1
+        For Each rptItem As ReportData In _Reports
+            If rptItem.ID >= tmpReport.ID Then tmpReport.ID = rptItem.ID + 1
+        Next
         tmpReport.IsSystemReport = False
         tmpReport.StartDate = Now.Date.AddDays(-1)
         tmpReport.EndDate = Now.Date

@@ -46,10 +46,11 @@ Partial Public Class MDIParent1
     ' The welcome panel hides itself when it opens a window; it comes back once no window is left.
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         If WelcomeForm Is Nothing OrElse WelcomeForm.IsDisposed OrElse WelcomeForm.Visible Then Exit Sub
-        If Not MdiChildren.Any(Function(f) f.Visible) Then
-            WelcomeForm.Show()
-            WelcomeForm.WindowState = FormWindowState.Maximized
-        End If
+        For Each f As Form In MdiChildren
+            If f.Visible Then Exit Sub
+        Next
+        WelcomeForm.Show()
+        WelcomeForm.WindowState = FormWindowState.Maximized
     End Sub
 
     ' Opens the current profile again, as it now stands in ConStrings.

@@ -298,7 +298,9 @@ Partial Public Class frmAxUtils
             Do While rsPages.EOF = False And IsRunningMissingImages
                 Dim Roots As New List(Of String)
                 If optFindMissingImages_UseAX.Checked Then
-                    Roots.AddRange(lstMissingImages_Paths.Items.Cast(Of String))
+                    For Each Root As String In lstMissingImages_Paths.Items
+                        Roots.Add(Root)
+                    Next
                 Else
                     Roots.Add(PathsById(rsPages.Fields("pathid").Value.ToString))
                 End If

@@ -458,7 +458,10 @@ Partial Public Class frmWorkflowProperties
                             ' the destination lacks gets a row of its own).
                             If key.StartsWith("LinkField:") Then
                                 key = key.Substring(10)
-                                Dim lvI As ListViewItem = Me.lstAction_FieldLinks.Items.Cast(Of ListViewItem).FirstOrDefault(Function(row) row.Text = key)
+                                Dim lvI As ListViewItem = Nothing
+                                For Each row As ListViewItem In Me.lstAction_FieldLinks.Items
+                                    If lvI Is Nothing AndAlso row.Text = key Then lvI = row
+                                Next
                                 If lvI Is Nothing Then lvI = Me.lstAction_FieldLinks.Items.Add(key)
                                 lvI.SubItems.Add(value)
                             End If

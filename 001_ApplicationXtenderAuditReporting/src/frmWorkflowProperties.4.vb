@@ -211,7 +211,9 @@ Partial Public Class frmWorkflowProperties
 
                 ' An action without options (Lock Document) is stored as one row with an empty
                 ' attribute, so that it is kept.
-                For Each kvp In If(c.Data.Count > 0, c.Data, New Dictionary(Of String, String) From {{"", ""}})
+                Dim NoOptions As New Dictionary(Of String, String)
+                NoOptions.Add("", "")
+                For Each kvp In If(c.Data.Count > 0, c.Data, NoOptions)
                     Try
                         _AdoCon.Execute(SQL & kvp.Key.Replace("'", "''") & "',0,'" & kvp.Value.Replace("'", "''") & "')")
                     Catch ex As Exception

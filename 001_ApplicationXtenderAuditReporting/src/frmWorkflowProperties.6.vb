@@ -583,9 +583,13 @@ Partial Public Class frmWorkflowProperties
     ''' </summary>
     Private Sub RefreshConditions()
         lstConditions.Items.Clear()
-        lstConditions.Items.AddRange(Conditions.Select(Function(c) c.Name).ToArray)
+        For i As Integer = 0 To Conditions.Count - 1
+            lstConditions.Items.Add(Conditions(i).Name)
+        Next
         lstExclusions.Items.Clear()
-        lstExclusions.Items.AddRange(Exclusions.Select(Function(c) c.Name).ToArray)
+        For i As Integer = 0 To Exclusions.Count - 1
+            lstExclusions.Items.Add(Exclusions(i).Name)
+        Next
     End Sub
 
     ''' <summary>

@@ -8,12 +8,24 @@ Module modListViewExporter
                 FilePath = sfd.FileName
             End Using
         End If
-        Dim Quote = Function(s As String) """" & s.Replace("""", """""") & """"
         Using w As New System.IO.StreamWriter(FilePath, False, System.Text.Encoding.UTF8)
-            w.WriteLine(String.Join(",", lv.Columns.Cast(Of ColumnHeader).Select(Function(c) Quote(c.Text))))
+            Dim Line As String = ""
+            For Each c As ColumnHeader In lv.Columns
+                Line &= "," & Quote(c.Text)
+            Next
+            w.WriteLine(Mid(Line, 2))
             For Each item As ListViewItem In lv.Items
-                w.WriteLine(String.Join(",", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(si) Quote(si.Text))))
+                Line = ""
+                For Each si As ListViewItem.ListViewSubItem In item.SubItems
+                    Line &= "," & Quote(si.Text)
+                Next
+                w.WriteLine(Mid(Line, 2))
             Next
         End Using
     End Sub
+
+    ' A CSV field: the text in quotes, each quote in it doubled.
+    Private Function Quote(ByVal s As String) As String
+        Return """" & s.Replace("""", """""") & """"
+    End Function
 End Module

@@ -40,7 +40,9 @@ Partial Public Class AXAR_Service
             Do Until Docs.EOF OrElse ShouldStop
                 Dim t As Integer = -1
                 Do While t < 0 AndAlso Not ShouldStop
-                    t = Array.FindIndex(ThreadClasses, Function(r) Not r.WorkPending)
+                    For r As Integer = 0 To ThreadCount - 1
+                        If t < 0 AndAlso Not ThreadClasses(r).WorkPending Then t = r
+                    Next
                     If t < 0 Then Thread.Sleep(1)
                 Loop
                 If t < 0 Then Exit Do
@@ -59,9 +61,11 @@ Partial Public Class AXAR_Service
             ' A pass shorter than TrickleSize reached the last document: the next scan starts over.
             If Count < TrickleSize AndAlso Not ShouldStop Then LastDocIds.Remove(Key) Else AllDone = False
         Next
-        While Array.Exists(ThreadClasses, Function(r) r.WorkPending)
-            Thread.Sleep(1)
-        End While
+        For Each Runner As clsDocRetentionRunner In ThreadClasses
+            While Runner.WorkPending
+                Thread.Sleep(1)
+            End While
+        Next
         If AllDone Then LastScanTime(DbConfigItem.Name) = Now.ToString("o")
     End Sub
 

@@ -165,7 +165,7 @@ Partial Public Class AXAR_Service
         For t As Integer = 0 To ThreadCount - 1
             Dim Runner As New clsDocRetentionRunner
             AddHandler Runner.DocNeedsRetention, AddressOf HandleDocRetention
-            AddHandler Runner.UnlockDocument, Sub(AppId As Integer, DocId As Long) UnlockDocument(Runner.Config.DbCon, AppId, DocId)
+            AddHandler Runner.UnlockDocument, AddressOf HandleUnlockDocument
             ThreadClasses(t) = Runner
             Threads(t) = New Thread(AddressOf Runner.RunThread) With {.IsBackground = True}
             Threads(t).Start()
@@ -173,6 +173,13 @@ Partial Public Class AXAR_Service
         LogEvent("***  Starting AXAR service.  ***", LogLevel.ErrorOnly)
         WorkerTimer = New System.Timers.Timer(TimerDelay)
         WorkerTimer.Start()
+    End Sub
+
+    ''' <summary>A runner's UnlockDocument, raised on that runner's own thread: unlocks through its data source.</summary>
+    Private Sub HandleUnlockDocument(ByVal AppId As Integer, ByVal DocId As Long)
+        For t As Integer = 0 To ThreadCount - 1
+            If Threads(t) Is Thread.CurrentThread Then UnlockDocument(ThreadClasses(t).Config.DbCon, AppId, DocId)
+        Next
     End Sub
 
     ''' <summary>
