@@ -94,7 +94,11 @@ Public Class frmRetentionPolicy
         Dim Columns As String = "PolicyName,LinkedFieldName,LinkedFieldID," & String.Join(",", FlagColumns) & ",BackupLocation,LockTimespan,DeleteTimespan"
         If PolicyID = 0 Then
             Values.Add(CInt(_AppNamesToID(AppName)))
-            Query("insert into IM_Retentions(" & Columns & ",AppID) values(" & String.Join(",", Enumerable.Repeat("?", Values.Count)) & ")", Values.ToArray)
+            Dim Marks As String = "?"
+            For i As Integer = 2 To Values.Count
+                Marks &= ",?"
+            Next
+            Query("insert into IM_Retentions(" & Columns & ",AppID) values(" & Marks & ")", Values.ToArray)
             Dim rs As ADODB.Recordset = Query("select max(ID) from IM_Retentions where AppID=?", CInt(_AppNamesToID(AppName)))
             PolicyID = CInt(rs.Fields(0).Value)
             rs.Close()
