@@ -208,11 +208,11 @@ Partial Public Class AXAR_Service
                     ' ae_dl otherwise. They are ordered by pagenum so the index file lists the
                     ' pages in order.
                     While Not Results.EOF()
-                        ' The source path is <root for pathid>\<app
-                        ' name>\<ComputeBinPath(objectid)>. A pathid that is missing from
+                        ' The source path is <root for pathid>\<appname, trimmed and upper-cased as
+                        ' 001 builds it>\<ComputeBinPath(objectid)>. A pathid that is missing from
                         ' PathsById throws here, outside the Try.
                         SourceBin = RetentionClass.Config.PathsById.Item(Results.Fields("pathid").Value.ToString)
-                        SourceBin = SourceBin.TrimEnd("\") & "\" & RetentionClass.Config._AppIDsToName(RetentionClass.AppID.ToString) & "\" & ComputeBinPath(CLng(Results.Fields("objectid").Value))
+                        SourceBin = SourceBin.TrimEnd("\") & "\" & Split(RetentionClass.Config._AppIDsToName(RetentionClass.AppID.ToString), " - ")(0) & "\" & ComputeBinPath(CLng(Results.Fields("objectid").Value))
                         'Backup the bin file (if it hasn't been backed up already)
                         If IO.File.Exists(DestFolder & Results.Fields("objectid").Value.ToString & ".bin") = False Then
                             Try

@@ -9,7 +9,7 @@
 ' A data source name is a database on the MariaDB server. Sign-in is a plain stand-in: a user
 ' name known in that database's ae_login logs in (the password is not checked), WindowsLogin logs
 ' in as the account that runs this server. Page files lie where the stand-in database says:
-' <ae_paths.path of the row's pathid>\<APPNAME - Appdesc, see AppFolders>\<objectid \ 1024^2>\<(objectid mod 1024^2) \ 1024>\<objectid>.bin.
+' <ae_paths.path of the row's pathid>\<appname, trimmed and upper-cased>\<objectid \ 1024^2>\<(objectid mod 1024^2) \ 1024>\<objectid>.bin.
 Imports System.IO
 Imports System.Net
 Imports System.Text
@@ -237,13 +237,11 @@ Public Class AxServer
         Return Query(con, "select pagenum, subpagenum, objectid, pathid from ae_dl" & doc.AppId.ToString & " where docid=? order by pagenum, subpagenum", doc.ObjId)
     End Function
 
-    ''' <summary>Each application's folder under a storage root, as the stand-in database stores its page files: the name upper-cased, then " - " and the description proper-cased when there is one (e.g. "INVOICES - Accounts Payable").</summary>
+    ''' <summary>Each application's folder under a storage root: its appname, trimmed and upper-cased (e.g. "INVOICES").</summary>
     Private Shared Function AppFolders(ByVal con As MySqlConnection) As Dictionary(Of Integer, String)
         Dim folders As New Dictionary(Of Integer, String)
-        For Each row In Query(con, "select appid, appname, appdesc from ae_apps")
-            Dim folder As String = row(1).ToString.Trim.ToUpper
-            If Not IsDBNull(row(2)) AndAlso row(2).ToString.Trim.Length > 0 Then folder &= " - " & StrConv(row(2).ToString.Trim, VbStrConv.ProperCase)
-            folders(Convert.ToInt32(row(0))) = folder
+        For Each row In Query(con, "select appid, appname from ae_apps")
+            folders(Convert.ToInt32(row(0))) = row(1).ToString.Trim.ToUpper
         Next
         Return folders
     End Function

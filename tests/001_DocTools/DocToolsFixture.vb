@@ -29,15 +29,11 @@ Namespace DocToolsTests
 
         ' Loads the database anew with the permission and application flag tables (all rights for
         ' the user's group; CLAIMS with delete and index auditing, INVOICES with retention) and
-        ' points ae_paths at a fresh copy of the page files, each application's in a folder named
-        ' after it as the program builds the paths.
+        ' points ae_paths at a fresh copy of the page files (the tests delete some).
         Sub LoadDocDb(Optional sql As String = "")
             StartFixture.Shell("bash", """" & Path.Combine(RepoDir(), "stubs", "db", "load.sh") & """ " & DocDb)
             If Directory.Exists(Pages) Then Directory.Delete(Pages, True)
-            Directory.CreateDirectory(Pages)
-            For Each d In Directory.GetDirectories(Path.Combine(RepoDir(), "stubs", "db", "pages"))
-                StartFixture.Shell("cp", "-r """ & d & """ """ & Path.Combine(Pages, Path.GetFileName(d).Split(" "c)(0)) & """")
-            Next
+            StartFixture.Shell("cp", "-r """ & Path.Combine(RepoDir(), "stubs", "db", "pages") & """ """ & Pages & """")
             Dim group As String
             Using p = Process.Start(New ProcessStartInfo("id", "-gn") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                 group = p.StandardOutput.ReadToEnd().Trim()

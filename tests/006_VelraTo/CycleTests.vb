@@ -164,8 +164,8 @@ Public Class CycleTests
         ' Claim 1: rows and own page file gone (the one claim 3 shares kept), page files and index
         ' text in the policy's backup folder.
         Assert.Equal(0, count("ae_dt1 where docid=1") + count("ae_dlsd1 where docid=1"))
-        Assert.False(File.Exists(Path.Combine(dir, "pages", app, "0", "0", "1001.bin")))
-        Assert.True(File.Exists(Path.Combine(dir, "pages", app, "0", "0", "1004.bin")))
+        Assert.False(File.Exists(Path.Combine(dir, "pages", "CLAIMS", "0", "0", "1001.bin")))
+        Assert.True(File.Exists(Path.Combine(dir, "pages", "CLAIMS", "0", "0", "1004.bin")))
         Assert.True(File.Exists(Path.Combine(backup, app, month, "1004.bin")))
         Assert.True(File.Exists(Path.Combine(backup, app, month, "1001.bin")))
         Assert.StartsWith("C-1001|ACME LTD|" & Today.AddDays(-400).ToString("yyyy-MM-dd") & "|CLOSED" & vbCrLf & "@@", File.ReadAllText(Path.Combine(backup, "AXAR-" & app & "-" & month & ".txt")))
@@ -230,7 +230,7 @@ Public Class CycleTests
             Assert.Equal(0, count("ae_lock"))
             Assert.Equal("136|BLUE SKY INC (CHECKED)|REVIEWED", StandInDb.Scalar(cn, "select concat(iscom, '|', field2, '|', field4) from ae_dt1 where docid=2"))
             Assert.Equal(0, count("ae_dt1 where docid=1") + count("ae_dl1 where docid=1") + count("ae_dlsd1 where docid=1"))
-            Assert.False(File.Exists(Path.Combine(dir, "pages", "CLAIMS - Insurance Claims", "0", "0", "1001.bin")))
+            Assert.False(File.Exists(Path.Combine(dir, "pages", "CLAIMS", "0", "0", "1001.bin")))
             For i As Integer = 1 To 50
                 If mail.Received.ToString.Contains("END MESSAGE") Then Exit For
                 Threading.Thread.Sleep(100)
