@@ -1,3 +1,8 @@
+' Stand-in for the audit event kinds (IMAuditTypes) of the maker's library that part 006 imports
+' (imageMENTOR_AutoXTLibrary.IMCore), which can't be had here: only the enum that CheckPurging
+' uses. The real values are not known; each member was given the audit EventID whose name in
+' EventNameByID fits the category CheckPurging purges it under (that name in its comment), one
+' EventID per member.
 Namespace Global.imageMENTOR_AutoXTLibrary.IMCore
 
     ''' <summary>
