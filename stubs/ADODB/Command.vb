@@ -45,7 +45,6 @@ Public Class Command
 
     Public Function Execute(Optional ByRef RecordsAffected As Object = Nothing, Optional ByRef Parameters As Object = Nothing, Optional ByVal Options As Integer = -1) As Recordset
         If ActiveConnection Is Nothing Then Throw New InvalidOperationException("The connection cannot be used to perform this operation. It is either closed or invalid in this context.")
-        If CommandType = CommandTypeEnum.adCmdStoredProc OrElse CommandType = CommandTypeEnum.adCmdTable Then Throw New NotSupportedException("Only text commands are served by this stand-in.")
         Dim n As Integer
         Dim rs As Recordset = ActiveConnection.Run(CommandText, Me.Parameters.List, n)
         RecordsAffected = n

@@ -21,10 +21,8 @@ Imports XtenderSolutions.Services.TransferObjects
 Public Class AxServer
     Implements IDisposable
 
-    ''' <summary>The binding that the discovery document names: the client proxy's WebServiceBinding.</summary>
-    Public Const BindingName As String = "AxServicesInterfaceSoap"
-    ''' <summary>The namespaces the binding is advertised in: none (a proxy whose WebServiceBinding names no namespace) and the default service namespace; add the proxy's if it names another.</summary>
-    Public ReadOnly Property BindingNamespaces As New List(Of String) From {"", "http://tempuri.org/"}
+    ''' <summary>The binding that the discovery document names, in no namespace: the client proxy's WebServiceBinding, which names none.</summary>
+    Private Const BindingName As String = "AxServicesInterfaceSoap"
 
     Private Const SoapNs As String = "http://schemas.xmlsoap.org/soap/envelope/"
 
@@ -109,19 +107,15 @@ Public Class AxServer
                                     End Sub)
                 End Try
             Else
-                ' The discovery document: the SOAP binding in each of BindingNamespaces, and the
-                ' address it is served at. No default namespace is in scope, so an unprefixed
-                ' binding name stands in no namespace.
+                ' The discovery document: the SOAP binding and the address it is served at. No
+                ' default namespace is in scope, so the unprefixed binding name stands in no namespace.
                 Dim sb As New StringBuilder
                 Using w = XmlWriter.Create(sb)
                     w.WriteStartElement("disco", "discovery", "http://schemas.xmlsoap.org/disco/")
-                    For Each ns In BindingNamespaces
-                        w.WriteStartElement("s", "soap", "http://schemas.xmlsoap.org/disco/soap/")
-                        w.WriteAttributeString("address", ctx.Request.Url.GetLeftPart(UriPartial.Path))
-                        If ns.Length > 0 Then w.WriteAttributeString("xmlns", "q1", Nothing, ns)
-                        w.WriteAttributeString("binding", If(ns.Length > 0, "q1:", "") & BindingName)
-                        w.WriteEndElement()
-                    Next
+                    w.WriteStartElement("s", "soap", "http://schemas.xmlsoap.org/disco/soap/")
+                    w.WriteAttributeString("address", ctx.Request.Url.GetLeftPart(UriPartial.Path))
+                    w.WriteAttributeString("binding", BindingName)
+                    w.WriteEndElement()
                     w.WriteEndElement()
                 End Using
                 body = sb.ToString().Replace("encoding=""utf-16""", "encoding=""utf-8""")
@@ -342,15 +336,12 @@ Public Class AxServer
 
 End Class
 
-''' <summary>Runs the stand-in server: AxWebServer.exe [port ["MariaDB connection string" [binding namespace ...]]].</summary>
+''' <summary>Runs the stand-in server: AxWebServer.exe [port ["MariaDB connection string"]].</summary>
 Public Module Program
     Public Sub Main(ByVal args As String())
         Dim port As Integer = If(args.Length > 0, Integer.Parse(args(0)), 8089)
         Dim db As String = If(args.Length > 1, args(1), "Server=127.0.0.1;User ID=axar;Password=axar-stand-in")
         Using server As New AxServer(port, db)
-            For i As Integer = 2 To args.Length - 1
-                server.BindingNamespaces.Add(args(i))
-            Next
             server.Start()
             Console.WriteLine("Document system web-services stand-in on http://127.0.0.1:" & port.ToString & "/AxServicesInterface.asmx")
             Dim stopped As New ManualResetEvent(False)

@@ -223,14 +223,10 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Implements INamed
         Public Property Name As String Implements INamed.Name
         Public Property ChartType As SeriesChartType = SeriesChartType.Column
-        Public Property ChartArea As String = ""
-        Public Property Legend As String = ""
         Public Property MarkerStyle As MarkerStyle = MarkerStyle.None
         Public Property CustomProperties As String = ""
         Public Property XAxisType As AxisType = AxisType.Primary
         Public Property YAxisType As AxisType = AxisType.Primary
-        Public Property XValueMember As String = ""
-        Public Property YValueMembers As String = ""
         Public Property Color As Color = Color.Empty
         Public ReadOnly Property Points As New DataPointCollection
 
@@ -301,12 +297,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Invalidate()
         End Sub
 
-        ' Binds the points of each series that names its value members from DataSource.
+        ' The callers bind each series' points themselves (Points.DataBind): only a redraw here.
         Public Sub DataBind()
-            If DataSource Is Nothing Then Return
-            For Each s As Series In Series
-                If s.YValueMembers <> "" Then s.Points.DataBind(CType(DataSource, Collections.IEnumerable), s.XValueMember, s.YValueMembers, Nothing)
-            Next
             Invalidate()
         End Sub
 
