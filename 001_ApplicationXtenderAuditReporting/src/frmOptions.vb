@@ -335,6 +335,14 @@ Public Class frmOptions
         End If
     End Sub
 
+    ''' <summary>
+    ''' The per-event purge boxes and spans can be changed only while auto purge is on; RefreshDetails
+    ''' raises this too when it loads a stored setting.
+    ''' </summary>
+    Private Sub optAutoPurgeRecords_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optAutoPurgeRecords.CheckedChanged
+        GroupBox1.Enabled = optAutoPurgeRecords.Checked
+    End Sub
+
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
     End Sub
 End Class

@@ -93,19 +93,29 @@ Namespace StartTests
             Assert.Empty(Application.OpenForms.OfType(Of MDIParent1))
         End Sub
 
-        ' Options: OK stores the chosen application's purge settings in IM_AuditSettings, from which
-        ' the next connection (and the service) reads them back; another application shows its own.
+        ' Options (its purge page shown with extended auditing on, an IM_AppFlags row): ticking auto
+        ' purge enables the purge group, whose span is picked through the selector's dialog; OK
+        ' stores the chosen application's purge settings in IM_AuditSettings, from which the next
+        ' connection (and the service) reads them back into the form, the span's text shown in full;
+        ' another application shows its own.
         <Fact>
         Public Sub OptionsOkStoresPurgeSettingsPerApplication()
-            LoadDb("CREATE TABLE IM_AuditSettings (ID int AUTO_INCREMENT PRIMARY KEY, Key1 numeric(18,0) NOT NULL, Key2 numeric(18,0) NOT NULL, Value varchar(255) NULL); CREATE TABLE IM_Config (ID int AUTO_INCREMENT PRIMARY KEY, Key1 numeric(18,0) NOT NULL, Key2 numeric(18,0) NOT NULL, Value varchar(1024) NULL)")
+            LoadDb("CREATE TABLE IM_AuditSettings (ID int AUTO_INCREMENT PRIMARY KEY, Key1 numeric(18,0) NOT NULL, Key2 numeric(18,0) NOT NULL, Value varchar(255) NULL); CREATE TABLE IM_Config (ID int AUTO_INCREMENT PRIMARY KEY, Key1 numeric(18,0) NOT NULL, Key2 numeric(18,0) NOT NULL, Value varchar(1024) NULL); CREATE TABLE IM_AppFlags (AppID numeric(18,0), DeleteExtended bit, IndexingExtended bit, RetentionEnabled bit, FileChecksumEnabled bit, WorkflowEnabled bit); INSERT INTO IM_AppFlags VALUES (1, 0, 1, 0, 0, 0)")
             DBScheme = ""
             ConnectionString = ConString
             Dim opt As New frmOptions
             opt.Show()
             opt.txtApplication.Text = "CLAIMS"
+            Assert.False(opt.GroupBox1.Enabled)
+            opt.optAutoPurgeRecords.Checked = True
             opt.optPurge_Add.Checked = True
-            opt.timespan_Add.TimeSpan = New TimeSpan(30, 0, 0, 0)
+            RunDialog(Of TimeSpanSelector.Dialog1)(Sub() opt.timespan_Add.Controls.OfType(Of Button).Single.PerformClick(),
+                Sub(d)
+                    CType(d.Controls("txtDays"), NumericUpDown).Value = 30
+                    d.AcceptButton.PerformClick()
+                End Sub)
             opt.OK_Button.PerformClick()
+            Assert.Equal("True", GetAuditSetting(SettingsKey.AutoPurgeRecords, 1))
             Assert.Equal("True", GetAuditSetting(SettingsKey.Purge_Add, 1))
             Assert.Equal("30.00:00:00", GetAuditSetting(SettingsKey.timespan_Add, 1))
             Assert.Null(GetAuditSetting(SettingsKey.timespan_Add, 2))
@@ -114,10 +124,12 @@ Namespace StartTests
             opt = New frmOptions
             opt.Show()
             opt.txtApplication.Text = "CLAIMS"
-            Assert.Equal(New TimeSpan(30, 0, 0, 0), opt.timespan_Add.TimeSpan)
-            Assert.True(opt.optPurge_Add.Checked)
+            Dim box = opt.timespan_Add.Controls.OfType(Of TextBox).Single
+            Assert.Equal("30 days", box.Text)
+            Assert.InRange(TextRenderer.MeasureText(box.Text, box.Font).Width, 1, box.Width)
+            Assert.True(opt.GroupBox1.Enabled And opt.optPurge_Add.Checked)
             opt.txtApplication.Text = "INVOICES"
-            Assert.False(opt.optPurge_Add.Checked)
+            Assert.False(opt.GroupBox1.Enabled Or opt.optPurge_Add.Checked)
             Assert.NotEqual(New TimeSpan(30, 0, 0, 0), opt.timespan_Add.TimeSpan)
         End Sub
 

@@ -33,9 +33,11 @@ Public Class TimeSpanSelectorTests
         timer.Dispose()
     End Sub
 
+    ' On a form the control keeps its designed size.
     <Fact>
     Public Sub Dialog_OkSetsTheSpanAndCancelLeavesIt()
         Dim selector As New TimeSpanSelector.TimeSpanSelector
+        Dim designed = selector.Size
         Dim changes = 0
         AddHandler selector.ValueChanged, Sub() changes += 1
         Using Host(selector)
@@ -44,6 +46,7 @@ Public Class TimeSpanSelectorTests
             Assert.Equal("1 day, 2 hours, 5 minutes", Box(selector).Text)
             PickInDialog(selector, 9, 9, 9, "Cancel_Button")
             Assert.Equal(New TimeSpan(1, 2, 5, 0), selector.TimeSpan)
+            Assert.Equal(designed, selector.Size)
         End Using
         Assert.Equal(1, changes)
     End Sub
