@@ -64,89 +64,36 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Secondary
     End Enum
 
-    ' A collection whose items are also found by name.
-    Public Class NamedCollection(Of T As {INamed})
-        Inherits Collections.ObjectModel.Collection(Of T)
-
-        Default Public Overloads ReadOnly Property Item(name As String) As T
-            Get
-                For Each it As T In Me
-                    If it.Name = name Then Return it
-                Next
-                Throw New ArgumentException("No item named '" & name & "'.")
-            End Get
-        End Property
-    End Class
-
-    Public Interface INamed
-        ReadOnly Property Name As String
-    End Interface
-
     Public Class Axis
         Public Property Interval As Double
         Public Property Title As String = ""
     End Class
 
     Public Class ChartArea
-        Implements INamed
-        Public Property Name As String Implements INamed.Name
         Public ReadOnly Property AxisX As New Axis
         Public ReadOnly Property AxisY As New Axis
-
-        Public Sub New()
-        End Sub
-        Public Sub New(name As String)
-            Me.Name = name
-        End Sub
     End Class
 
+    ' The name is not kept: the callers find their chart area by position.
     Public Class ChartAreaCollection
-        Inherits NamedCollection(Of ChartArea)
+        Inherits Collections.ObjectModel.Collection(Of ChartArea)
         Public Overloads Function Add(name As String) As ChartArea
-            Dim a As New ChartArea(name)
+            Dim a As New ChartArea
             Add(a)
             Return a
         End Function
     End Class
 
     Public Class Title
-        Implements INamed
-        Public Property Name As String Implements INamed.Name
         Public Property Text As String = ""
-
-        Public Sub New()
-        End Sub
-        Public Sub New(text As String)
-            Me.Text = text
-        End Sub
     End Class
 
     Public Class TitleCollection
-        Inherits NamedCollection(Of Title)
+        Inherits Collections.ObjectModel.Collection(Of Title)
         Public Overloads Function Add(text As String) As Title
-            Dim t As New Title(text)
+            Dim t As New Title With {.Text = text}
             Add(t)
             Return t
-        End Function
-    End Class
-
-    Public Class Legend
-        Implements INamed
-        Public Property Name As String Implements INamed.Name
-
-        Public Sub New()
-        End Sub
-        Public Sub New(name As String)
-            Me.Name = name
-        End Sub
-    End Class
-
-    Public Class LegendCollection
-        Inherits NamedCollection(Of Legend)
-        Public Overloads Function Add(name As String) As Legend
-            Dim l As New Legend(name)
-            Add(l)
-            Return l
         End Function
     End Class
 
@@ -154,13 +101,6 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property XValue As Double
         Public Property YValues As Double() = {0}
         Public Property AxisLabel As String = ""
-
-        Public Sub New()
-        End Sub
-        Public Sub New(xValue As Double, yValue As Double)
-            Me.XValue = xValue
-            YValues = {yValue}
-        End Sub
 
         Public Overrides Function ToString() As String
             Return "{X=" & If(AxisLabel <> "", AxisLabel, XValue.ToString()) & ", Y=" & YValues(0).ToString() & "}"
@@ -220,8 +160,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     End Class
 
     Public Class Series
-        Implements INamed
-        Public Property Name As String Implements INamed.Name
+        Public Property Name As String
         Public Property ChartType As SeriesChartType = SeriesChartType.Column
         Public Property MarkerStyle As MarkerStyle = MarkerStyle.None
         Public Property CustomProperties As String = ""
@@ -229,18 +168,12 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property YAxisType As AxisType = AxisType.Primary
         Public Property Color As Color = Color.Empty
         Public ReadOnly Property Points As New DataPointCollection
-
-        Public Sub New()
-        End Sub
-        Public Sub New(name As String)
-            Me.Name = name
-        End Sub
     End Class
 
     Public Class SeriesCollection
-        Inherits NamedCollection(Of Series)
+        Inherits Collections.ObjectModel.Collection(Of Series)
         Public Overloads Function Add(name As String) As Series
-            Dim s As New Series(name)
+            Dim s As New Series With {.Name = name}
             Add(s)
             Return s
         End Function
@@ -276,7 +209,6 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public ReadOnly Property Series As New SeriesCollection
         Public ReadOnly Property ChartAreas As New ChartAreaCollection
         Public ReadOnly Property Titles As New TitleCollection
-        Public ReadOnly Property Legends As New LegendCollection
         Public Property DataSource As Object
 
         Public Event GetToolTipText(sender As Object, e As ToolTipEventArgs)
@@ -389,9 +321,9 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             minV = Math.Floor(minV / stepV) * stepV
             If maxV = minV Then maxV = minV + stepV
 
-            ' Legend to the right when asked for or when there is more than one series.
+            ' Legend to the right when there is more than one series.
             Dim legendW As Integer = 0
-            If Legends.Count > 0 OrElse Series.Count > 1 Then
+            If Series.Count > 1 Then
                 For Each s As Series In Series
                     legendW = Math.Max(legendW, CInt(g.MeasureString(s.Name, f).Width) + 24)
                 Next
