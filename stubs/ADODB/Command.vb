@@ -9,25 +9,10 @@ Public Class Parameter
 End Class
 
 Public Class Parameters
-    Implements System.Collections.IEnumerable
     Friend ReadOnly List As New List(Of Parameter)
     Public Sub Append(ByVal Item As Object)
         List.Add(DirectCast(Item, Parameter))
     End Sub
-    Public ReadOnly Property Count As Integer
-        Get
-            Return List.Count
-        End Get
-    End Property
-    Default Public ReadOnly Property Item(ByVal Index As Object) As Parameter
-        Get
-            If TypeOf Index Is String Then Return List.Find(Function(p) String.Equals(p.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-            Return List(CInt(Index))
-        End Get
-    End Property
-    Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
-        Return List.GetEnumerator()
-    End Function
 End Class
 
 Public Class Command

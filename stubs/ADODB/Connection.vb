@@ -25,17 +25,6 @@ Public Class Properties
     Friend Sub Add(ByVal name As String, ByVal value As Object)
         _list.Add(New [Property](name, value))
     End Sub
-    Public ReadOnly Property Count As Integer
-        Get
-            Return _list.Count
-        End Get
-    End Property
-    Default Public ReadOnly Property Item(ByVal Index As Object) As [Property]
-        Get
-            If TypeOf Index Is String Then Return _list.Find(Function(p) String.Equals(p.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-            Return _list(CInt(Index))
-        End Get
-    End Property
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
         Return _list.GetEnumerator()
     End Function
