@@ -17,16 +17,19 @@ Public Class frmDocSearchCriteria
 
     ''' <summary>Lists the index fields (ae_adefs) of the named application.</summary>
     Public Sub LoadFields(ByVal AppName As String)
-        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = "select coldesc, colnum from ae_adefs where appid=? order by colnum"}
-        cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, CInt(_AppNamesToID(AppName))))
-        Dim rs As ADODB.Recordset = cmd.Execute()
+        ListFields(AppName, FieldIds, cboField)
+        If cboField.Items.Count > 0 Then cboField.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>Puts the named application's index fields (ae_adefs) into Box, each with its column number in FieldIds.</summary>
+    Friend Shared Sub ListFields(ByVal AppName As String, ByVal FieldIds As Dictionary(Of String, Integer), ByVal Box As ComboBox)
+        Dim rs As ADODB.Recordset = frmRetentionPolicy.Query("select coldesc, colnum from ae_adefs where appid=? order by colnum", CInt(_AppNamesToID(AppName)))
         Do Until rs.EOF
             FieldIds(Trim(rs.Fields("coldesc").Value)) = CInt(rs.Fields("colnum").Value)
-            cboField.Items.Add(Trim(rs.Fields("coldesc").Value))
+            Box.Items.Add(Trim(rs.Fields("coldesc").Value))
             rs.MoveNext()
         Loop
         rs.Close()
-        If cboField.Items.Count > 0 Then cboField.SelectedIndex = 0
     End Sub
 
     Private Sub cboType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboType.SelectedIndexChanged

@@ -16,15 +16,9 @@ Public Class frmRetentionPolicy
     Public Sub LoadPolicy(ByVal Application As String, ByVal ID As Integer)
         AppName = Application
         PolicyID = ID
-        Dim rs As ADODB.Recordset = Query("select coldesc, colnum from ae_adefs where appid=? order by colnum", CInt(_AppNamesToID(AppName)))
-        Do Until rs.EOF
-            FieldIds(Trim(rs.Fields("coldesc").Value)) = CInt(rs.Fields("colnum").Value)
-            cboDateField.Items.Add(Trim(rs.Fields("coldesc").Value))
-            rs.MoveNext()
-        Loop
-        rs.Close()
+        frmDocSearchCriteria.ListFields(AppName, FieldIds, cboDateField)
         If PolicyID = 0 Then Exit Sub
-        rs = Query("select * from IM_Retentions where ID=?", PolicyID)
+        Dim rs As ADODB.Recordset = Query("select * from IM_Retentions where ID=?", PolicyID)
         txtPolicyName.Text = rs.Fields("PolicyName").Value.ToString.Trim
         cboDateField.Text = rs.Fields("LinkedFieldName").Value.ToString.Trim
         For i As Integer = 0 To FlagColumns.Length - 1
