@@ -203,9 +203,9 @@ Partial Public Class frmAxUtils
 
             Dim rsXe As ADODB.Recordset
             If optXe_Descending.Checked Then
-                rsXe = RunXe("select * from " & XeTable & " where docid<=? or ?=0 order by docid desc", StartDocId, StartDocId)
+                rsXe = Query("select * from " & XeTable & " where docid<=? or ?=0 order by docid desc", StartDocId, StartDocId)
             Else
-                rsXe = RunXe("select * from " & XeTable & " where docid>=? order by docid", StartDocId)
+                rsXe = Query("select * from " & XeTable & " where docid>=? order by docid", StartDocId)
             End If
             Do While rsXe.EOF = False And (MaxResults = 0 Or lngScanned < MaxResults)
                 Dim DocId As Long = CLng(rsXe.Fields("docid").Value)
@@ -222,9 +222,9 @@ Partial Public Class frmAxUtils
                             End If
                         End If
                     Next
-                    rsFound = RunXe("select count(*) from ae_dt" & AppId & " where " & String.Join(" and ", Where), Values.ToArray)
+                    rsFound = Query("select count(*) from ae_dt" & AppId & " where " & String.Join(" and ", Where), Values.ToArray)
                 Else
-                    rsFound = RunXe("select count(*) from ae_dt" & AppId & " where docid=?", DocId)
+                    rsFound = Query("select count(*) from ae_dt" & AppId & " where docid=?", DocId)
                 End If
                 lngScanned += 1
                 If CLng(rsFound.Fields(0).Value) > 0 Then
@@ -232,8 +232,8 @@ Partial Public Class frmAxUtils
                     lbXe_Log.Items.Add("DocID " & DocId & ": in the DT table, skipped.")
                 Else
                     Try
-                        RunXe("insert into ae_dt" & AppId & " select * from " & XeTable & " where docid=?", DocId)
-                        If optRecoverDLRecords.Checked Then RunXe("insert into ae_dl" & AppId & " select * from ae_xedl" & AppId & " where docid=?", DocId)
+                        Query("insert into ae_dt" & AppId & " select * from " & XeTable & " where docid=?", DocId)
+                        If optRecoverDLRecords.Checked Then Query("insert into ae_dl" & AppId & " select * from ae_xedl" & AppId & " where docid=?", DocId)
                         lngCopied += 1
                         lbXe_Log.Items.Add("DocID " & DocId & ": copied.")
                     Catch ex As Exception
@@ -263,15 +263,6 @@ Partial Public Class frmAxUtils
         Dim Result As String = CLng(rs.Fields(0).Value).ToString("#,##0")
         rs.Close()
         Return Result
-    End Function
-
-    ''' <summary>Runs the recovery's SQL with its values as parameters.</summary>
-    Private Function RunXe(ByVal sql As String, ByVal ParamArray Values() As Object) As ADODB.Recordset
-        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = sql}
-        For Each v In Values
-            cmd.Parameters.Append(cmd.CreateParameter("", If(TypeOf v Is String, ADODB.DataTypeEnum.adVarChar, ADODB.DataTypeEnum.adInteger), ADODB.ParameterDirectionEnum.adParamInput, 255, v))
-        Next
-        Return cmd.Execute()
     End Function
 
     Private Sub optModifyFieldProperties_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optModifyFieldProperties.CheckedChanged

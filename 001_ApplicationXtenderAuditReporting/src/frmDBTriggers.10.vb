@@ -11,11 +11,7 @@ Partial Public Class frmDBTriggers
                 _AdoCon.Execute(sql)
             End If
             sql = "update ae_apps set dlname=?, flags=flags & ? where appid=?"
-            Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = sql}
-            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 64, "ae_dl" & AppId.ToString))
-            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, Not 69632))
-            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, AppId))
-            cmd.Execute()
+            Query(sql, "ae_dl" & AppId.ToString, Not 69632, AppId)
             DropTrigger("IM_RetentionTrigger_" & AppId.ToString)
         Catch ex As Exception
             LogEvent("Error occured disabling retention on app id " & AppId.ToString & ". " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.Standard)

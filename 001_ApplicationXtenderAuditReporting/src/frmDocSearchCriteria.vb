@@ -23,7 +23,7 @@ Public Class frmDocSearchCriteria
 
     ''' <summary>Puts the named application's index fields (ae_adefs) into Box, each with its column number in FieldIds.</summary>
     Friend Shared Sub ListFields(ByVal AppName As String, ByVal FieldIds As Dictionary(Of String, Integer), ByVal Box As ComboBox)
-        Dim rs As ADODB.Recordset = frmRetentionPolicy.Query("select coldesc, colnum from ae_adefs where appid=? order by colnum", CInt(_AppNamesToID(AppName)))
+        Dim rs As ADODB.Recordset = Query("select coldesc, colnum from ae_adefs where appid=? order by colnum", CInt(_AppNamesToID(AppName)))
         Do Until rs.EOF
             FieldIds(Trim(rs.Fields("coldesc").Value)) = CInt(rs.Fields("colnum").Value)
             Box.Items.Add(Trim(rs.Fields("coldesc").Value))

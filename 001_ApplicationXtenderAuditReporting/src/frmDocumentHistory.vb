@@ -276,9 +276,7 @@ Public Class frmDocumentHistory
                             Rows.Add(Row)
                             rs.MoveNext()
                         Loop
-                        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = "select * from ae_dt" & AppID.ToString & " where docid=?"}
-                        cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, DocID))
-                        Dim CurRs As ADODB.Recordset = cmd.Execute()
+                        Dim CurRs As ADODB.Recordset = Query("select * from ae_dt" & AppID.ToString & " where docid=?", DocID)
                         Dim Current(2 + FieldNameIndex) As Object
                         For n As Integer = 1 To FieldNameIndex
                             Current(2 + n) = If(CurRs.EOF, DBNull.Value, CurRs.Fields("field" & n).Value)

@@ -14,9 +14,7 @@ Public Class frmRetention
 
     Private Sub txtAppName_SelectedIndexChanged(sender As Object, e As EventArgs) Handles txtAppName.SelectedIndexChanged
         ListView1.Items.Clear()
-        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = "select * from IM_Retentions where AppID=?"}
-        cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, CInt(_AppNamesToID(txtAppName.Text))))
-        Dim rs As ADODB.Recordset = cmd.Execute()
+        Dim rs As ADODB.Recordset = Query("select * from IM_Retentions where AppID=?", CInt(_AppNamesToID(txtAppName.Text)))
         Do Until rs.EOF
             Dim item As ListViewItem = ListView1.Items.Add(rs.Fields("PolicyName").Value.ToString.Trim)
             item.Tag = CInt(rs.Fields("ID").Value)
@@ -25,9 +23,7 @@ Public Class frmRetention
             item.SubItems.Add(IIf(ParseDBBoolean(rs.Fields("LockDocuments").Value), rs.Fields("LockTimespan").Value.ToString.Trim, ""))
             item.SubItems.Add(IIf(ParseDBBoolean(rs.Fields("PurgeDocuments").Value), rs.Fields("DeleteTimespan").Value.ToString.Trim, ""))
             item.SubItems.Add(IIf(ParseDBBoolean(rs.Fields("RequireReview").Value), "Yes", "No"))
-            Dim cmd2 As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = "select * from IM_RetentionCriteria where PolicyID=?"}
-            cmd2.Parameters.Append(cmd2.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, CInt(rs.Fields("ID").Value)))
-            Dim rs2 As ADODB.Recordset = cmd2.Execute()
+            Dim rs2 As ADODB.Recordset = Query("select * from IM_RetentionCriteria where PolicyID=?", CInt(rs.Fields("ID").Value))
             Dim Criteria As New List(Of String)
             Do Until rs2.EOF
                 Criteria.Add(rs2.Fields("LinkedFieldName").Value.ToString.Trim & ": " & rs2.Fields("SearchCriteria").Value.ToString.Trim)
@@ -52,8 +48,8 @@ Public Class frmRetention
         If ListView1.SelectedItems.Count = 0 Then Exit Sub
         If MsgBox("Are you sure you want to delete the selected retention policy?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         Dim ID As Integer = CInt(ListView1.SelectedItems(0).Tag)
-        frmRetentionPolicy.Query("delete from IM_RetentionCriteria where PolicyID=?", ID)
-        frmRetentionPolicy.Query("delete from IM_Retentions where ID=?", ID)
+        Query("delete from IM_RetentionCriteria where PolicyID=?", ID)
+        Query("delete from IM_Retentions where ID=?", ID)
         txtAppName_SelectedIndexChanged(Nothing, Nothing)
     End Sub
 End Class

@@ -108,15 +108,4 @@ Public Class frmRetentionPolicy
         Me.DialogResult = DialogResult.OK
     End Sub
 
-    ''' <summary>Runs SQL with its values as parameters.</summary>
-    Friend Shared Function Query(ByVal sql As String, ByVal ParamArray Values() As Object) As ADODB.Recordset
-        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = sql}
-        For Each v In Values
-            Dim t As ADODB.DataTypeEnum = ADODB.DataTypeEnum.adVarChar
-            If TypeOf v Is Boolean Then t = ADODB.DataTypeEnum.adBoolean
-            If TypeOf v Is Integer Then t = ADODB.DataTypeEnum.adInteger
-            cmd.Parameters.Append(cmd.CreateParameter("", t, ADODB.ParameterDirectionEnum.adParamInput, 1024, v))
-        Next
-        Return cmd.Execute()
-    End Function
 End Class

@@ -117,9 +117,7 @@ Public Class frmWorkflowItems
         ' shows; the page count, the page controls and the page buttons follow the number of tasks.
         Try
             Me.lstQueueItems.Items.Clear()
-            Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = "select DocID, ActionID, Status, LastCheckin, Workstation from IM_WFTasks where WFID=? order by ID"}
-            cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adInteger, ADODB.ParameterDirectionEnum.adParamInput, 4, WorkflowID))
-            Dim rs As ADODB.Recordset = cmd.Execute()
+            Dim rs As ADODB.Recordset = Query("select DocID, ActionID, Status, LastCheckin, Workstation from IM_WFTasks where WFID=? order by ID", WorkflowID)
             Dim PageSize As Integer = Convert.ToInt32(Me.txtPageSize.Value)
             Dim Row As Integer = 0
             Do Until rs.EOF

@@ -1088,6 +1088,18 @@ CloseRecordset:
         Return Result
     End Function
 
+    ''' <summary>Runs SQL with its values as "?" parameters.</summary>
+    Public Function Query(ByVal sql As String, ByVal ParamArray Values() As Object) As ADODB.Recordset
+        Dim cmd As New ADODB.Command With {.ActiveConnection = _AdoCon, .CommandText = sql}
+        For Each v In Values
+            Dim t As ADODB.DataTypeEnum = ADODB.DataTypeEnum.adVarChar
+            If TypeOf v Is Boolean Then t = ADODB.DataTypeEnum.adBoolean
+            If TypeOf v Is Integer OrElse TypeOf v Is Long Then t = ADODB.DataTypeEnum.adInteger
+            cmd.Parameters.Append(cmd.CreateParameter("", t, ADODB.ParameterDirectionEnum.adParamInput, 1024, v))
+        Next
+        Return cmd.Execute()
+    End Function
+
     Public Function DoesTableExist(ByVal TableName As String) As Boolean
         Dim Result As Boolean = False
         Dim oRs As ADODB.Recordset
