@@ -13,6 +13,12 @@ Partial Public Class Explorer1
 
   Private _PrintGraph As Boolean
 
+  Private Sub PrintDocument1_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PrintDocument1.QueryPageSettings
+    If _PrintSettings Then
+      e.PageSettings.Landscape = False
+    End If
+  End Sub
+
   ''' <summary>
   ''' Print the report properties, or the report graph, depending on what was requested.
   ''' </summary>
@@ -23,13 +29,14 @@ Partial Public Class Explorer1
     Dim g As Graphics = e.Graphics
     g.Clear(Color.White)
     Dim f As New Font(Me.Font, FontStyle.Regular)
-    g.DrawString("ApplicationXtender Audit Reporting", New Font(f.FontFamily, 20, FontStyle.Bold), Brushes.Black, X, Y)
+    Dim titleFont As New Font(f.FontFamily, 20, FontStyle.Bold)
+    g.DrawString("ApplicationXtender Audit Reporting", titleFont, Brushes.Black, X, Y)
     Y += 30
     ' _PrintSettings is checked first, so the graph print handlers must clear it or the settings
     ' page would print instead.
     If _PrintSettings Then
       e.PageSettings.Landscape = False
-      g.DrawString("Report Properties", New Font(f.FontFamily, 20, FontStyle.Bold), Brushes.Black, X, Y)
+      g.DrawString("Report Properties", titleFont, Brushes.Black, X, Y)
       Y += 36
       g.DrawString("This was printed on: " & Now.ToShortDateString & " - " & Now.ToShortTimeString, ListView1.Font, Brushes.Black, X, Y)
       Y += f.Height + 2
@@ -215,6 +222,7 @@ Partial Public Class Explorer1
           g.DrawImage(bm, X, Y, e.MarginBounds.Width - X, e.MarginBounds.Height - 100)
 
           Y += bm.Height
+          bm.Dispose()
           Chart1.Dock = DockStyle.Fill
           Chart1.Visible = True
         End If
@@ -224,6 +232,8 @@ Partial Public Class Explorer1
 
       End If
     End If
+    titleFont.Dispose()
+    f.Dispose()
     g = Nothing
     ' Everything prints on one page, and content past the bottom margin is not continued.
     e.HasMorePages = False
@@ -307,7 +317,7 @@ Partial Public Class Explorer1
   ''' may be "DOMAIN\group" or a bare group name.
   ''' </summary>
   Public Function GetGroupUsers(strGroupName As String) As String()
-    Dim deSearch As New DirectorySearcher()
+    Using deSearch As New DirectorySearcher()
     Dim foundusers As New List(Of String)
     Dim strEntry, strGroup, strDomain As String
     Dim memberName As SearchResult
@@ -339,15 +349,18 @@ Partial Public Class Explorer1
         For intLoop = 0 To memberName.Properties("member").Count - 1
           strEntry = memberName.Properties("member")(intLoop).ToString
           ' Each member value is a distinguished name. The text between the first "=" and the
-          ' first "," is kept, so "CN=User1,OU=Staff" yields "User1". Starting the search at index
+          ' first unescaped "," is kept, so "CN=User1,OU=Staff" yields "User1". Starting the search at index
           ' 1 skips the first character.
           intPositionEqual = strEntry.IndexOf("=", 1)
           intPositionComma = strEntry.IndexOf(",", 1)
+          Do While intPositionComma > 0 AndAlso strEntry.Chars(intPositionComma - 1) = "\"c
+            intPositionComma = strEntry.IndexOf(",", intPositionComma + 1)
+          Loop
           ' A member with no "=" ends the whole function with Nothing, dropping any names already
           ' collected.
           If intPositionEqual = -1 Then Return Nothing
           If IsAccountActive(strDomain, strEntry) Then
-            foundusers.Add(strEntry.Substring(intPositionEqual + 1, (intPositionComma - intPositionEqual) - 1))
+            foundusers.Add(strEntry.Substring(intPositionEqual + 1, (intPositionComma - intPositionEqual) - 1).Replace("\,", ","))
           End If
         Next
       Catch ex As Exception
@@ -362,23 +375,32 @@ Partial Public Class Explorer1
       foundusers.Add(My.User.Name)
     End If
     Return foundusers.ToArray
+    End Using
   End Function
 
   Public Shared Function IsAccountActive(ByVal DomainName As String, ByVal UserName As String) As Boolean
     Dim mnum As Integer
     'Combine the LDAP reference to connect to the correct domain mapping
     Dim entry As System.DirectoryServices.DirectoryEntry = New DirectoryServices.DirectoryEntry()
-    entry.Path = "LDAP://" & DomainName & "/" & UserName
+    If String.IsNullOrEmpty(DomainName) Then
+      entry.Path = "LDAP://" & UserName
+    Else
+      entry.Path = "LDAP://" & DomainName & "/" & UserName
+    End If
     'Mask off bit 2 (2 in decimal) result to verify if disabled or not
     mnum = Convert.ToInt32(2)
 
     ' Bit 2 of userAccountControl is the account-disabled flag. Any account with it set counts as
     ' inactive.
-    If CInt(entry.Properties("userAccountControl").Value And mnum) > 0 Then
-      Return False
-    Else
-      Return True
-    End If
+    Try
+      If CInt(entry.Properties("userAccountControl").Value And mnum) > 0 Then
+        Return False
+      Else
+        Return True
+      End If
+    Finally
+      entry.Dispose()
+    End Try
   End Function
 
   ''' <summary>
@@ -411,7 +433,8 @@ Partial Public Class Explorer1
     For t = (-1 * (30 * 24) + 1) To 0
 
       pbGeneratingReport.Value += 1
-      If _CancelReport Then Return
+      Application.DoEvents()
+      If _CancelReport Then pnlRunningReport.Visible = False : Return
 
       If _DbType = DBTypes.Access Then
         If _DbScheme.Length > 0 Then
@@ -449,6 +472,7 @@ Partial Public Class Explorer1
           ' closed before leaving.
           If _CancelReport Then
             oRecordset.Close()
+            pnlRunningReport.Visible = False
             Return
           End If
         Loop
@@ -468,7 +492,7 @@ Partial Public Class Explorer1
       Else
         sql = "select count(usrid),EventID from ae_audit where (tsstamp > #"
       End If
-      sql += Now.AddYears(-2).ToUniversalTime.ToString("yyyy-MM-dd HH")
+      sql += Now.AddMonths(-1).ToUniversalTime.ToString("yyyy-MM-dd HH")
       sql += ":00:00#) group by EventID"
     Else
       If _DbScheme.Length > 0 Then
@@ -487,6 +511,7 @@ Partial Public Class Explorer1
         Application.DoEvents()
         If _CancelReport Then
           oRecordset.Close()
+          pnlRunningReport.Visible = False
           Return
         End If
         row = ReportGraphData.Rows.Add()
@@ -496,6 +521,7 @@ Partial Public Class Explorer1
         oRecordset.MoveNext()
       Loop
     End If
+    oRecordset.Close()
     ShowReportGraph(ReportGraphData)
     ' The print and preview menus become usable only after both the grid and the graph are built.
     PrintPreviewToolStripMenuItem.Enabled = True
