@@ -310,7 +310,7 @@ NextReport:
         ' only the "Built In Reports" folder is expanded.
         If Not _CurrentReport.Name Is Nothing AndAlso _CurrentReport.Name.Length > 0 Then
             For Each _Node As TreeNode In TreeView.Nodes
-                FindNode(_Node, _CurrentReport.Name)
+                FindNode(_Node, _CurrentReport.ID.ToString)
             Next
         Else
             For Each _Node As TreeNode In TreeView.Nodes
@@ -326,14 +326,12 @@ NextReport:
         ' Both sides are upper-cased, so the match ignores case.
         Name = Name.ToUpper
         For Each _Node As TreeNode In Node.Nodes
-            If _Node.Text.ToUpper = Name Then
+            If _Node.Name.ToUpper = Name Then
                 _Node.EnsureVisible()
                 TreeView.SelectedNode = _Node
                 Exit Sub
             ElseIf _Node.Nodes.Count > 0 Then
-                For Each _SubNode As TreeNode In Node.Nodes
-                    FindNode(_SubNode, Name)
-                Next
+                FindNode(_Node, Name)
             End If
         Next
     End Sub
@@ -416,6 +414,7 @@ NextReport:
         Else
             sSQL = "select * from ae_apps order by appname"
         End If
+        _rs.Close()
         _rs = _AdoCon.Execute(sSQL) 'get apps
         While Not _rs.EOF
 
