@@ -12,6 +12,7 @@ Partial Public Class Explorer1
         ' the query runs.
         Application.DoEvents()
         If _CancelReport = True Then
+            pnlRunningReport.Visible = False
             Exit Sub
         End If
         Dim _Row As DataRow
@@ -119,6 +120,7 @@ Partial Public Class Explorer1
             If _CancelReport = True Then
                 _Recordset.Close()
                 Cursor = Cursors.Default
+                pnlRunningReport.Visible = False
                 Exit Sub
             End If
             _Row = ReportTable.Rows.Add()
@@ -144,7 +146,9 @@ Partial Public Class Explorer1
             If ReportTable.Rows.Count Mod 500 = 1 Then
                 GC.WaitForPendingFinalizers()
                 GC.Collect()
-            ElseIf ReportTable.Rows.Count = Int16.MaxValue - 1 Then
+                ' Lets a pending Cancel click set _CancelReport during long loads.
+                Application.DoEvents()
+            ElseIf ReportTable.Rows.Count = Int16.MaxValue - 1 AndAlso Not _Recordset.EOF Then
                 MsgBox("Cannot create full report. It contains more than " & Int16.MaxValue.ToString("#,##0") & " records.")
                 Exit While
             End If
