@@ -59,6 +59,7 @@ Partial Public Class Explorer1
         ' Builds the global and per-application permission lists for every alias before any user
         ' is processed, because user rows are merged from these lists.
         SQL = "select * from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als")
+        rsTemp.Close()
         rsTemp = _AdoCon.Execute(SQL)
         Do While Not rsTemp.EOF
             Dim groupname As String
@@ -130,12 +131,14 @@ Partial Public Class Explorer1
             rsTemp.MoveNext()
         Loop
         sql = "select count(*) from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login")
+        rsTemp.Close()
         rsTemp = _AdoCon.Execute(sql)
         ' One progress step per user plus one per alias, plus one more. For example, 3 aliases and
         ' 10 logins give a maximum of 14. Aliases only advance the bar when directory groups are
         ' used.
         pbGeneratingReport.Maximum = (ADsGroupNames.Count + (Long.Parse(rsTemp.Fields(0).Value)) + 1)
         sql = "select * from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login")
+        rsTemp.Close()
         rsTemp = _AdoCon.Execute(sql)
 
         Dim usrid As Long
@@ -165,7 +168,7 @@ Partial Public Class Explorer1
             End If
             tblRow.Item(1) = usrtext
 
-            SQL = "select * from ae_perms where appid=0 and usrid=" & usrid.ToString
+            SQL = "select * from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_perms", "ae_perms") & " where appid=0 and usrid=" & usrid.ToString
             rsAliases = _AdoCon.Execute(SQL)
             Dim allowed1 As Long
             Dim mask1 As Long
@@ -252,22 +255,23 @@ Partial Public Class Explorer1
                 ' With no per-application row for the user, the report row starts from the
                 ' combined global result and adds the groups' settings for this application.
                 If rsAliases.EOF Then
+                    rsAliases.Close()
                     Dim allowedPermissions_inner = allowedPermissions
                     Dim disallowedPermissions_inner = disallowedPermissions
                     For Each groupName In userGroups
 
                         If GroupPermissionAccess1.ContainsKey(groupName & "-" & AppName) Then
-                            allowedPermissions_inner = CombineStringArrays(allowedPermissions, RemoveItemsFromArray(RemoveItemsFromArray(GroupPermissionAccess1.Item(groupName & "-" & AppName), disallowedPermissions), disallowedPermissions_inner))
+                            allowedPermissions_inner = CombineStringArrays(allowedPermissions_inner, RemoveItemsFromArray(RemoveItemsFromArray(GroupPermissionAccess1.Item(groupName & "-" & AppName), disallowedPermissions), disallowedPermissions_inner))
                         End If
                         If GroupPermissionDisallowed1.ContainsKey(groupName & "-" & AppName) Then
-                            disallowedPermissions_inner = CombineStringArrays(disallowedPermissions, RemoveItemsFromArray(GroupPermissionDisallowed1.Item(groupName & "-" & AppName), allowedPermissions))
+                            disallowedPermissions_inner = CombineStringArrays(disallowedPermissions_inner, RemoveItemsFromArray(GroupPermissionDisallowed1.Item(groupName & "-" & AppName), allowedPermissions))
                         End If
                     Next
                     tblRow = OutputTable.Rows.Add()
                     usrid = CType(Long.Parse(rsTemp.Fields("usrid").Value), Long)
                     tblRow.Item(0) = usrid.ToString
                     tblRow.Item(1) = usrtext
-                    tblRow.Item(2) = IIf(allowedPermissions.Count = 41, "All", ArrayToString(allowedPermissions_inner, vbTab))
+                    tblRow.Item(2) = IIf(allowedPermissions_inner.Count = 41, "All", ArrayToString(allowedPermissions_inner, vbTab))
                     tblRow.Item(3) = ArrayToString(disallowedPermissions_inner, vbTab)
                     tblRow.Item(4) = rsTemp.Fields("licgroup").Value.ToString
                     tblRow.Item(5) = ArrayToString((userGroups.ToArray()), vbTab)
@@ -286,10 +290,10 @@ Partial Public Class Explorer1
                         For Each groupName In userGroups
 
                             If GroupPermissionAccess1.ContainsKey(groupName & "-" & AppName) Then
-                                allowedPermissions_inner = CombineStringArrays(allowedPermissions, RemoveItemsFromArray(RemoveItemsFromArray(GroupPermissionAccess1.Item(groupName & "-" & AppName), disallowedPermissions), disallowedPermissions_inner))
+                                allowedPermissions_inner = CombineStringArrays(allowedPermissions_inner, RemoveItemsFromArray(RemoveItemsFromArray(GroupPermissionAccess1.Item(groupName & "-" & AppName), disallowedPermissions), disallowedPermissions_inner))
                             End If
                             If GroupPermissionDisallowed1.ContainsKey(groupName & "-" & AppName) Then
-                                disallowedPermissions_inner = CombineStringArrays(disallowedPermissions, RemoveItemsFromArray(GroupPermissionDisallowed1.Item(groupName & "-" & AppName), allowedPermissions))
+                                disallowedPermissions_inner = CombineStringArrays(disallowedPermissions_inner, RemoveItemsFromArray(GroupPermissionDisallowed1.Item(groupName & "-" & AppName), allowedPermissions))
                             End If
                         Next
                         tblRow = OutputTable.Rows.Add()
@@ -307,6 +311,7 @@ Partial Public Class Explorer1
                 End If
                 rsApps.MoveNext()
             Loop
+            rsApps.Close()
 
             pbGeneratingReport.Value = pbGeneratingReport.Value + 1
             rsTemp.MoveNext()
@@ -360,7 +365,7 @@ Partial Public Class Explorer1
                             Dim allowedPermissions_inner = adsGroupPermissionsAccess1
                             Dim disallowedPermissions_inner = adsGroupPermissionsDisallowed1
 
-                            For Each appGroupName In ADsGroupNames
+                            For Each appGroupName In New String() {groupname}
                                 If GroupPermissionAccess1.ContainsKey(appGroupName & "-" & appName) Then
                                     allowedPermissions_inner = CombineStringArrays(adsGroupPermissionsAccess1, RemoveItemsFromArray(RemoveItemsFromArray(GroupPermissionAccess1.Item(appGroupName & "-" & appName), adsGroupPermissionsDisallowed1), disallowedPermissions_inner))
                                 End If
@@ -373,13 +378,14 @@ Partial Public Class Explorer1
                             usrid = 0
                             tblRow.Item(0) = usrid.ToString
                             tblRow.Item(1) = strUsername
-                            tblRow.Item(2) = IIf(adsGroupPermissionsAccess1.Count = 41, "All", ArrayToString(allowedPermissions_inner, vbTab))
+                            tblRow.Item(2) = IIf(allowedPermissions_inner.Count = 41, "All", ArrayToString(allowedPermissions_inner, vbTab))
                             tblRow.Item(3) = ArrayToString(disallowedPermissions_inner, vbTab)
                             tblRow.Item(4) = ""
                             tblRow.Item(5) = groupname
                             tblRow.Item(6) = appName
                             rsApps.MoveNext()
                         Loop
+                        rsApps.Close()
                     Next
                 End If
                 pbGeneratingReport.Value = pbGeneratingReport.Value + 1
@@ -404,7 +410,9 @@ Partial Public Class Explorer1
             MsgBox("The report definition file [" & ReportFilename & "] could not be found. Generic version will be used for now.")
         End If
 
-        ReportViewer1.LocalReport.LoadReportDefinition(New StreamReader(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & ReportFilename))
+        Using reportReader As New StreamReader(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & ReportFilename)
+            ReportViewer1.LocalReport.LoadReportDefinition(reportReader)
+        End Using
         ' This name must match the dataset name declared inside the .rdlc file, or the report
         ' cannot bind to its data.
         myRDS = New ReportDataSource("Database1DataSet_UserPermissions")
