@@ -63,7 +63,7 @@ Partial Public Class Explorer1
         Dim lReportTimeSpanForReport As Long = Math.Abs(DateDiff(DateInterval.Hour, _Report.StartDate, _Report.EndDate))
         Dim lDaysToShowOnReportStage1 As Long = lReportTimeSpanForReport / 24
         pbGeneratingReport.Value = 0
-        pbGeneratingReport.Maximum = lReportTimeSpanForReport
+        pbGeneratingReport.Maximum = lReportTimeSpanForReport + 1
 
         SQLQuery = "SELECT EventID, tsstamp, wsname, docid, atdesc, usrid, appid from "
         If _DbScheme.Length > 0 Then
@@ -100,9 +100,11 @@ Partial Public Class Explorer1
                     objnewrow.Item(5) = _UserIdsToName(_ADO_Recordset.Fields.Item(5).Value.ToString)
                     objnewrow.Item(6) = _AppIDsToName(_ADO_Recordset.Fields.Item(6).Value.ToString)
                     _ADO_Recordset.MoveNext()
+                    Application.DoEvents()
                     ' Cancelling returns before ShowReport, so nothing from this run is displayed.
                     If _CancelReport Then
                         _ADO_Recordset.Close()
+                        pnlRunningReport.Visible = False
                         Exit Sub
                     End If
                     ' Forces a collection on rows 1, 501, 1001 and so on, because Mod 500 = 1 also
@@ -115,6 +117,7 @@ Partial Public Class Explorer1
                     MsgBox("Failed to generate full report. Error = " & ex.Message)
                     _CancelReport = True
                     _ADO_Recordset.Close()
+                    pnlRunningReport.Visible = False
                     GC.WaitForPendingFinalizers()
                     GC.Collect()
                     Exit Sub
@@ -122,7 +125,7 @@ Partial Public Class Explorer1
                 ReportPtr += 1
                 ' Stops after 32,766 rows so the Short counter cannot overflow. Exit Do still
                 ' falls through to ShowReport, so the rows gathered so far are shown.
-                If ReportPtr = Short.MaxValue - 1 Then
+                If ReportPtr = Short.MaxValue - 1 AndAlso Not _ADO_Recordset.EOF Then
                     MsgBox("Full Report not Available. There are over " & Short.MaxValue.ToString("#,##0") & " events listed on this report.")
                     _CancelReport = True
                     GC.WaitForPendingFinalizers()
@@ -192,7 +195,9 @@ Partial Public Class Explorer1
             Report_File = "generic.rdlc"
         End If
 
-        ReportViewer1.LocalReport.LoadReportDefinition(New StreamReader(ReportFilePath.TrimEnd("\") & "\reports\" & Report_File))
+        Using DefinitionReader As New StreamReader(ReportFilePath.TrimEnd("\") & "\reports\" & Report_File)
+            ReportViewer1.LocalReport.LoadReportDefinition(DefinitionReader)
+        End Using
         ' This name must match the dataset name used inside every .rdlc file, or the report finds
         ' no data.
         New_RDLC = New ReportDataSource("Database1DataSet_Query1")
@@ -229,7 +234,7 @@ Partial Public Class Explorer1
             pbGeneratingReport.Value += 1
             Application.DoEvents()
             ' DoEvents above lets a Cancel click through, so cancelling is noticed once per hour.
-            If _CancelReport Then Exit Sub
+            If _CancelReport Then pnlRunningReport.Visible = False : Exit Sub
 
             If _DbType = DBTypes.Access Then 'Using MS Access
                 If _DbScheme.Length > 0 Then
@@ -260,6 +265,7 @@ Partial Public Class Explorer1
                     _ADO_Recordset.MoveNext()
                     If _CancelReport Then
                         _ADO_Recordset.Close()
+                        pnlRunningReport.Visible = False
                         Exit Sub
                     End If
                 Loop
@@ -296,6 +302,7 @@ Partial Public Class Explorer1
                 Application.DoEvents()
                 If _CancelReport Then
                     _ADO_Recordset.Close()
+                    pnlRunningReport.Visible = False
                     Exit Sub
                 End If
                 objnewrow = MyTable2.Rows.Add
@@ -305,6 +312,7 @@ Partial Public Class Explorer1
             Loop
         End If
 
+        _ADO_Recordset.Close()
         ShowReportGraph(MyTable2)
         PrintPreviewToolStripMenuItem.Enabled = True
         PrintToolStripMenuItem.Enabled = True
@@ -416,6 +424,7 @@ Partial Public Class Explorer1
 
     Private Sub TreeView_DoubleClick(sender As Object, e As System.EventArgs) Handles TreeView.DoubleClick
         ' Nodes named "F" only expand, and every other node loads the list view.
+        If TreeView.SelectedNode Is Nothing Then Exit Sub
         If TreeView.SelectedNode.Name = "F" Then
             TreeView.SelectedNode.Expand()
         Else
