@@ -11,7 +11,7 @@ Partial Public Class Explorer1
     ''' confirms.
     ''' </summary>
     Private Function ShowReportProperties(ByRef tmpReport As ReportData) As Boolean
-        Dim dlgProps As New frmReportProperties
+        Using dlgProps As New frmReportProperties
 
         'Populate our filters
         For Each s As String In _UserNamesToId.Keys
@@ -130,6 +130,8 @@ Partial Public Class Explorer1
             tmpReport.ShowDetails = dlgProps.optShowTable.Checked
             tmpReport.ShowGraph = dlgProps.optShowChart.Checked
             tmpReport.ShowReport = dlgProps.optAsReport.Checked
+            tmpReport.XDataItem = dlgProps.txtXDataItem.Text
+            tmpReport.YDateItem = dlgProps.txtYDateItem.Text
 
             ' "All" is stored as Nothing, not an empty list, and SaveReports writes it as the
             ' "Include All" marker.
@@ -210,6 +212,7 @@ Partial Public Class Explorer1
             'Canceled 
             Return False
         End If
+        End Using
 
     End Function
 
@@ -219,12 +222,12 @@ Partial Public Class Explorer1
 
         For i As Int16 = 0 To _Reports.Count - 1
             Dim DBItem As ReportData = _Reports(i)
-            If DBItem.Name = Me.TreeView.SelectedNode.Text Then
+            If DBItem.ID.ToString = Me.TreeView.SelectedNode.Name Then
                 ' DBItem is passed ByRef and edited in place. HoldItem keeps the unedited value so
                 ' the old entry can be found and removed. The edited report then goes to the end
                 ' of the list.
                 Dim HoldItem As ReportData = DBItem
-                ' On Cancel the loop goes on, and any later report with the same name is offered
+                ' On Cancel the loop goes on, and any later report with the same ID is offered
                 ' next.
                 If Me.ShowReportProperties(DBItem) Then
                     Me._Reports.Remove(HoldItem)
