@@ -247,6 +247,9 @@ Partial Public Class Explorer1
     Private Sub TreeView_ItemDrag(sender As Object, e As System.Windows.Forms.ItemDragEventArgs) Handles TreeView.ItemDrag
         Dim _System As Boolean = False
         Dim Dragnode As TreeNode = e.Item
+        If Dragnode.Text = "Built In Reports" Then
+            _System = True
+        End If
 
         If Not Dragnode.Parent Is Nothing Then
             ' Walks up to the root. If any ancestor is "Built In Reports", the drag never starts,
@@ -301,7 +304,8 @@ Partial Public Class Explorer1
                 ' not the dragged node or a descendant of the dragged node.  
 
 
-                If Not TargetNode.TreeView Is Draggednode _
+                If Not TargetNode Is Draggednode _
+                        AndAlso Not ContainsNode(Draggednode, TargetNode) _
                         AndAlso TargetNode.Name.StartsWith("F") Then
 
                     ' If it is not a descendant, then move the  
@@ -313,13 +317,27 @@ Partial Public Class Explorer1
                     ' The clone goes into the target first, because a node cannot have two
                     ' parents. The original is then removed. Its Text stays readable for the
                     ' lookup below.
+                    Dim _OldPath As String = Draggednode.FullPath
                     Draggednode.Remove()
 
-
+                    If Draggednode.Name = "F" Then
+                        Dim _Moved As New List(Of ReportData)
+                        For Each _Report In _Reports
+                            If _Report.TreeFolder = _OldPath OrElse (Not _Report.TreeFolder Is Nothing AndAlso _Report.TreeFolder.StartsWith(_OldPath & TreeView.PathSeparator)) Then
+                                _Moved.Add(_Report)
+                            End If
+                        Next
+                        For Each _Report In _Moved
+                            _Reports.Remove(_Report)
+                            _Report.TreeFolder = TargetNode.FullPath & TreeView.PathSeparator & Draggednode.Text & _Report.TreeFolder.Substring(_OldPath.Length)
+                            _Reports.Add(_Report)
+                        Next
+                        SaveReports()
+                    Else
                     For Each _Report In _Reports
-                        ' Reports are matched by name, not ID, and only the first report with that
-                        ' name is moved.
-                        If _Report.Name = Draggednode.Text Then
+                        ' Reports are matched by ID (the key), and only the first report with that
+                        ' ID is moved.
+                        If _Report.ID.ToString = Draggednode.Name Then
 
                             ' Removing and re-adding moves the report to the end of the list.
                             _Reports.Remove(_Report)
@@ -333,6 +351,7 @@ Partial Public Class Explorer1
                             Exit For
                         End If
                     Next
+                    End If
                 Else
                 End If
             End If
@@ -344,6 +363,12 @@ Partial Public Class Explorer1
         End Try
     End Sub
 
+
+    Private Function ContainsNode(node1 As TreeNode, node2 As TreeNode) As Boolean
+        If node2.Parent Is Nothing Then Return False
+        If node2.Parent Is node1 Then Return True
+        Return ContainsNode(node1, node2.Parent)
+    End Function
 
     Private Sub TreeView_DragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles TreeView.DragOver
         ' Retrieve the node at the drop location.  
