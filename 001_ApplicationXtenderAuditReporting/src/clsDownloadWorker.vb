@@ -104,12 +104,12 @@ Public Class clsDownloadWorker
 
 
     ''' <summary>
-    ''' Fraction of the size read so far, e.g. 2048 of 8192 bytes gives 0.25. A zero size returns 0
-    ''' instead of dividing by zero.
+    ''' Fraction of the size read so far, e.g. 2048 of 8192 bytes gives 0.25. A zero or unknown (-1)
+    ''' size returns 0 instead of dividing by zero or going negative.
     ''' </summary>
     Public ReadOnly Property Progress() As Double
         Get
-            If _size = 0 Then
+            If _size <= 0 Then
                 Return 0
             End If
             Return mRead / _size
@@ -161,6 +161,9 @@ Public Class clsDownloadWorker
 
 
 
+        Dim DataStream As IO.Stream = Nothing
+        Dim fstr As IO.FileStream = Nothing
+
         Try
             ChangeStatus(DownLoadStatus.Connecting)
 
@@ -177,10 +180,10 @@ Public Class clsDownloadWorker
             _size = wr.ContentLength
             ChangeStatus(DownLoadStatus.Connected)
 
-            Dim DataStream As IO.Stream = wr.GetResponseStream()
+            DataStream = wr.GetResponseStream()
 
             ' FileMode.Create overwrites any existing file at this path.
-            Dim fstr As New IO.FileStream(_destPath, IO.FileMode.Create)
+            fstr = New IO.FileStream(_destPath, IO.FileMode.Create)
 
             Dim buffer(4095) As Byte
             Dim bytesRead As Integer
@@ -207,6 +210,16 @@ Public Class clsDownloadWorker
 
         Catch ex As Exception
             _errorDescription = ex.Message
+            ' Each close has its own Try: after a disk-full error fstr.Close flushes again and can
+            ' throw, which must not skip the other close or the status change.
+            Try
+                If fstr IsNot Nothing Then fstr.Close()
+            Catch
+            End Try
+            Try
+                If DataStream IsNot Nothing Then DataStream.Close()
+            Catch
+            End Try
             ChangeStatus(DownLoadStatus.ErrorOccured)
         End Try
 
