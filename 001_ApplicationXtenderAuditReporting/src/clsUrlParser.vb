@@ -24,7 +24,7 @@ Public Class clsUrlParser
             Err.Raise(10001, "Url Parse Class", "Cannot get page html from empty url string")
             Return ""
         Else
-            i = InStr(8, URL, "/")
+            i = InStr(InStr(URL, "://") + 3, URL, "/")
             If i = 0 Then
                 CurrentDomain = URL
             Else
@@ -39,7 +39,7 @@ Public Class clsUrlParser
             Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(URL)
             ' Seconds to milliseconds, so the default 5 gives 5000.
             request.Timeout = TimeoutSeconds * 1000
-            Dim response As System.Net.WebResponse = request.GetResponse()
+            Using response As System.Net.WebResponse = request.GetResponse()
             ' Lets the form process pending messages between blocking network steps.
             Application.DoEvents()
             Dim data As System.IO.Stream = response.GetResponseStream()
@@ -52,6 +52,7 @@ Public Class clsUrlParser
                 response.Close()
             End If
             Return html
+            End Using
         Catch
             Return ""
         End Try
@@ -96,7 +97,7 @@ Public Class clsUrlParser
             SplitUrl(strUrl, strTitleAndAnchor, strUrl, strTitleAndAnchor)
 
             If Left(strUrl, 3).ToLower = "ttp" Then
-                If MsgBox("Need to debug error in [ParseUrls]. Do you wish to now?", vbYesNo) = vbRetry Then
+                If MsgBox("Need to debug error in [ParseUrls]. Do you wish to now?", vbYesNo) = vbYes Then
                     Stop
                 End If
             End If
@@ -125,10 +126,17 @@ Public Class clsUrlParser
                         strUrl = Left(strRelativePath, lSlash) & "/" & Right(strUrl, strUrl.Length - 3)
                     Else
                         If Left(strUrl, 1) = "/" Then
-                            strUrl = strRelativePath & strUrl
+                            ' The first '/' after "://" ends the domain, for http and https alike.
+                            lSlash = InStr(strRelativePath, "://")
+                            If lSlash > 0 Then lSlash = InStr(CInt(lSlash) + 3, strRelativePath, "/")
+                            If lSlash = 0 Then
+                                strUrl = strRelativePath & strUrl
+                            Else
+                                strUrl = Left(strRelativePath, lSlash - 1) & strUrl
+                            End If
                         Else
                             ' Addresses containing "://" are kept unchanged.
-                            If InStr(strUrl, "://") = 0 Then
+                            If InStr(strUrl, "://") = 0 And UCase(Left(strUrl, 7)) <> "MAILTO:" Then
 
                                 If Left(strUrl, 1) = "/" Or Right(strRelativePath, 1) = "/" Then
                                     strUrl = strRelativePath & strUrl
@@ -180,6 +188,15 @@ Public Class clsUrlParser
                     If UCase(Left(strUrl, 7)) = "MAILTO:" Then
                         strUrl = ""
                     End If
+                Else
+                    If UCase(Left(strUrl, 7)) = "MAILTO:" Then
+                        KnownEmails(KnownEmailCount) = Mid(strUrl, 8)
+                        KnownEmailCount = KnownEmailCount + 1
+                        If KnownEmailCount = UBound(KnownEmails) Then
+                            ReDim Preserve KnownEmails(KnownEmailCount + InitialArraySize)
+                        End If
+                        strUrl = ""
+                    End If
                 End If
 
                 If strUrl <> "" Then 'found one internal url
@@ -200,6 +217,7 @@ Public Class clsUrlParser
             regg = regg.NextMatch() 'NextMatch
         End While
 
+        ParseUrls = True
         Exit Function
 Err_Handler:
         Resume Next
