@@ -82,7 +82,7 @@ Partial Public Class frmAxUtils
                 rsTemp = modMain._AdoCon.Execute(tmpText)
                 While rsTemp.EOF = False
                     tmpText = CStr(rsTemp.Fields("usrid").Value) & ":" & CStr(rsTemp.Fields("keyid1").Value)
-                    tmpText = tmpText & ": " & Trim(CStr(rsTemp.Fields("appnam").Value)) & " - " & Trim(CStr(rsTemp.Fields("usrnam").Value))
+                    tmpText = tmpText & ": " & Trim(CStr(rsTemp.Fields("appname").Value)) & " - " & Trim(CStr(rsTemp.Fields("usrnam").Value))
                     lstLocks.Items.Add(tmpText)
                     rsTemp.MoveNext()
                 End While
@@ -228,7 +228,7 @@ Partial Public Class frmAxUtils
                                     tmpText = tmpText & "'"
                                     modMain._AdoCon.Execute(tmpText)
                                 ElseIf intDisplayID > -1 Then 'Field exists but is not to be altered
-                                    lvSubItem = New System.Windows.Forms.ListViewItem.ListViewSubItem(lvItem, Trim(CStr(rsField.Value)))
+                                    lvSubItem = New System.Windows.Forms.ListViewItem.ListViewSubItem(lvItem, Trim(Convert.ToString(rsField.Value)))
                                     lvItem.SubItems.Add(lvSubItem)
                                 End If
                             Next rsField
@@ -236,15 +236,24 @@ Partial Public Class frmAxUtils
                             ' This counts every row returned by the select, and that count is the
                             ' number reported as updated.
                             lngCount = lngCount + 1
+                            System.Windows.Forms.Application.DoEvents()
                         End While
+                        rsTemp.Close()
+                        rsTemp = Nothing
                         MsgBox("There where " & Format(lngCount, "#,##0") & " records updated.")
                     End If
                 Else 'Begin processing for regular expressions, which can't use the db
+                    Try
+                        System.Text.RegularExpressions.Regex.Match("", txtFindReplace_SearchString.Text)
+                    Catch ex As Exception
+                        MsgBox("Sorry, but there was an error with your search criteria. Please fix this. Error: " & ex.Message)
+                        GoTo exit_here
+                    End Try
                     tmpText = "select count(*) from ae_dt" & colAppNames.Item(txtApplication.Text)
                     Try
                         rsTemp = modMain._AdoCon.Execute(tmpText)
                     Catch ex As Exception
-                        MsgBox("There are no documents in the selected application.")
+                        MsgBox("There was an error reading the selected application. Error: " & ex.Message)
                         GoTo exit_here
                     End Try
                     lngCount = CLng(rsTemp.Fields(0).Value)
@@ -273,7 +282,7 @@ Partial Public Class frmAxUtils
                                     intDisplayID = CInt(rsField.Name.Substring(5))
                                 End If
                                 If intDisplayID = intVarID Then
-                                    tmpText = CStr(rsField.Value)
+                                    tmpText = Convert.ToString(rsField.Value)
                                     ' The pattern is the user's text. It is case-sensitive unless
                                     ' it sets an inline option, and the replacement can use group
                                     ' references such as $1.
@@ -287,7 +296,7 @@ Partial Public Class frmAxUtils
                                         tmpText = tmpText & "='" & tmpNewText.Replace("'", "''")
                                         tmpText = tmpText & "' where docid=" & CStr(rsTemp.Fields("docid").Value)
                                         tmpText = tmpText & " and field" & colFieldNames.Item(lstField.Text)
-                                        tmpText = tmpText & " like '" & CStr(rsField.Value).Replace("'", "''")
+                                        tmpText = tmpText & " like '" & Convert.ToString(rsField.Value).Replace("'", "''")
                                         tmpText = tmpText & "'"
                                         modMain._AdoCon.Execute(tmpText)
                                         lngCounter = lngCounter + 1
@@ -297,7 +306,10 @@ Partial Public Class frmAxUtils
                             rsTemp.MoveNext()
                             lngCount = lngCount + 1
                             pbFindReplace.Value = CInt(lngCount)
+                            System.Windows.Forms.Application.DoEvents()
                         End While
+                        rsTemp.Close()
+                        rsTemp = Nothing
                         MsgBox("There where " & Format(lngCounter, "#,##0") & " records updated.")
                     End If
                 End If
