@@ -145,7 +145,7 @@ Partial Public Class frmAxUtils
                         sbItem.Font = New Drawing.Font(sbItem.Font, Drawing.FontStyle.Bold)
                         itmReplaceDoc.SubItems.Add(sbItem)
                     ElseIf intFieldCount > -1 Then
-                        sbItem = New ListViewItem.ListViewSubItem(itmReplaceDoc, Trim(fldFieldValue.Value))
+                        sbItem = New ListViewItem.ListViewSubItem(itmReplaceDoc, Trim(If(IsDBNull(fldFieldValue.Value), "", CStr(fldFieldValue.Value))))
                         itmReplaceDoc.SubItems.Add(sbItem)
                     End If
                 Next
@@ -158,6 +158,8 @@ Partial Public Class frmAxUtils
                 ' bLoopFlag can change while rows are read.
                 Application.DoEvents()
             End While
+            recSearchResults.Close()
+            recSearchResults = Nothing
 
             MsgBox("There where " & lngReplaceCount.ToString("#,##0") & " replaces found.")
         Else 'for regular expressions
@@ -166,6 +168,7 @@ Partial Public Class frmAxUtils
             strCommandText = "select count(*) from ae_dt" & modMain.colAppNames.Item(txtApplication.Text)
 
             Try
+                System.Text.RegularExpressions.Regex.Match("", Me.txtFindReplace_SearchString.Text)
                 recSearchResults = _AdoCon.Execute(strCommandText)
             Catch ex As Exception
                 MsgBox("Sorry, but there was an error with your search criteria. Please fix this." _
@@ -215,7 +218,7 @@ Partial Public Class frmAxUtils
                     End If
                     If intFieldCount = intFieldNum Then
                         'perform activetext replacement
-                        strNewValue = fldFieldValue.Value
+                        strNewValue = If(IsDBNull(fldFieldValue.Value), "", CStr(fldFieldValue.Value))
                         strResults = System.Text.RegularExpressions.Regex.Replace(strNewValue, Me.txtFindReplace_SearchString.Text, Me.txtFindReplace_ReplaceValue.Text)
                         sbItem = New ListViewItem.ListViewSubItem(itmReplaceDoc, strResults)
                         ' Only rows whose value actually changed are counted and highlighted.
@@ -226,7 +229,7 @@ Partial Public Class frmAxUtils
                         End If
                         itmReplaceDoc.SubItems.Add(sbItem)
                     ElseIf intFieldCount > -1 Then
-                        sbItem = New ListViewItem.ListViewSubItem(itmReplaceDoc, Trim(fldFieldValue.Value))
+                        sbItem = New ListViewItem.ListViewSubItem(itmReplaceDoc, Trim(If(IsDBNull(fldFieldValue.Value), "", CStr(fldFieldValue.Value))))
                         itmReplaceDoc.SubItems.Add(sbItem)
                     End If
                 Next
@@ -238,6 +241,8 @@ Partial Public Class frmAxUtils
                 Application.DoEvents()
             End While
 
+            recSearchResults.Close()
+            recSearchResults = Nothing
             MsgBox("There where " & lngReplaceCount.ToString("#,##0") & " replaces found.")
         End If
 
@@ -323,6 +328,8 @@ MoveResultsToListBox:
         ' The progress range is three times the whole table's row count. For 400 rows Maximum is
         ' 1200.
         Me.pbDeleteDocuments.Maximum = rstGetObjectIds.Fields(0).Value * 3
+        rstGetObjectIds.Close()
+        rstGetObjectIds = Nothing
 
         strCommand = "select * from ae_dl" & modMain.colAppNames.Item(txtApplication.Text)
         strCriteria = " where docid in("
@@ -333,6 +340,16 @@ MoveResultsToListBox:
                 strCriteria = strCriteria & lngDocId & ","
             End If
         Next
+        If strCriteria.EndsWith("(") Then
+            MsgBox("There are no valid document IDs to delete.")
+            Me.Cursor = Cursors.Default
+            cmdNext.Enabled = True
+            cmdBack.Enabled = True
+            cmdNewTask.Enabled = True
+            Me.pbDeleteDocuments.Visible = False
+            Me.pnlDeleteDocsBasedOnId.Enabled = True
+            Exit Sub
+        End If
         strCriteria = strCriteria.TrimEnd(","c) & ")"
         ' The ae_dl rows must be read here, before they are deleted below, because they are the
         ' only source of the objectid and pathid for each stored file.
@@ -372,6 +389,8 @@ MoveResultsToListBox:
                 rstGetObjectIds.MoveNext()
             End While
         End If
+        rstGetObjectIds.Close()
+        rstGetObjectIds = Nothing
         Me.pbDeleteDocuments.Value = 1
 
         ' The same criteria are reused so that both tables lose exactly the same docids.
