@@ -387,6 +387,9 @@ Partial Public Class frmAxUtils
 
                     rsTemp.Close()
                 Catch ex As Exception
+                    Dim strError As String = "Could not check DocID " & CStr(lngDocID) & ". Error: " & ex.Message & vbNewLine & vbNewLine
+                    Print(intFileNum, strError)
+                    txtMissingDocsReport.AppendText(strError)
                     Application.DoEvents()
                 Finally
                     If Not (rsTemp Is Nothing) Then
@@ -452,6 +455,9 @@ Partial Public Class frmAxUtils
 
                     rsTemp.Close()
                 Catch ex As Exception
+                    Dim strError As String = "Could not check DocID " & CStr(lngDocID) & ". Error: " & ex.Message & vbNewLine & vbNewLine
+                    Print(intFileNum, strError)
+                    txtMissingDocsReport.AppendText(strError)
                     Application.DoEvents()
                 Finally
                     If Not (rsTemp Is Nothing) Then
@@ -475,6 +481,13 @@ Partial Public Class frmAxUtils
             MsgBox("Failed to run process. Error: " & ex.Message & ". Stack: " & ex.StackTrace)
             Application.DoEvents()
         End Try
+
+        If Not rsAppRecords Is Nothing Then
+            If Not rsAppRecords.State = ADODB.ObjectStateEnum.adStateClosed Then
+                rsAppRecords.Close()
+            End If
+            rsAppRecords = Nothing
+        End If
 
         ' This runs whether or not the check failed, so the log file is always released and the
         ' controls re-enabled.
