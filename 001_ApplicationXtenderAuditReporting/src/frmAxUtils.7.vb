@@ -94,10 +94,10 @@ Partial Public Class frmAxUtils
                         ' parses to 5 and is widened too, while a four-digit year is kept as is.
                         If lngNvs.ToString.Length <= 2 Then lngNvs = Fix2DigitYear(lngNvs)
 
-                        ' Day and month are only checked against 1..31 and 1..12. A day past the
-                        ' month's end, such as 31 April, makes New Date raise, which also ends the
-                        ' run through the Catch below.
-                        FieldValid = (liDay > 0 And liDay < 32) And (liMonth > 0 And liMonth < 13)
+                        ' Day and month are checked against 1..31 and 1..12, and the day is then
+                        ' checked against the length of that month, so a date such as 31 April
+                        ' is skipped.
+                        FieldValid = (liDay > 0 And liDay < 32) And (liMonth > 0 And liMonth < 13) AndAlso liDay <= Date.DaysInMonth(lngNvs, liMonth)
 
                         If FieldValid Then
 
@@ -436,6 +436,7 @@ Partial Public Class frmAxUtils
                 blnDlSplit = True
             Catch ex2 As Exception
                 MsgBox("Could not locate the DL table for application [" & strAppName & "]. Can not scan this application")
+                IsRunningFileDateImporter = False
                 GoTo FinishProcessing
             End Try
         End Try
@@ -652,8 +653,8 @@ FinishProcessing:
         cmdNext.Enabled = True
         Me.Cursor = Cursors.Default
 
-        ' The flag is false here only if the Cancel click cleared it, so this picks the completed
-        ' or canceled message.
+        ' The flag is false here only if the Cancel click cleared it or no page table was found,
+        ' so this picks the completed or canceled message.
         If IsRunningFileDateImporter Then
             MsgBox("The update of your index field [" & lstField.Text & "] with the file date has completed. " & lngOverallCount.ToString("#,##0") & " documents have been modified")
         Else
