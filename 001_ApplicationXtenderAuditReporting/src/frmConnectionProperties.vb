@@ -131,6 +131,7 @@ Public Class frmConnectionProperties
 ' Any failure lands here, including a failed Open.
 ErrorTrap:
         MsgBox("Failed to optain list of databases on specified server." & vbCrLf & "Error: " & Err.Description)
+        If adoCon.State <> 0 Then adoCon.Close()
         Me.Enabled = True
         Me.Cursor = Cursors.Default
 
@@ -138,6 +139,15 @@ ErrorTrap:
     End Sub
 
     Private Sub lstDriver_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstDriver.SelectedIndexChanged
+        ' Cleared so a new driver never offers the previous driver's names; the drop-down queries
+        ' again only while the list is empty.
+        txtDBase.Items.Clear()
+        Button1.Enabled = True
+        txtServer.Enabled = True
+        txtDBase.Enabled = True
+        txtScheme.Enabled = True
+        txtUserId.Enabled = True
+        txtPassword.Enabled = True
         If lstDriver.Text = "Flat File" Then
             Button1.Visible = True
             txtDBase.Enabled = False
@@ -152,8 +162,6 @@ ErrorTrap:
             txtServer.Enabled = False
 
             Dim reg As Microsoft.Win32.RegistryKey
-            ' Cleared so switching to DSN replaces any earlier names.
-            txtDBase.Items.Clear()
             Try
                 ' Each hive is read in its own Try, so one failure still leaves the other's names.
                 ' A missing key returns Nothing and the exception is reported.
@@ -162,6 +170,7 @@ ErrorTrap:
                 For Each value As String In arrValue
                     txtDBase.Items.Add(value)
                 Next
+                reg.Close()
             Catch ex As Exception
                 MsgBox("Failed to get a list of system DSN names from the system. Error = " & ex.Message)
             End Try
@@ -174,6 +183,7 @@ ErrorTrap:
                 For Each value As String In arrValue
                     txtDBase.Items.Add(value)
                 Next
+                reg.Close()
             Catch ex As Exception
                 MsgBox("Failed to get a list of user DSN names from the system. Error = " & ex.Message)
             End Try
@@ -267,7 +277,9 @@ ErrorTrap:
     Private Sub cmdModify_Click(sender As System.Object, e As System.EventArgs) Handles cmdModify.Click
         ' Cleared first so a failed lookup leaves none of the previous profile's values.
         lstDriver.Text = ""
+        txtDBase.Items.Clear()
         txtDBase.Text = ""
+        txtScheme.Text = ""
         txtPassword.Text = ""
         txtUserId.Text = ""
         txtServer.Text = ""
@@ -282,6 +294,7 @@ ErrorTrap:
             txtPassword.Text = adoCon.Password
             txtUserId.Text = adoCon.User
             txtServer.Text = adoCon.Server
+            txtScheme.Text = adoCon.Scheme
             ' The list must be filled before setting Text, because a DropDownList combo only takes
             ' listed text.
             txtDBase_DropDown(sender, e)
