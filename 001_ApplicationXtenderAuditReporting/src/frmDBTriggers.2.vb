@@ -50,15 +50,18 @@ Partial Public Class frmDBTriggers
     ''' </summary>
     Private Sub UpdateDbase()
         Dim added As Boolean = False
+        Dim failedApps As New List(Of Integer)
         Dim SQLStr As String = "select * from ae_pid"
 
         ' Any row in ae_pid counts as a signed-in user. The run then stops before any table is
         ' created or any flag is written.
         Dim rp As Recordset = _DBCon.Execute(SQLStr)
         If Not rp.EOF Then
+            rp.Close()
             MsgBox("There appears to be users in the system. Please ensure all users are out of the system before continuing.", MsgBoxStyle.Critical, "System in Use")
             Exit Sub
         End If
+        rp.Close()
 
         'Ensure the tables are created before rows can be added to them
         CreateIMConfigTable()
@@ -135,17 +138,6 @@ Partial Public Class frmDBTriggers
                     End If
                 End If
 
-                If Not Xx.WorkflowEnabled Then
-                    If Xx.HadWorkflow Then
-                        DisableWorkflowOnApp(Xx.AppID)
-                    End If
-                Else
-                    If Not Xx.HadWorkflow Then
-                        EnableWorkflowOnApp(Xx.AppID)
-                    End If
-                End If
-
-
                 'Create the last accessed trigger
                 If Xx.OldAccessedDateField <> Xx.AccessedDateField Then
                     Try
@@ -185,9 +177,11 @@ Partial Public Class frmDBTriggers
                     End If
                 End If
             Catch ex As Exception
-                ' The error is reported and the loop carries on, so the flags row below is still
-                ' rewritten for this app.
+                ' Only the date-field block reaches here: each feature routine above handles its own
+                ' errors. The flags row below is still rewritten; this app's date-field triggers are
+                ' tried again on the next OK.
                 MsgBox("Failed to apply database settings for App [" & AppIDsToName(Xx.AppID.ToString()) & "] (" & Xx.AppID.ToString & "). Description=" & ex.Message)
+                failedApps.Add(Xx.AppID)
             End Try
 
             'Reset IMAppFlags table
@@ -226,14 +220,16 @@ Partial Public Class frmDBTriggers
 
         Dim NewAppSettings As New List(Of AppSetting)
         ' The current values become the "had" and "old" baseline, so the next Apply compares only
-        ' against later edits.
+        ' against later edits. Apps whose date-field triggers failed keep their old date fields.
         For Each Xx As AppSetting In AppSettings
             Xx.HadChecksumMonitoring = Xx.FileChecksumMonitoring
             Xx.HadDeleteAudititing = Xx.EnableDeleteAuditing
             Xx.HadIndexAuditing = Xx.EnableIndexAuditing
             Xx.HadRetention = Xx.RetentionEnabled
-            Xx.OldAccessedDateField = Xx.AccessedDateField
-            Xx.OldModifiedDateField = Xx.ModifyDateField
+            If Not failedApps.Contains(Xx.AppID) Then
+                Xx.OldAccessedDateField = Xx.AccessedDateField
+                Xx.OldModifiedDateField = Xx.ModifyDateField
+            End If
             Xx.HadWorkflow = Xx.WorkflowEnabled
             NewAppSettings.Add(Xx)
         Next
@@ -243,8 +239,10 @@ Partial Public Class frmDBTriggers
         For Each Xx As AppSetting In NewAppSettings
             AppSettings.Add(Xx, Xx.AppID.ToString)
         Next
-        ' Cleared so the next Apply does nothing until the user changes an app again.
+        ' Cleared so the next Apply does nothing until the user changes an app again, except for
+        ' apps whose date-field triggers failed, which are tried again.
         ModifiedAppIds.Clear()
+        ModifiedAppIds.AddRange(failedApps)
 
         If Not added Then
             MsgBox("Modifications to database are complete.")
