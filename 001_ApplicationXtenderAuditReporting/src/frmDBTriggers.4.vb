@@ -17,6 +17,7 @@ Partial Public Class frmDBTriggers
         CheckBox2.Checked = False
         optEnableWorkflow.Checked = False
         optEnableRetention.Checked = False
+        optEnableFileChecksum.Checked = False
         optEnableLastAccessedTrigger.Checked = False
         optEnableModifiedFieldTrigger.Checked = False
 
@@ -34,6 +35,7 @@ Partial Public Class frmDBTriggers
         optEnableModifiedFieldTrigger.Enabled = False
         optEnableFileChecksum.Enabled = False
         optEnableRetention.Enabled = False
+        optEnableWorkflow.Enabled = False
         ' With no selection or with several items selected, the options stay cleared and disabled.
         If ListView1.SelectedItems Is Nothing OrElse ListView1.SelectedItems.Count <> 1 Then
             Exit Sub
