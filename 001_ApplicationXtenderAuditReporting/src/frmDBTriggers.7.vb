@@ -140,10 +140,10 @@ Copy:
                     sql = "select count(*) from ae_dlsd" & AppId.ToString
                     rs = _AdoCon.Execute(sql)
                     NewRecCount = Long.Parse(rs.Fields(0).Value)
+                    rs.Close()
                     ' A mismatch throws to the outer handler. That handler only shows a message,
                     ' so both tables stay as they are and ae_apps is unchanged.
                     If OrigRecCount <> NewRecCount Then Throw New Exception("Uneven record count occured during copy of AE_DL table to AE_DLSD. Expected record count of " & OrigRecCount.ToString("#,##0") & " but got result count of " & NewRecCount.ToString("#,##0"))
-                    rs.Close()
 
 Drop:
                     'drop an existing backup of ae_dl from the same day
@@ -215,20 +215,20 @@ Rename:
                         End If
                     Catch ex1 As Exception
                         LogEvent("Error occured getting app flags. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex1.Message & vbCrLf & "Stack: " & ex1.StackTrace, LogLevel.Standard)
-                        ' A failure to read the flags gives no prompt. Both the new table and the
-                        ' dated backup are dropped, then the error is rethrown to the outer
-                        ' handler.
+                        ' A failure to read the flags gives no prompt. The new table is dropped and
+                        ' the original table gets its name back, then the error is rethrown to the
+                        ' outer handler.
                         sql = "drop table [ae_dlsd" & AppId.ToString & "]"
                         Try
                             _AdoCon.Execute(sql)
                         Catch ex2 As Exception
                             LogEvent("Error occured dropping DLSD table after failure to rename AE_DL table with backup name. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex2.Message & vbCrLf & "Stack: " & ex2.StackTrace, LogLevel.Standard)
                         End Try
-                        sql = "drop table [OLD-ae_dl" & AppId.ToString & "-" & Now.ToString("yy-MM-dd") & "]"
+                        sql = "sp_rename '[OLD-ae_dl" & AppId.ToString & "-" & Now.ToString("yy-MM-dd") & "]', 'ae_dl" & AppId.ToString & "'"
                         Try
                             _AdoCon.Execute(sql)
                         Catch ex2 As Exception
-                            LogEvent("Error occured dropping backup DL table after failure to rename AE_DL table with backup name. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex2.Message & vbCrLf & "Stack: " & ex2.StackTrace, LogLevel.Standard)
+                            LogEvent("Error occured restoring name of AE_DL table after failure to get app flags. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex2.Message & vbCrLf & "Stack: " & ex2.StackTrace, LogLevel.Standard)
                         End Try
                         Throw New Exception("Exception occured getting application flags. " & "Description=" & ex1.Message)
                     Finally
@@ -242,6 +242,7 @@ Rename:
 
                     ' One statement switches dlname and writes the merged flags as a decimal
                     ' number. Both change together or neither does.
+UpdateApp:
                     sql = "update ae_apps set dlname='ae_dlsd" & AppId.ToString & "', flags=" & appflags.ToString & " where appid=" & AppId.ToString
                     Try
                         _AdoCon.Execute(sql)
@@ -255,20 +256,21 @@ Rename:
                                 Catch ex3 As Exception
                                     LogEvent("Error occured dropping DLSD table after failure to rename AE_DL table with backup name. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex3.Message & vbCrLf & "Stack: " & ex3.StackTrace, LogLevel.Standard)
                                 End Try
-                                sql = "drop table [OLD-ae_dl" & AppId.ToString & "-" & Now.ToString("yy-MM-dd") & "]"
+                                sql = "sp_rename '[OLD-ae_dl" & AppId.ToString & "-" & Now.ToString("yy-MM-dd") & "]', 'ae_dl" & AppId.ToString & "'"
                                 Try
                                     _AdoCon.Execute(sql)
                                 Catch ex4 As Exception
-                                    LogEvent("Error occured dropping backup DL table after failure to rename AE_DL table with backup name. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex4.Message & vbCrLf & "Stack: " & ex4.StackTrace, LogLevel.Standard)
+                                    LogEvent("Error occured restoring name of AE_DL table after failure to update AE_APPS table. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex4.Message & vbCrLf & "Stack: " & ex4.StackTrace, LogLevel.Standard)
                                 End Try
                                 Exit Sub
                             Case MsgBoxResult.Retry
-                                GoTo Rename
+                                GoTo UpdateApp
                         End Select
                     End Try
 
                 ' Oracle follows the same steps with fewer prompts. Only a failed create or copy
-                ' asks the user, and every other failure is only logged.
+                ' asks the user. A failed flag read or ae_apps update restores the original table
+                ' name and goes to the outer handler; every other failure is only logged.
                 Case modMain.DBTypes.Oracle
                     If Not TableExists Then
 Create2:
@@ -290,7 +292,7 @@ Create2:
                         sql &= " formatid NUMBER(18, 0) NULL,"
                         sql &= " ftoffset NUMBER(18, 0) NULL,"
                         sql &= " ftcount NUMBER(18, 0) NULL"
-                        sql &= ");"
+                        sql &= ")"
                         Try
                             _AdoCon.Execute(sql)
                         Catch Ex As Exception
@@ -348,7 +350,7 @@ Copy2:
                         sql = "insert into ae_dlsd" & AppId.ToString
                         sql &= " select docid,pagenum,subpagenum,pagever,objectid,pathid,"
                         sql &= "'SRM://' as ClipId,'' as Filets,"
-                        sql &= "annote,formatid,annoteid,data1,data2,data3,ftoffset,ftcount "
+                        sql &= "annote,annoteid,data1,data2,data3,formatid,ftoffset,ftcount "
                         sql &= "from ae_dl" & AppId.ToString
                         Try
                             _AdoCon.Execute(sql)
@@ -356,7 +358,7 @@ Copy2:
                             LogEvent("Error occured moving records from [AE_DL] table to [AE_DLSD] table. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & Ex.Message & vbCrLf & "Stack: " & Ex.StackTrace, LogLevel.Standard)
                             Select Case MsgBox("An error occured moving records from [AE_DL] table to [AE_DLSD] table. Description='" & Ex.Message & "'. Would you like to revert change?", MsgBoxStyle.AbortRetryIgnore)
                                 Case MsgBoxResult.Abort
-                                    sql = "drop table [ae_dlsd" & AppId.ToString & "]"
+                                    sql = "drop table ae_dlsd" & AppId.ToString
                                     Try
                                         _AdoCon.Execute(sql)
                                     Catch ex3 As Exception
@@ -372,18 +374,21 @@ Copy2:
                         sql = "select count(*) from ae_dl" & AppId.ToString
                         rs = _AdoCon.Execute(sql)
                         OrigRecCount = rs.Fields(0).Value
+                        rs.Close()
 
                         sql = "select count(*) from ae_dlsd" & AppId.ToString
                         rs = _AdoCon.Execute(sql)
-                        ' rs.Fields(0).Value is compared as returned. CLng is applied only to
-                        ' format the message.
-                        If OrigRecCount <> rs.Fields(0).Value Then Throw New Exception("Uneven record count occured during copy of AE_DL table to AE_DLSD. Expected Count: " & OrigRecCount.ToString("#,##0") & "  Result Count: " & CLng(rs.Fields(0).Value).ToString("#,##0"))
+                        ' The second count is read into NewRecCount and the recordset is closed
+                        ' before the comparison.
+                        NewRecCount = rs.Fields(0).Value
+                        rs.Close()
+                        If OrigRecCount <> NewRecCount Then Throw New Exception("Uneven record count occured during copy of AE_DL table to AE_DLSD. Expected Count: " & OrigRecCount.ToString("#,##0") & "  Result Count: " & NewRecCount.ToString("#,##0"))
 
 Drop2:
                         'drop an existing backup of ae_dl from the same day
                         'not removing OLD-ae_dl tables. Will require manual intervention before opening app under AX
-                        If DoesTableExist("OLD-ae_dl" & AppId.ToString & "-" & Now.ToString("yy-MM-dd")) Then
-                            sql = "drop table OLD-ae_dl" & AppId.ToString & "-" & Now.ToString("yy-MM-dd")
+                        If DoesTableExist("old_ae_dl" & AppId.ToString & "_" & Now.ToString("yy_MM_dd")) Then
+                            sql = "drop table old_ae_dl" & AppId.ToString & "_" & Now.ToString("yy_MM_dd")
                             Try
                                 _AdoCon.Execute(sql)
                             Catch Ex As Exception
@@ -398,8 +403,8 @@ Drop2:
                             LogEvent("Error occured renaming old AE_DL table. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & Ex.Message & vbCrLf & "Stack: " & Ex.StackTrace, LogLevel.Standard)
                         End Try
 UpdateApp2:
-                        ' On failure appflags keeps whatever value it already held, and the update
-                        ' below still runs with that value.
+                        ' On failure the original table name is restored and the error goes to
+                        ' the outer handler, so the update below does not run.
                         sql = "select flags from ae_apps where appid=" & AppId.ToString
                         Try
                             rs = _AdoCon.Execute(sql)
@@ -412,6 +417,8 @@ UpdateApp2:
                             rs.Close()
                         Catch ex As Exception
                             LogEvent("Error occured getting app flags. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.Standard)
+                            RestoreOracleDl(AppId)
+                            Throw New Exception("Exception occured getting application flags. " & "Description=" & ex.Message)
                         End Try
 
                         sql = "update ae_apps set dlname='ae_dlsd" & AppId.ToString & "', flags=" & appflags.ToString & " where appid=" & AppId.ToString
@@ -419,6 +426,8 @@ UpdateApp2:
                             _AdoCon.Execute(sql)
                         Catch Ex As Exception
                             LogEvent("Error occured updating [AE_Apps] with reference to [AE_DLSD] table. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & Ex.Message & vbCrLf & "Stack: " & Ex.StackTrace, LogLevel.Standard)
+                            RestoreOracleDl(AppId)
+                            Throw New Exception("Exception occured updating AE_APPS table. " & "Description=" & Ex.Message)
                         End Try
                     End If
             End Select
@@ -428,11 +437,29 @@ UpdateApp2:
             ' All errors that were not handled earlier end up here, including the count mismatch
             ' and the rethrown flag error. The user sees the application name taken from
             ' _AppIDsToName, and nothing is rolled back at this point.
-            MsgBox("An error occured while configuring retention for application [" & _AppIDsToName(AppId) & "]. Description=" & Ex.Message)
+            MsgBox("An error occured while configuring retention for application [" & _AppIDsToName(AppId.ToString) & "]. Description=" & Ex.Message)
             ' Lets pending window messages run after the modal box closes, so the form repaints
             ' before control returns.
             Application.DoEvents()
         End Try
+    End Sub
+
+    Private Sub RestoreOracleDl(ByVal AppId As Integer)
+        Dim sql As String = "ALTER TABLE old_ae_dl" & AppId.ToString & "_" & Now.ToString("yy_MM_dd") & " RENAME TO ae_dl" & AppId.ToString
+        Try
+            _AdoCon.Execute(sql)
+        Catch ex As Exception
+            LogEvent("Error occured restoring name of AE_DL table. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.Standard)
+        End Try
+        ' With ae_dl back, the new copy is dropped, or every later enable would find it and do nothing.
+        If DoesTableExist("ae_dl" & AppId.ToString) Then
+            sql = "drop table ae_dlsd" & AppId.ToString
+            Try
+                _AdoCon.Execute(sql)
+            Catch ex As Exception
+                LogEvent("Error occured dropping DLSD table after restoring name of AE_DL table. " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.Standard)
+            End Try
+        End If
     End Sub
 #End Region
 End Class
