@@ -68,9 +68,9 @@ Public Class frmDocumentHistory
                     End If
                 Case modMain.DBTypes.Oracle
                     If SearchCriteria.Length > 0 Then
-                        SQL = "select * from ae_dt" & AppID.ToString & " where " & SearchCriteria & " AND ROWNUM <=2000;"
+                        SQL = "select * from ae_dt" & AppID.ToString & " where " & SearchCriteria & " AND ROWNUM <=2000"
                     Else
-                        SQL = "select * from ae_dt" & AppID.ToString & " where ROWNUM <=2000;"
+                        SQL = "select * from ae_dt" & AppID.ToString & " where ROWNUM <=2000"
                     End If
                 Case modMain.DBTypes.MySQL
                     If SearchCriteria.Length > 0 Then
@@ -94,11 +94,14 @@ Public Class frmDocumentHistory
                         If pStr <> rs.Fields("field" & NameFieldIndex.ToString).Value.ToString Then
                             UserFieldLookup.Clear()
                             Dim UserRS As ADODB.Recordset = _AdoCon.Execute("select * from ae_rf" & AppID.ToString & " where field" & NameFieldIndex & "='" & rs.Fields("field" & NameFieldIndex).Value.ToString.Replace("'", "''") & "'")
-                            For index = 0 To UserFieldIDs.Count - 1
-                                UserFieldLookup.Add(UserRS.Fields(index + 1).Name.ToLower, UserRS.Fields(index + 1).Value)
-                            Next
-                            UserRS.Close()
-                            UserRS = Nothing
+                            Try
+                                For index = 0 To UserFieldIDs.Count - 1
+                                    UserFieldLookup.Add(UserRS.Fields(index + 1).Name.ToLower, UserRS.Fields(index + 1).Value)
+                                Next
+                            Finally
+                                UserRS.Close()
+                                UserRS = Nothing
+                            End Try
                         End If
 
                         'Add each field to the listview
@@ -141,6 +144,7 @@ Public Class frmDocumentHistory
             Loop
 
         Catch ex As Exception
+            MsgBox("Failed to load document list. Error Description=" & ex.Message)
         Finally
             ListView1.EndUpdate()
             If rs IsNot Nothing Then
@@ -179,14 +183,14 @@ Public Class frmDocumentHistory
         ' It will use the clicked column as well as the order as parameters
         Dim LvwColumnSorter As New ListViewComparer(e.Column, Order)
         LvwColumnSorter.NumericFields = New Boolean((AppFieldCount + 3) - 1) {}
-        LvwColumnSorter.NumericFields(0) = False
-        LvwColumnSorter.NumericFields(1) = True
+        LvwColumnSorter.NumericFields(0) = True
+        LvwColumnSorter.NumericFields(1) = False
         For index = 0 To AppFieldCount - 1
             LvwColumnSorter.NumericFields(2 + index) = False
         Next
-        LvwColumnSorter.NumericFields(AppFieldCount + 2) = True
+        LvwColumnSorter.NumericFields(AppFieldCount + 1) = True
         LvwColumnSorter.DateFields = New Boolean((AppFieldCount + 3) - 1) {}
-        LvwColumnSorter.DateFields(0) = True
+        LvwColumnSorter.DateFields(0) = False
         LvwColumnSorter.DateFields(1) = False
         For index = 0 To AppFieldCount - 1
             LvwColumnSorter.DateFields(2 + index) = False
@@ -296,6 +300,10 @@ Public Class frmDocumentHistory
                     End If
                 Catch ex As Exception
                     sb.AppendLine("Index modification tracking is not enabled for this application.")
+                Finally
+                    If rs IsNot Nothing Then
+                        If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+                    End If
                 End Try
 
                 txtDetails.Text &= sb.ToString & vbCrLf & vbCrLf
@@ -323,6 +331,7 @@ Public Class frmDocumentHistory
                 sql &= ConvertSearchToSQL(qd)
             Next
 
+            LastSQL = sql
             Try
                 RefreshDocList(sql)
             Catch ex As Exception
