@@ -11,7 +11,7 @@ Public Class frmLogin
         OK.Enabled = False
         Cancel.Enabled = False
         LoadPrompts()
-        Dim parentForm As New ApplicationXtender_Audit_Reporting.MDIParent1
+        Dim parentForm As ApplicationXtender_Audit_Reporting.MDIParent1 = Nothing
         Try
 
             Dim strConn As String
@@ -100,6 +100,9 @@ Public Class frmLogin
                 For Each tGroup As String In tGroups
                     tGroupListing.Add("\" & tGroup.ToLower & "\*")
                 Next
+                groups.Dispose()
+                user.Dispose()
+                ctx.Dispose()
 
                 'Ok, so now we know our groups, lets add them!
                 Do Until tRs.EOF
@@ -118,10 +121,12 @@ Public Class frmLogin
                     End If
                     tRs.MoveNext()
                 Loop
+                tRs.Close()
             Catch ex As Exception
                 LogEvent("There was an error loading your permissions. No permissions will be assumed. Error = " & ex.Message & vbNewLine & "Stack: " & ex.StackTrace, LogLevel.Standard)
                 MsgBox("There was an error loading your permissions. No permissions will be assumed. Error = " & ex.Message)
                 myPerms = 0
+                If Not tRs Is Nothing AndAlso Not tRs.State = 0 Then tRs.Close()
             End Try
 
             If (myPerms And 1) = 1 Then
@@ -190,6 +195,7 @@ Public Class frmLogin
             MsgBox("Failed to connect to configured source. Please try a different database, or check your connection settings. Description=" & ex.Message)
             If Not parentForm Is Nothing Then
                 parentForm.Dispose()
+                If Not WelcomeForm Is Nothing Then WelcomeForm.Dispose() : WelcomeForm = Nothing
             End If
             OK.Enabled = True
             Cancel.Enabled = True
@@ -221,6 +227,7 @@ Public Class frmLogin
                 If tx.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 End If
+                tx.Dispose()
             End If
             If ConStrings Is Nothing OrElse ConStrings.Count = 0 Then
                 MsgBox("You must connect to an ApplicationXtender database in order to use this application.  This application will now exit.")
@@ -245,7 +252,9 @@ Public Class frmLogin
             For Each adoCon As ApplicationXtender_Audit_Reporting.AdoConnection In ConStrings
                 txtProfile.Items.Add(adoCon.Name)
             Next
+            If txtProfile.Items.Count > 0 Then txtProfile.Text = txtProfile.Items(0)
         End If
+        tx.Dispose()
     End Sub
 
     Private Sub ThumbnailView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -36,6 +36,7 @@ Namespace System.DirectoryServices.AccountManagement
     End Class
 
     Public MustInherit Class Principal
+        Implements IDisposable
         Friend Context As PrincipalContext
         Public Property Name As String
         Public ReadOnly Property SamAccountName As String
@@ -52,10 +53,13 @@ Namespace System.DirectoryServices.AccountManagement
         Public Overrides Function ToString() As String
             Return Name
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class PrincipalSearchResult(Of T)
-        Implements IEnumerable(Of T)
+        Implements IEnumerable(Of T), IDisposable
         Private ReadOnly _items As List(Of T)
         Friend Sub New(items As IEnumerable(Of T))
             _items = items.ToList
@@ -66,6 +70,8 @@ Namespace System.DirectoryServices.AccountManagement
         Private Function GetEnumerator1() As Collections.IEnumerator Implements Collections.IEnumerable.GetEnumerator
             Return _items.GetEnumerator
         End Function
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     Public Class UserPrincipal
