@@ -137,8 +137,8 @@ Public Class frmOptions
         Next
 
         If _HasExtendedAuding = False Then
-            ' Tab 0 is the Audit Purging page; hidden when extended auditing is off.
-            TabControl1.TabPages(0).Hide()
+            ' Tab 0 is the Audit Purging page; removed when extended auditing is off.
+            TabControl1.TabPages.RemoveAt(0)
         End If
 
 
