@@ -21,6 +21,10 @@ Public Class frmPermissions
     Private GroupDirty As Boolean = False
     Private MembersToRemove As New List(Of String)
     ''' <summary>
+    ''' Name of the member whose stored flags are shown in the checkboxes, or Nothing when none is.
+    ''' </summary>
+    Private CurrentMember As String = Nothing
+    ''' <summary>
     ''' Created in the Load handler; the other handlers expect it to exist.
     ''' </summary>
     Private Members As List(Of MemberList)
@@ -29,11 +33,13 @@ Public Class frmPermissions
     Private Sub cmdAddMember_Click(sender As System.Object, e As System.EventArgs) Handles cmdAddMember.Click
         Dim NewMember As MemberList
         Dim NewGrp As MemberList
+        Dim p As PrincipalContext = Nothing
+        Dim adUser As UserPrincipal = Nothing
+        Dim adGrp As GroupPrincipal = Nothing
         Try
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            Dim p As PrincipalContext
             Try
                 ' Creating a domain context fails on a machine outside a domain, and local machine
                 ' accounts are searched instead.
@@ -43,7 +49,7 @@ Public Class frmPermissions
             End Try
             ' A user match takes precedence; groups are searched only when no user matches the
             ' text.
-            Dim adUser As UserPrincipal = UserPrincipal.FindByIdentity(p, txtMemberName.Text)
+            adUser = UserPrincipal.FindByIdentity(p, txtMemberName.Text)
 
             If Not adUser Is Nothing Then
                 ' The typed text is replaced by the account's SamAccountName so the duplicate
@@ -55,6 +61,7 @@ Public Class frmPermissions
                             MsgBox("This member is already on the list.")
                             txtMemberName.Focus()
                             txtMemberName.SelectAll()
+                            adUser.Dispose()
                             adUser = Nothing
                             Return
                         End If
@@ -70,9 +77,10 @@ Public Class frmPermissions
                 txtMemberName.Focus()
                 txtMemberName.SelectAll()
                 GroupDirty = True
+                adUser.Dispose()
                 adUser = Nothing
             Else
-                Dim adGrp As GroupPrincipal = GroupPrincipal.FindByIdentity(p, txtMemberName.Text)
+                adGrp = GroupPrincipal.FindByIdentity(p, txtMemberName.Text)
 
                 If Not adGrp Is Nothing Then
                     ' Groups are stored as "\" & name & "\*", so a group named Auditors becomes
@@ -97,6 +105,7 @@ Public Class frmPermissions
                     GroupDirty = True
                     txtMemberName.Focus()
                     txtMemberName.SelectAll()
+                    adGrp.Dispose()
                     adGrp = Nothing
                 Else
                     MsgBox("Could not find a domain group or user with the name [" & txtMemberName.Text & "]")
@@ -108,6 +117,9 @@ Public Class frmPermissions
         Finally
             Me.Enabled = True
             Me.Cursor = Cursors.Default
+            If adGrp IsNot Nothing Then adGrp.Dispose()
+            If adUser IsNot Nothing Then adUser.Dispose()
+            If p IsNot Nothing Then p.Dispose()
         End Try
     End Sub
     Private Sub cmdRemoveMember_Click(sender As System.Object, e As System.EventArgs) Handles cmdRemoveMember.Click
@@ -145,13 +157,14 @@ Public Class frmPermissions
         End If
     End Sub
     Private Sub lstMembers_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles lstMembers.SelectedIndexChanged
-        ' Answering Yes runs Apply, which writes the boxes into whichever member
-        ' lstMembers.SelectedItems(0) holds at that moment.
+        ' Answering Yes runs Apply, which writes the boxes into the member they were
+        ' loaded from.
         If GroupDirty Then
             If MsgBox("Do you want to save the permission changes?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 Button1_Click(sender, e)
             End If
         End If
+        CurrentMember = Nothing
 
 
         optDeletedDocuments.Checked = False
@@ -220,6 +233,7 @@ Public Class frmPermissions
                         ' Setting the boxes above raises CheckedChanged, which marks the form
                         ' dirty, so the flag is cleared only after the stored flags are loaded.
                         GroupDirty = False
+                        CurrentMember = mbr.Name
                         Exit For
                     End If
                 Next
@@ -228,6 +242,7 @@ Public Class frmPermissions
             End If
         Else
             cmdRemoveMember.Enabled = False
+            pnlPermissions.Enabled = False
         End If
     End Sub
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
@@ -236,7 +251,7 @@ Public Class frmPermissions
         End If
 
         For Each mbr As MemberList In Members
-            If mbr.Name = lstMembers.SelectedItems(0) Then
+            If mbr.Name = CurrentMember Then
                 ' MemberList is a structure, so mbr is a copy and changing it does not touch the
                 ' list; the old entry is removed, rebuilt and added back, and Exit For must follow
                 ' because the list has changed under the enumerator.
@@ -360,6 +375,7 @@ Public Class frmPermissions
                 Catch ex2 As Exception
                     TableExists = False
                 End Try
+                If TableExists Then Throw
                 If Not TableExists Then
                     Select Case _DbType
                         Case DBTypes.SQL
@@ -410,6 +426,7 @@ Public Class frmPermissions
                 End If
             End Try
 
+            Dim SaveFailed As Boolean = False
             For Each mbr As MemberList In Members
                 Select Case _DbType
                     Case DBTypes.SQL
@@ -424,11 +441,13 @@ Public Class frmPermissions
                 Try
                     _AdoCon.Execute(SQL)
                 Catch ex As Exception
-                    ' A failed insert is only reported; the loop goes on and the dialog still
-                    ' closes with OK.
+                    ' A failed insert is reported and the loop goes on; the dialog then stays
+                    ' open so saving can be tried again.
                     MsgBox("Failed to save permissions for member [" & mbr.Name & "]. Error = " & ex.Message)
+                    SaveFailed = True
                 End Try
             Next
+            If SaveFailed Then Return
             MsgBox("Permissions have been saved.")
             DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
@@ -531,6 +550,7 @@ Public Class frmPermissions
 
                 rsM.MoveNext()
             End While
+            rsM.Close()
         Catch ex As Exception
             MsgBox("Permissions table not found. Please make sure to run 'Configure Tables and Triggers'. Description=" & ex.Message)
             cmdAddMember.Enabled = False
