@@ -15,8 +15,8 @@ Partial Public Class frmWorkflowProperties
         Me.lstConditions_Script.Items.Clear()
         Me.lstConditions_Script.Items.Add("")
 
+        Dim rs As ADODB.Recordset = Nothing
         Try
-            Dim rs As ADODB.Recordset
             Dim ScriptName As String
 
             rs = _AdoCon.Execute("select [name] from IM_Scripts")
@@ -31,6 +31,10 @@ Partial Public Class frmWorkflowProperties
                 rs.MoveNext()
             Loop
         Catch ex As Exception
+            LogEvent("Error occured loading list of scripts. " & vbNewLine & "Description= " & ex.Message & vbNewLine & "Stack: " & ex.StackTrace, LogLevel.Standard)
+            MsgBox("Failed to load list of scripts. Description=" & ex.Message)
+        Finally
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         End Try
     End Sub
 
@@ -44,8 +48,8 @@ Partial Public Class frmWorkflowProperties
         ' stays empty or holds only the rows read so far.
         Me._SourceFields = New List(Of String)
 
+        Dim rs As ADODB.Recordset = Nothing
         Try
-            Dim rs As ADODB.Recordset
             Dim ColumnDescription As String
 
             ' The schema prefix is added only when _DbScheme is non-empty. Otherwise the table
@@ -74,6 +78,8 @@ Partial Public Class frmWorkflowProperties
             ' Exiting here skips the destination list below, so lstAction_DestApp keeps whatever
             ' items it held before.
             Exit Sub
+        Finally
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         End Try
 
         Me.lstAction_DestApp.Items.Clear()
