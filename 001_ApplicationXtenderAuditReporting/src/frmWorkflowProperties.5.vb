@@ -68,6 +68,7 @@ Partial Public Class frmWorkflowProperties
         Try
             ' Section 1 holds conditions, 2 holds exclusions and 0 holds actions.
             sql = "select * from IM_WFAttributes where WorkflowID=" & WorkflowId.ToString & " and Section=1 order by ParentName,AttrName,Part"
+            rs.Close()
             rs = _AdoCon.Execute(sql)
 
             If Not rs.EOF Then
@@ -113,6 +114,7 @@ Partial Public Class frmWorkflowProperties
         'Now get Exclusions
         Try
             sql = "select * from IM_WFAttributes where WorkflowID=" & WorkflowId.ToString & " and Section=2 order by ParentName,AttrName,Part"
+            rs.Close()
             rs = _AdoCon.Execute(sql)
 
             If Not rs.EOF Then
@@ -149,6 +151,7 @@ Partial Public Class frmWorkflowProperties
         'Now get Actions
         Try
             sql = "select * from IM_WFAttributes where WorkflowID=" & WorkflowId.ToString & " and Section=0 order by ParentName,AttrName,Part"
+            rs.Close()
             rs = _AdoCon.Execute(sql)
 
             If Not rs.EOF Then
@@ -176,6 +179,7 @@ Partial Public Class frmWorkflowProperties
                     Actions.Add(Action)
                 End If
             End If
+            rs.Close()
         Catch ex As Exception
             LogEvent("Error occured loading actions for Workflow ID " & WorkflowId.ToString & ". " & vbCrLf & "SQL: " & sql & vbCrLf & "Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
             MsgBox("Failed to load actions for workflow ID " & WorkflowId.ToString & ". Description=" & ex.Message)
@@ -201,7 +205,7 @@ Partial Public Class frmWorkflowProperties
                 Return
             End If
             ' Single quotes are doubled so that the name stays inside the SQL string literal.
-            rs = _AdoCon.Execute("select code from IM_Scripts where Name like '" & scriptname.Replace("'", "''") & "'")
+            rs = _AdoCon.Execute("select code from IM_Scripts where Name='" & scriptname.Replace("'", "''") & "'")
             If Not rs.EOF Then
                 rs.Close()
                 rs = Nothing
@@ -290,6 +294,7 @@ Partial Public Class frmWorkflowProperties
             Catch ex As Exception
                 LogEvent("Error occured saving script. " & vbCrLf & "Description= " & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
                 MsgBox("Failed to save script. Description=" & ex.Message)
+                engine.Dispose()
                 Return
             End Try
         End If
@@ -323,7 +328,7 @@ Partial Public Class frmWorkflowProperties
         Dim engine As New BelmeTec.ScriptEngine(BelmeTec.ScriptEngine.ScriptLanguage.VB)
         engine.ScriptType = BelmeTec.ScriptEngine.ScriptTypeEnum.BasicWorkflowScript
         Try
-            ' This looks for an exact name match with =, while the new-script check uses LIKE.
+            ' This looks for an exact name match with =, as the new-script check does.
             Dim rs As Recordset = _AdoCon.Execute("select code from IM_Scripts where Name='" & lstConditions_Script.Text.Replace("'", "''") & "'")
             If rs.EOF Then
                 rs.Close()
