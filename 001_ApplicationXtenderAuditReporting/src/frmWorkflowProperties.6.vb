@@ -33,9 +33,9 @@ Partial Public Class frmWorkflowProperties
             Dim cmdCheck As New ADODB.Command()
             cmdCheck.CommandType = ADODB.CommandTypeEnum.adCmdText
             cmdCheck.ActiveConnection = _AdoCon
-            ' LIKE treats % and _ in the typed name as wildcards, so such a name can match, and be
-            ' refused over, a different existing script.
-            cmdCheck.CommandText = "select code from IM_Scripts where Name like ?"
+            ' An exact match, so % and _ in the typed name are compared as themselves and only a
+            ' script with that very name refuses it.
+            cmdCheck.CommandText = "select code from IM_Scripts where Name=?"
             ' Size is kept at 1 or more so an empty text never yields a zero-size variable-length
             ' parameter.
             Dim prmCheck As ADODB.Parameter = cmdCheck.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, ScriptName.Length))
@@ -140,6 +140,7 @@ Partial Public Class frmWorkflowProperties
                          "Description= " & ex.Message & vbCrLf & _
                          "Stack: " & ex.StackTrace, LogLevel.Standard)
                 MsgBox("Failed to save script. Description=" & ex.Message)
+                script.Dispose()
                 Return
             End Try
         End If
@@ -212,8 +213,8 @@ Partial Public Class frmWorkflowProperties
             Dim cmdCheck As New ADODB.Command()
             cmdCheck.CommandType = ADODB.CommandTypeEnum.adCmdText
             cmdCheck.ActiveConnection = _AdoCon
-            ' Same LIKE check as for exclusion scripts; % and _ in the name act as wildcards.
-            cmdCheck.CommandText = "select code from IM_Scripts where Name like ?"
+            ' An exact match, as for exclusion scripts.
+            cmdCheck.CommandText = "select code from IM_Scripts where Name=?"
             Dim prmCheck As ADODB.Parameter = cmdCheck.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, ScriptName.Length))
             cmdCheck.Parameters.Append(prmCheck)
             prmCheck.Value = ScriptName
@@ -305,6 +306,7 @@ Partial Public Class frmWorkflowProperties
                          "Description= " & ex.Message & vbCrLf & _
                          "Stack: " & ex.StackTrace, LogLevel.Standard)
                 MsgBox("Failed to save script. Description=" & ex.Message)
+                script.Dispose()
                 Return
             End Try
         End If
@@ -542,9 +544,11 @@ Partial Public Class frmWorkflowProperties
         End If
 
         If InExclusionUpdate Then
-            ' Restoring SelectedIndex re-enters this handler with InExclusionUpdate still True.
+            ' Restoring SelectedIndex re-enters this handler, so InExclusionUpdate is cleared around it.
             If MsgBox("Do you wish to forget changes to this item?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+                InExclusionUpdate = False
                 lstExclusions.SelectedIndex = intSelectedExclusion
+                InExclusionUpdate = True
                 Return
             End If
 
@@ -606,10 +610,12 @@ Partial Public Class frmWorkflowProperties
         End If
 
         If InConditionUpdate Then
-            ' Setting SelectedIndex here raises this handler again while InConditionUpdate is
-            ' still True.
+            ' Setting SelectedIndex here raises this handler again, so InConditionUpdate is
+            ' cleared around it.
             If MsgBox("Do you wish to forget changes to this item?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
+                InConditionUpdate = False
                 lstConditions.SelectedIndex = intSelectedCondition
+                InConditionUpdate = True
                 Return
             End If
 
