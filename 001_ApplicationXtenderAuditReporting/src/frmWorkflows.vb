@@ -58,6 +58,7 @@ Public Class frmWorkflows
                     ListView1.Items.Add(item)
                     rst.MoveNext()
                 Loop
+                rst.Close()
                 ToolStripButton1.Enabled = True
             Else
                 ToolStripButton1.Enabled = False
