@@ -84,7 +84,7 @@ Public Class SmsMessage
     Public Sub SendMessage()
         Try
             'Carrier burden
-            If Carrier IsNot Nothing AndAlso Carrier.Length > 0 Then
+            If Carrier IsNot Nothing AndAlso Carrier.Length > 0 AndAlso [To].IndexOf("@") < 0 Then
                 Dim n As String = ""
                 For Each c As Char In [To].ToCharArray
                     Select Case c
@@ -98,10 +98,10 @@ Public Class SmsMessage
 
             Dim mailObj As MailMessage
             If IsHtml Then
-                'Create the Unicode "from ascii" encoding.
+                'Create the Unicode "from UTF-8" encoding.
                 'Had problems with VB "sniffing" the string's current encoding, even though
                 'it was in fact an ascii string. Trying to be explicit.
-                Dim asciiEncoder As System.Text.Encoding = System.Text.Encoding.ASCII
+                Dim asciiEncoder As System.Text.Encoding = System.Text.Encoding.UTF8
                 Dim unicodeEncoder As System.Text.Encoding = System.Text.Encoding.Unicode
                 'Convert the string to a byte[].
                 Dim mBody() As Byte = asciiEncoder.GetBytes(Msg)
@@ -111,10 +111,10 @@ Public Class SmsMessage
                 'Convert the new byte] into a char[] and then into a string.
                 'This is a slightly different approach to converting to illustrate
                 'the use of GetCharCount/GetChars.
-                Dim unicodeChars(unicodeEncoder.GetCharCount(mBody, 0, mBody.Length) * 2) As Char
+                Dim unicodeChars(asciiEncoder.GetCharCount(mBody, 0, mBody.Length) - 1) As Char
                 asciiEncoder.GetChars(mBody, 0, mBody.Length, unicodeChars, 0)
 
-                Dim UMsg As New String(unicodeChars, 0, mBody.Length)
+                Dim UMsg As New String(unicodeChars)
                 mBody = asciiEncoder.GetBytes(From)
                 UnicodeBytes = System.Text.Encoding.Convert(asciiEncoder, unicodeEncoder, mBody)
                 ReDim unicodeChars(unicodeEncoder.GetCharCount(mBody, 0, mBody.Length) * 2)
@@ -123,10 +123,10 @@ Public Class SmsMessage
                 Dim UFrom As New String(unicodeChars)
                 mBody = asciiEncoder.GetBytes(Subject)
                 UnicodeBytes = System.Text.Encoding.Convert(asciiEncoder, unicodeEncoder, mBody)
-                ReDim unicodeChars(unicodeEncoder.GetCharCount(mBody, 0, mBody.Length) * 2)
+                ReDim unicodeChars(asciiEncoder.GetCharCount(mBody, 0, mBody.Length) - 1)
                 asciiEncoder.GetChars(mBody, 0, mBody.Length, unicodeChars, 0)
 
-                Dim USubject As New String(unicodeChars, 0, mBody.Length)
+                Dim USubject As New String(unicodeChars)
                 mBody = asciiEncoder.GetBytes([To])
                 UnicodeBytes = System.Text.Encoding.Convert(asciiEncoder, unicodeEncoder, mBody)
                 ReDim unicodeChars(unicodeEncoder.GetCharCount(mBody, 0, mBody.Length) * 2)
@@ -150,7 +150,8 @@ Public Class SmsMessage
                 mailObj.IsBodyHtml = False
             End If
 
-            Dim SmtpHelper As New SmtpClient(MailServer)
+            Using mailObj
+            Using SmtpHelper As New SmtpClient(MailServer)
             If MailUser IsNot Nothing AndAlso MailUser.Trim.Length > 0 Then
                 Dim cred As New NetworkCredential
                 cred.UserName = MailUser
@@ -163,6 +164,8 @@ Public Class SmsMessage
             SmtpHelper.Port = OutboundPort
 
             SmtpHelper.Send(mailObj)
+            End Using
+            End Using
         Catch ex As Exception
             Dim errorText As String = "Failed to send SMS message To: " & [To] & ". Error: " & ex.Message
             Throw New Exception(errorText, ex)
