@@ -19,7 +19,7 @@ Partial Public Class AXAR_Service
     ''' </summary>
     Private Function LoadData() As Boolean
         If _UnitTiming Then MyTester.StartUnit("LoadData", True)
-        Dim mylock As New Object
+        Static mylock As New Object
         SyncLock mylock
             LoadConStrings()
 
@@ -114,6 +114,7 @@ Partial Public Class AXAR_Service
                                     rsDBInfo = cfg.DbCon.Execute("select * from v$version;")
                                     If Not rsDBInfo.EOF AndAlso Not IsDBNull(rsDBInfo.Fields(0).Value) Then
                                         cfg.DBType = DBTypes.Oracle
+                                        rsDBInfo.Close()
                                         GoTo Skip_Check
                                     Else
                                         rsDBInfo.Close()
@@ -129,6 +130,7 @@ Partial Public Class AXAR_Service
                                     Try
                                         If Not rsDBInfo.EOF AndAlso Not IsDBNull(rsDBInfo.Fields(0).Value) Then
                                             cfg.DBType = DBTypes.SQL
+                                            rsDBInfo.Close()
                                             GoTo Skip_Check
                                         Else
                                             rsDBInfo.Close()
@@ -202,6 +204,8 @@ Skip_Check:
                     cfg.Settings.Add("Smtp_Port", GetConfigSetting(cfg.DbCon, 11, 4))
 
                 Catch ex As Exception
+                    If cfg.DbCon.State <> ObjectStateEnum.adStateClosed Then cfg.DbCon.Close()
+                    If _UnitTiming Then MyTester.EndUnit("LoadData")
                     Throw New Exception("Failed to load additional settings for data source '" & cfg.Name & "'. Description=" & ex.Message, ex)
                 End Try
 
@@ -240,6 +244,8 @@ Skip_Check:
                         rsApps.MoveNext()
                     Loop
                 Catch ex As Exception
+                    If cfg.DbCon.State <> ObjectStateEnum.adStateClosed Then cfg.DbCon.Close()
+                    If _UnitTiming Then MyTester.EndUnit("LoadData")
                     Throw New Exception("Failed to load list of applications for this system. Description=" & ex.Message, ex)
                 End Try
                 rsApps.Close()
@@ -288,7 +294,7 @@ Skip_Check:
                                     cfg._AppsWithRetention.Add(rsExtendedFlags.Fields("AppID").Value)
                                 End If
                             End If
-                            If rsExtendedFlags.Fields("FileChecksumEnabled").Value <> 1 Then
+                            If rsExtendedFlags.Fields("FileChecksumEnabled").Value <> 0 Then
                                 cfg._AppsWithFileChecksumMonitoring.Add(rsExtendedFlags.Fields("AppID").Value)
                             End If
 
@@ -314,6 +320,7 @@ Skip_Check:
                     ' The keys are the app ids as text, including "0". Each is converted to
                     ' Integer for the query.
                     For Each AppID As Integer In cfg._AppIDsToName.AllKeys
+                        aps = New DbConfig.AuditPurgeSettings
                         Dim rsAudits As ADODB.Recordset
                         Try
                             Dim tmpSpan As TimeSpan
@@ -459,7 +466,7 @@ Skip_Check:
 
                                     Catch wfEx As Exception
                                         LogEvent("Error occured loading properties for Workflow ID " & wfs_item.WorkflowID.ToString & ". " & vbNewLine & "SQL: " & sql & vbNewLine & "Description= " & wfEx.Message & vbNewLine & "Stack: " & wfEx.StackTrace, LogLevel.Standard)
-                                        MsgBox("Failed to load properties for workflow ID " & wfs_item.WorkflowID.ToString & ". Description=" & wfEx.Message)
+                                        EventLog.WriteEntry("Failed to load properties for workflow ID " & wfs_item.WorkflowID.ToString & ". Description=" & wfEx.Message, EventLogEntryType.Error)
                                         hasError = True
                                     End Try
 
@@ -504,7 +511,7 @@ Skip_Check:
 
                                         Catch wfEx As Exception
                                             LogEvent("Error occured loading conditions for Workflow ID " & wfs_item.WorkflowID.ToString & ". " & vbNewLine & "SQL: " & sql & vbNewLine & "Description= " & wfEx.Message & vbNewLine & "Stack: " & wfEx.StackTrace, LogLevel.Standard)
-                                            MsgBox("Failed to load conditions for workflow ID " & wfs_item.WorkflowID.ToString & ". Description=" & wfEx.Message)
+                                            EventLog.WriteEntry("Failed to load conditions for workflow ID " & wfs_item.WorkflowID.ToString & ". Description=" & wfEx.Message, EventLogEntryType.Error)
                                             hasError = True
                                         End Try
                                     End If
@@ -551,7 +558,7 @@ Skip_Check:
 
                                         Catch wfEx As Exception
                                             LogEvent("Error occured loading exlusions for Workflow ID " & wfs_item.WorkflowID.ToString & ". " & vbNewLine & "SQL: " & sql & vbNewLine & "Description= " & wfEx.Message & vbNewLine & "Stack: " & wfEx.StackTrace, LogLevel.Standard)
-                                            MsgBox("Failed to load exlusion for workflow ID " & wfs_item.WorkflowID.ToString & ". Description=" & wfEx.Message)
+                                            EventLog.WriteEntry("Failed to load exlusion for workflow ID " & wfs_item.WorkflowID.ToString & ". Description=" & wfEx.Message, EventLogEntryType.Error)
                                             hasError = True
                                         End Try
                                     End If
@@ -597,7 +604,7 @@ Skip_Check:
 
                                         Catch wfEx As Exception
                                             LogEvent("Error occured loading actions for Workflow ID " & wfs_item.WorkflowID.ToString & ". " & vbNewLine & "SQL: " & sql & vbNewLine & "Description= " & wfEx.Message & vbNewLine & "Stack: " & wfEx.StackTrace, LogLevel.Standard)
-                                            MsgBox("Failed to load actions for workflow ID " & wfs_item.WorkflowID.ToString & ". Description=" & wfEx.Message)
+                                            EventLog.WriteEntry("Failed to load actions for workflow ID " & wfs_item.WorkflowID.ToString & ". Description=" & wfEx.Message, EventLogEntryType.Error)
                                             hasError = True
                                         End Try
                                     End If
@@ -729,6 +736,8 @@ Skip_Check:
                                 ' This leaves LoadData at once. The current data source and all
                                 ' later ones are never added to DbConfigs, which keeps only those
                                 ' finished before.
+                                If cfg.DbCon.State <> ObjectStateEnum.adStateClosed Then cfg.DbCon.Close()
+                                If _UnitTiming Then MyTester.EndUnit("LoadData")
                                 Return False
                             Finally
                                 If Not rsRetentionCriteria Is Nothing Then
