@@ -216,6 +216,7 @@ Partial Public Class AXAR_Service
             Else
                 sSql = sSql & " and tsstamp<'" & TimeStamp.ToString("yyyy-MM-dd HH:mm:ss") & "'"
             End If
+            sSql = sSql & " and appid=" & AppId.ToString
             rs = DbConfigItem.DbCon.Execute(sSql)
             lngCnt = rs.Fields(0).Value
             sSql = Nothing
