@@ -257,6 +257,7 @@ Partial Public Class AXAR_Service
                                                     ' 5 is only the initial capacity; the builder grows
                                                     ' as needed.
                                                     Dim str As New System.Text.StringBuilder(5)
+                                                    If DbConnection.DBType = DBTypes.Oracle Then str.Append("Begin" & vbCrLf)
                                                     str.Append("update ae_dt")
                                                     str.Append(AppID.ToString)
                                                     str.Append(" set iscom=136 where docid=")
@@ -319,9 +320,9 @@ Partial Public Class AXAR_Service
                         ' enumerating workflows.
                         LogEvent("Exception occured processing workflow item ID " & foo.ToString & ". Description=" & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.ErrorOnly)
                         If ex.Message.Length > 500 Then
-                            DbConnection.DbCon.Execute("update im_wftasks set status=-1, action=" & actionID.ToString & ", Details='" & ex.Message.Substring(0, 500).Replace("'", "''") & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
+                            DbConnection.DbCon.Execute("update im_wftasks set status=-2, ActionID=" & actionID.ToString & ", Details='" & ex.Message.Substring(0, 500).Replace("'", "''") & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
                         Else
-                            DbConnection.DbCon.Execute("update im_wftasks set status=-1, action=" & actionID.ToString & ",Details='" & ex.Message.Replace("'", "''") & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
+                            DbConnection.DbCon.Execute("update im_wftasks set status=-2, ActionID=" & actionID.ToString & ",Details='" & ex.Message.Replace("'", "''") & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
                         End If
                     End Try
                     ' Runs after both success and a caught failure, but is skipped if an update
