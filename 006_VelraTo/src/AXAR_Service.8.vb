@@ -349,25 +349,25 @@ Partial Public Class AXAR_Service
                         End If
                     End If
 
-                ' The comparison is strict here, so a value equal to the limit fails. A date is
-                ' tried first, then a number, then a case-insensitive string.
+                ' A value equal to the limit passes. A date is tried first, then a number, then a
+                ' case-insensitive string.
                 Case MigrationMaster.Objects.QueryType.EqualsGreaterThan
                     If IsDate(SearchValue) And IsDate(data.QueryData(0)) Then
                         DateValue = Date.Parse(SearchValue)
-                        If (DateValue.Date > Date.Parse(data.QueryData(0)).Date) Then
+                        If (DateValue.Date >= Date.Parse(data.QueryData(0)).Date) Then
                             TestResult = True
                         Else
                             Return False
                         End If
                     Else
                         If IsNumeric(SearchValue) And IsNumeric(data.QueryData(0)) Then
-                            If Double.Parse(SearchValue) > Double.Parse(data.QueryData(0)) Then
+                            If Double.Parse(SearchValue) >= Double.Parse(data.QueryData(0)) Then
                                 TestResult = True
                             Else
                                 Return False
                             End If
                         Else
-                            If String.Compare(SearchValue.ToLower.Trim, data.QueryData(0).ToString.ToLower.Trim) > 0 Then
+                            If String.Compare(SearchValue.ToLower.Trim, data.QueryData(0).ToString.ToLower.Trim) >= 0 Then
                                 TestResult = True
                             Else
                                 Return False
@@ -377,24 +377,24 @@ Partial Public Class AXAR_Service
                     End If
 
 
-                ' The comparison is strict here as well, so a value equal to the limit fails.
+                ' A value equal to the limit passes here as well.
                 Case MigrationMaster.Objects.QueryType.EqualsLessThan
                     If IsDate(SearchValue) And IsDate(data.QueryData(0)) Then
                         DateValue = Date.Parse(SearchValue)
-                        If (DateValue.Date < Date.Parse(data.QueryData(0)).Date) Then
+                        If (DateValue.Date <= Date.Parse(data.QueryData(0)).Date) Then
                             TestResult = True
                         Else
                             Return False
                         End If
                     Else
                         If IsNumeric(SearchValue) And IsNumeric(data.QueryData(0)) Then
-                            If Double.Parse(SearchValue) < Double.Parse(data.QueryData(0)) Then
+                            If Double.Parse(SearchValue) <= Double.Parse(data.QueryData(0)) Then
                                 TestResult = True
                             Else
                                 Return False
                             End If
                         Else
-                            If String.Compare(SearchValue.ToLower.Trim, data.QueryData(0).ToString.ToLower.Trim) < 0 Then
+                            If String.Compare(SearchValue.ToLower.Trim, data.QueryData(0).ToString.ToLower.Trim) <= 0 Then
                                 TestResult = True
                             Else
                                 Return False
