@@ -75,7 +75,7 @@ Module modEncryption
                 ' Convert ascii characters greater than 57 to "A"
                 intAsciiCharacter = Asc(strIncrementedPassword)
                 ' Gaps jump to the start of the next range: after "9" comes "A", and after "Z"
-                ' comes "a". Codes from 124 up become Chr(255), so the check below forces a carry.
+                ' comes "a". Codes from 123 up become Chr(255), so the check below forces a carry.
                 Select Case intAsciiCharacter
                     Case 0 To 47
                         strIncrementedPassword = "0"
@@ -83,7 +83,7 @@ Module modEncryption
                         strIncrementedPassword = "A"
                     Case 91 To 96
                         strIncrementedPassword = "a"
-                    Case 124 To 255
+                    Case 123 To 255
                         strIncrementedPassword = Chr(255)
                 End Select
             End If
@@ -148,18 +148,20 @@ Module modEncryption
                 StopAt = Length
                 For p = 1 To StopAt
                     'Pick a random character
-                    CurChr = CShort(Int(Rnd(1) * 36) - 1)
+                    CurChr = CShort(Int(SecureRnd() * 36))
                     If CurChr >= 0 And CurChr < 10 Then
                         'digit 0 -> 9
                         KeyBuffer = KeyBuffer & Format(CurChr, "0")
                     ElseIf CurChr < 37 Then
                         'alpha A-Z
                         If UpperAndLowercase Then
-                            If Int(Rnd(1) * 2) = 1 Then
-                                KeyBuffer = KeyBuffer & Chr(65 + CurChr)
+                            If Int(SecureRnd() * 2) = 1 Then
+                                KeyBuffer = KeyBuffer & Chr(55 + CurChr)
                             Else
-                                KeyBuffer = KeyBuffer & Chr(97 + CurChr)
+                                KeyBuffer = KeyBuffer & Chr(87 + CurChr)
                             End If
+                        Else
+                            KeyBuffer = KeyBuffer & Chr(55 + CurChr)
                         End If
                     End If
                 Next
@@ -175,18 +177,18 @@ Module modEncryption
 
                 Select Case CurrChar
                     Case "N"        ' Numeric 0 - 9
-                        CurChr = CShort(Int(Rnd(1) * 10) - 1)
+                        CurChr = CShort(Int(SecureRnd() * 10))
                         If CurChr >= 0 And CurChr < 10 Then
                             ' digit 0 -> 9 only
                             KeyBuffer = KeyBuffer & Format(CurChr, "0")
                         End If
 
                     Case "A"        ' Alpha A - Z
-                        CurChr = CShort(Int(Rnd(1) * 27) - 1)
+                        CurChr = CShort(Int(SecureRnd() * 26))
                         If CurChr >= 0 And CurChr < 27 Then
                             ' alpha A->Z only
                             If UpperAndLowercase Then
-                                If Int(Rnd(1) * 2) = 1 Then
+                                If Int(SecureRnd() * 2) = 1 Then
                                     KeyBuffer = KeyBuffer & Chr(65 + CurChr)
                                 Else
                                     KeyBuffer = KeyBuffer & Chr(97 + CurChr)
@@ -197,14 +199,14 @@ Module modEncryption
                         End If
 
                     Case "?"        ' Alphanumeric
-                        CurChr = CShort(Int(Rnd(1) * 36) - 1)
+                        CurChr = CShort(Int(SecureRnd() * 36))
                         If CurChr >= 0 And CurChr < 10 Then
                             ' digit 0 -> 9
                             KeyBuffer = KeyBuffer & Format(CurChr, "0")
                         ElseIf CurChr < 37 Then
                             ' alpha A-Z
                             If UpperAndLowercase Then
-                                If Int(Rnd(1) * 2) = 1 Then
+                                If Int(SecureRnd() * 2) = 1 Then
                                     KeyBuffer = KeyBuffer & Chr(55 + CurChr)
                                 Else
                                     KeyBuffer = KeyBuffer & Chr(87 + CurChr)
@@ -216,20 +218,20 @@ Module modEncryption
 
                     Case "~"        ' Special Character 32 - 47
                         ' Int(Rnd*14) is 0 to 13, giving codes 32 to 45.
-                        CurChr = CShort(Int(Rnd(1) * 14) + 32)
+                        CurChr = CShort(Int(SecureRnd() * 14) + 32)
                         KeyBuffer = KeyBuffer & Chr(CurChr)
 
                     Case "^"        ' Extended ASCII  127 -> 255
                         ' Int(Rnd*126) is 0 to 125, giving codes 127 to 252.
-                        CurChr = CShort(Int(Rnd(1) * 126) + 127)
+                        CurChr = CShort(Int(SecureRnd() * 126) + 127)
                         KeyBuffer = KeyBuffer & Chr(CurChr)
 
                     Case "*"        ' ALL TYPES ASCII 32 -> 127 and 48 -> 122
                         ' One draw in three spans codes 32 to 252; otherwise codes 48 to 121.
-                        If Int(Rnd(1) * 3) = 1 Then
-                            CurChr = CShort(Int(Rnd(1) * 221) + 32)
+                        If Int(SecureRnd() * 3) = 1 Then
+                            CurChr = CShort(Int(SecureRnd() * 221) + 32)
                         Else
-                            CurChr = CShort(Int(Rnd(1) * 74) + 48)
+                            CurChr = CShort(Int(SecureRnd() * 74) + 48)
                         End If
                         KeyBuffer = KeyBuffer & Chr(CurChr)
 
@@ -278,6 +280,7 @@ Module modEncryption
         Dim strKey As String
 
         strKey = ""
+        If strRoot = "" Then strRoot = Chr(0)
         ' The root is repeated, then cut to length: ("abc", 7) gives "abcabca".
         Do While Len(strKey) < intLength
             strKey = strKey & strRoot
@@ -337,5 +340,13 @@ Module modEncryption
             NewString = NewString & CharValue
         Next
         StrToHex = NewString
+    End Function
+
+    Private Function SecureRnd() As Double
+        Dim bytes(7) As Byte
+        Using rng As System.Security.Cryptography.RandomNumberGenerator = System.Security.Cryptography.RandomNumberGenerator.Create()
+            rng.GetBytes(bytes)
+        End Using
+        Return (BitConverter.ToUInt64(bytes, 0) >> 11) / 9007199254740992.0
     End Function
 End Module
