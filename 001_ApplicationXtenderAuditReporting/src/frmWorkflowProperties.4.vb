@@ -36,7 +36,7 @@ Partial Public Class frmWorkflowProperties
             ' inserting again.
             If WorkflowId < 0 Then
                 'Checks for an existing workflow of the same name.
-                SQL = "select * from IM_Workflows where AppID=" & AppID.ToString & " and Name like '" & txtName.Text.Replace("'", "''") & "'"
+                SQL = "select * from IM_Workflows where AppID=" & AppID.ToString & " and Name='" & txtName.Text.Replace("'", "''") & "'"
                 oRs = _AdoCon.Execute(SQL)
                 If Not oRs.EOF Then
                     MsgBox("There is already a workflow for this application with the same name. Please choose a different name.")
@@ -70,7 +70,7 @@ Partial Public Class frmWorkflowProperties
                 ' The insert gives no ID back, so it is read back by AppID and name. The
                 ' duplicate-name check above keeps this to one row, and Fields(0) takes the first
                 ' row returned.
-                SQL = "select id from IM_Workflows where AppID=" & AppID.ToString & " and Name like '" & txtName.Text.Replace("'", "''") & "'"
+                SQL = "select id from IM_Workflows where AppID=" & AppID.ToString & " and Name='" & txtName.Text.Replace("'", "''") & "'"
                 oRs = _AdoCon.Execute(SQL)
                 WorkflowId = oRs.Fields(0).Value
                 oRs.Close()
@@ -91,7 +91,7 @@ Partial Public Class frmWorkflowProperties
                 oRs.Close()
 
                 ' The workflow's own ID is excluded so that saving under an unchanged name passes.
-                SQL = "select * from IM_Workflows where AppID=" & AppID.ToString & " and Name like '" & txtName.Text.Replace("'", "''") & "' and ID<>" & WorkflowId.ToString
+                SQL = "select * from IM_Workflows where AppID=" & AppID.ToString & " and Name='" & txtName.Text.Replace("'", "''") & "' and ID<>" & WorkflowId.ToString
                 oRs = _AdoCon.Execute(SQL)
                 If Not oRs.EOF Then
                     MsgBox("There is already a workflow for this application with the same name. Please choose a different name.")
