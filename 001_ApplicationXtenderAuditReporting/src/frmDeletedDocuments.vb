@@ -100,9 +100,9 @@ Public Class frmDeletedDocuments
 
                     Case 3 ' Oracle
                         If SearchCriteria.Length > 0 Then
-                            SearchSQL = "select * from IM_DeleteMod_" & ApplicationID.ToString & "_Index where " & SearchCriteria & " AND ROWNUM <=2000;"
+                            SearchSQL = "select * from IM_DeleteMod_" & ApplicationID.ToString & "_Index where " & SearchCriteria & " AND ROWNUM <=2000"
                         Else
-                            SearchSQL = "select * from IM_DeleteMod_" & ApplicationID.ToString & "_Index where ROWNUM <=2000;"
+                            SearchSQL = "select * from IM_DeleteMod_" & ApplicationID.ToString & "_Index where ROWNUM <=2000"
                         End If
 
                     Case 4 'MySQL
@@ -888,7 +888,7 @@ Public Class frmDeletedDocuments
             For ColIndex = 0 To AppFieldCount - 1
                 comparer.NumericFields(3 + ColIndex) = False ' Index field
             Next
-            comparer.NumericFields(AppFieldCount + 3) = False ' Page Count
+            comparer.NumericFields(AppFieldCount + 3) = True ' Page Count
 
             comparer.DateFields = New Boolean(AppFieldCount + 3) {}
             comparer.DateFields(0) = True ' Date Time
