@@ -88,9 +88,9 @@ Public Class frmRetentionReview
                     End If
                 Case Is = DBTypes.Oracle
                     If Not SearchCrireria Is Nothing AndAlso SearchCrireria.Length Then
-                        NewRs = _AdoCon.Execute("select * from IM_RetentionReview as tbl1 inner join ae_dt" & AppId.ToString & " as tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 " & SearchCrireria & " and ROWNUM<=2000;")
+                        NewRs = _AdoCon.Execute("select * from IM_RetentionReview tbl1 inner join ae_dt" & AppId.ToString & " tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and " & SearchCrireria & " and ROWNUM<=2000")
                     Else
-                        NewRs = _AdoCon.Execute("select * from IM_RetentionReview as tbl1 inner join ae_dt" & AppId.ToString & " as tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 where ROWNUM<=2000;")
+                        NewRs = _AdoCon.Execute("select * from IM_RetentionReview tbl1 inner join ae_dt" & AppId.ToString & " tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and ROWNUM<=2000")
                     End If
                 Case Is = DBTypes.MySql
                     If Not SearchCrireria Is Nothing AndAlso SearchCrireria.Length Then
