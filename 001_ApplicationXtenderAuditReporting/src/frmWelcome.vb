@@ -46,6 +46,7 @@ Public Class frmWelcome
         If nGroupPerms.ShowDialog = Windows.Forms.DialogResult.OK Then
 
         End If
+        nGroupPerms.Dispose()
     End Sub
     Friend Sub cmdRetentionPolicies_Click(sender As System.Object, e As System.EventArgs) Handles cmdRetentionPolicies.Click
         Dim nRetention As New frmRetention
