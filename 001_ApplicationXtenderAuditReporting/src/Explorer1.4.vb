@@ -71,6 +71,7 @@ Partial Public Class Explorer1
 
         'get list of all aliases
         sSQL = "select * from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als")
+        AdoRs.Close()
         AdoRs = _AdoCon.Execute(sSQL)
         While Not AdoRs.EOF
             Dim domName As String
@@ -143,6 +144,7 @@ Partial Public Class Explorer1
 
         'add the number of aliases to the total number of things to process
         sSQL = "select count(*) from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login")
+        AdoRs.Close()
         AdoRs = _AdoCon.Execute(sSQL)
         ' Example: 3 aliases and 10 logins give a maximum of 14. Each login adds 1, and each alias
         ' adds 1 only in LDAP mode.
@@ -150,6 +152,7 @@ Partial Public Class Explorer1
 
         'get the users
         sSQL = "select * from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login")
+        AdoRs.Close()
         AdoRs = _AdoCon.Execute(sSQL)
         While Not AdoRs.EOF
             row = reportData.Rows.Add()
@@ -175,7 +178,7 @@ Partial Public Class Explorer1
             row(1) = userName
 
             'gather the global permissions for the user
-            sSQL = "select * from ae_perms where appid=0 and usrid=" & userId.ToString
+            sSQL = "select * from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_perms", "ae_perms") & " where appid=0 and usrid=" & userId.ToString
             AdoRs2 = _AdoCon.Execute(sSQL)
             If Not AdoRs2.EOF Then
                 access1 = Long.Parse(AdoRs2.Fields("access1").Value)
@@ -266,15 +269,16 @@ Partial Public Class Explorer1
                 ' When the user has no record for this application, the row starts from the merged
                 ' global lists and applies the group entries for this application.
                 If AdoRs2.EOF Then
+                    AdoRs2.Close()
                     Dim appAllowedPerms() As String = allowedPerms
                     Dim appDisallowedPerms() As String = disallowedPerms
 
                     For Each group As String In groupList
                         If allowedAccess.ContainsKey(group & "-" & appName) Then
-                            appAllowedPerms = CombineStringArrays(allowedPerms, RemoveItemsFromArray(RemoveItemsFromArray(allowedAccess.Item(group & "-" & appName), disallowedPerms), appDisallowedPerms))
+                            appAllowedPerms = CombineStringArrays(appAllowedPerms, RemoveItemsFromArray(RemoveItemsFromArray(allowedAccess.Item(group & "-" & appName), disallowedPerms), appDisallowedPerms))
                         End If
                         If disallowedAccess.ContainsKey(group & "-" & appName) Then
-                            appDisallowedPerms = CombineStringArrays(disallowedPerms, RemoveItemsFromArray(disallowedAccess.Item(group & "-" & appName), allowedPerms))
+                            appDisallowedPerms = CombineStringArrays(appDisallowedPerms, RemoveItemsFromArray(disallowedAccess.Item(group & "-" & appName), allowedPerms))
                         End If
                     Next
 
@@ -308,10 +312,10 @@ Partial Public Class Explorer1
 
                         For Each group As String In groupList
                             If allowedAccess.ContainsKey(group & "-" & appName) Then
-                                userAppAllowedPerms = CombineStringArrays(allowedPerms, RemoveItemsFromArray(RemoveItemsFromArray(allowedAccess.Item(group & "-" & appName), disallowedPerms), userAppDisallowedPerms))
+                                userAppAllowedPerms = CombineStringArrays(userAppAllowedPerms, RemoveItemsFromArray(RemoveItemsFromArray(allowedAccess.Item(group & "-" & appName), disallowedPerms), userAppDisallowedPerms))
                             End If
                             If disallowedAccess.ContainsKey(group & "-" & appName) Then
-                                userAppDisallowedPerms = CombineStringArrays(disallowedPerms, RemoveItemsFromArray(disallowedAccess.Item(group & "-" & appName), allowedPerms))
+                                userAppDisallowedPerms = CombineStringArrays(userAppDisallowedPerms, RemoveItemsFromArray(disallowedAccess.Item(group & "-" & appName), allowedPerms))
                             End If
                         Next
 
@@ -333,6 +337,7 @@ Partial Public Class Explorer1
 
                 AdoRs3.MoveNext()
             End While
+            AdoRs3.Close()
 
             pbGeneratingReport.Value += 1
             AdoRs.MoveNext()
@@ -391,7 +396,7 @@ Partial Public Class Explorer1
                             Dim groupAppAllowedPerms() As String = groupAllowedPerms
                             Dim groupAppDisallowedPerms() As String = groupDisallowedPerms
 
-                            For Each group As String In aliasNames
+                            For Each group As String In New String() {aliasName}
                                 If allowedAccess.ContainsKey(group & "-" & appName) Then
                                     groupAppAllowedPerms = CombineStringArrays(groupAllowedPerms, RemoveItemsFromArray(RemoveItemsFromArray(allowedAccess.Item(group & "-" & appName), groupDisallowedPerms), groupAppDisallowedPerms))
                                 End If
@@ -412,6 +417,7 @@ Partial Public Class Explorer1
 
                             AdoRs4.MoveNext()
                         End While
+                        AdoRs4.Close()
                     Next
                 End If
 
@@ -437,7 +443,9 @@ Partial Public Class Explorer1
             MsgBox("The report definition file [" & report & "] could not be found. Generic version will be used for now.")
         End If
         ' The definition is read from the reports folder beside the executable.
-        ReportViewer1.LocalReport.LoadReportDefinition(New StreamReader(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & report))
+        Using reportReader As New StreamReader(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & report)
+            ReportViewer1.LocalReport.LoadReportDefinition(reportReader)
+        End Using
 
         ' This name must match the dataset name declared in permissionsbyuser.rdlc, or the report
         ' finds no data.
