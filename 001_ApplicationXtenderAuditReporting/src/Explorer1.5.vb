@@ -67,6 +67,7 @@ Partial Public Class Explorer1
         End If
 
         strSQL = "select * from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als")
+        rTemp.Close()
         rTemp = _AdoCon.Execute(strSQL)
 
         Do While Not rTemp.EOF
@@ -136,6 +137,7 @@ Partial Public Class Explorer1
 
         Loop
 
+        rTemp.Close()
         rTemp = _AdoCon.Execute("select count(*) from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login"))
         ' One tick is added per login and one per alias, with one spare. For example, 3 aliases
         ' and 10 logins give a maximum of 14.
@@ -145,6 +147,7 @@ Partial Public Class Explorer1
         Dim pr As DataRow
 
         'member of local groups or of other groups
+        rTemp.Close()
         rTemp = _AdoCon.Execute("select * from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login"))
         Do While Not rTemp.EOF
             pr = dtReport.Rows.Add()
@@ -259,13 +262,14 @@ Partial Public Class Explorer1
                 ' are the starting point. Group app-specific rights are layered on top, and one
                 ' row is still written for the app.
                 If rPerms.EOF Then
+                    rPerms.Close()
 
                     For Each n As String In linkedGroups
                         If LoginPermsSummary.ContainsKey(n & "-" & appName) Then
-                            arrTempAllowed = CombineStringArrays(allowed, RemoveItemsFromArray(RemoveItemsFromArray(LoginPermsSummary(n & "-" & appName), disallowed), arrTempDisallowed))
+                            arrTempAllowed = CombineStringArrays(arrTempAllowed, RemoveItemsFromArray(RemoveItemsFromArray(LoginPermsSummary(n & "-" & appName), disallowed), arrTempDisallowed))
                         End If
                         If GroupPermsSummary.ContainsKey(n & "-" & appName) Then
-                            arrTempDisallowed = CombineStringArrays(disallowed, RemoveItemsFromArray(GroupPermsSummary(n & "-" & appName), allowed))
+                            arrTempDisallowed = CombineStringArrays(arrTempDisallowed, RemoveItemsFromArray(GroupPermsSummary(n & "-" & appName), allowed))
                         End If
                     Next
 
@@ -302,10 +306,10 @@ Partial Public Class Explorer1
 
                         For Each n As String In linkedGroups
                             If LoginPermsSummary.ContainsKey(n & "-" & appName) Then
-                                arrAggAllowed = CombineStringArrays(allowed, RemoveItemsFromArray(RemoveItemsFromArray(LoginPermsSummary(n & "-" & appName), disallowed), arrAggDisallowed))
+                                arrAggAllowed = CombineStringArrays(arrAggAllowed, RemoveItemsFromArray(RemoveItemsFromArray(LoginPermsSummary(n & "-" & appName), disallowed), arrAggDisallowed))
                             End If
                             If GroupPermsSummary.ContainsKey(n & "-" & appName) Then
-                                arrAggDisallowed = CombineStringArrays(disallowed, RemoveItemsFromArray(GroupPermsSummary(n & "-" & appName), allowed))
+                                arrAggDisallowed = CombineStringArrays(arrAggDisallowed, RemoveItemsFromArray(GroupPermsSummary(n & "-" & appName), allowed))
                             End If
                         Next
 
@@ -326,6 +330,7 @@ Partial Public Class Explorer1
                 End If
                 rApps.MoveNext()
             Loop
+            rApps.Close()
 
             ' One progress tick per login, matching the login count used in the maximum.
             Me.pbGeneratingReport.Value += 1
@@ -397,7 +402,7 @@ Partial Public Class Explorer1
                             Dim arrAggDisallowed() As String = arrTempDisallowed
 
 
-                            For Each n As String In arrAliases
+                            For Each n As String In New String() {g}
                                 If LoginPermsSummary.ContainsKey(n & "-" & appName) Then
                                     arrAggAllowed = CombineStringArrays(arrTempAllowed, RemoveItemsFromArray(RemoveItemsFromArray(LoginPermsSummary(n & "-" & appName), arrTempDisallowed), arrAggDisallowed))
                                 End If
@@ -418,6 +423,7 @@ Partial Public Class Explorer1
 
                             rGroupApps.MoveNext()
                         Loop
+                        rGroupApps.Close()
 
                     Next
                 End If
@@ -447,7 +453,9 @@ Partial Public Class Explorer1
             MsgBox("The report definition file [" & strReportFile & "] could not be found. Generic version will be used for now.")
         End If
 
-        Me.ReportViewer1.LocalReport.LoadReportDefinition(New StreamReader(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & strReportFile))
+        Using reportReader As New StreamReader(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & strReportFile)
+            Me.ReportViewer1.LocalReport.LoadReportDefinition(reportReader)
+        End Using
 
         ' This name must match the dataset name declared inside PermissionsSummary.rdlc, or the
         ' report cannot bind the table.
