@@ -75,7 +75,8 @@ Namespace ReportsTests
 
         ' Report templates: a new folder, a new template in it (claims of the group "Claims
         ' Processors" over the last 30 days, run at once), kept in reports.data; reopened, it runs as
-        ' itself, its properties show its group, and it is printed, moved by drag and drop and deleted.
+        ' itself, its properties show its group and save its chart axes, and it is printed, moved by
+        ' drag and drop (alone, then with its folder) and deleted.
         <Fact>
         Public Sub ReportTemplatesAreMadeRunKeptEditedMovedAndDeleted()
             Dim ex As Explorer1 = OpenAuditReports(reply:=Function(m) If(m.Contains("run this report now"), "Yes", If(m.Contains("Are you sure"), "Yes", "OK")))
@@ -113,11 +114,15 @@ Namespace ReportsTests
             OnProperties = Sub(d)
                                checkedGroups = d.lstGroups.CheckedItems.Cast(Of String).ToArray()
                                d.TextBox1.Text = "Claims clerks"
+                               d.txtXDataItem.SelectedItem = "Event"
+                               d.txtYDateItem.SelectedItem = "Count"
                                d.OK_Button.PerformClick()
                            End Sub
             ex.ToolStripMenuItem3.PerformClick()
             Assert.Equal({"Claims Processors"}, checkedGroups)
             Assert.Contains(Messages, Function(m) m.Contains("Your report properties have been updated."))
+            Assert.Contains("XDataItem:Event", File.ReadAllText(data))
+            Assert.Contains("YDataItem:Count", File.ReadAllText(data))
 
             InputText = "Done"
             ex.ToolStripMenuItem4.PerformClick()
@@ -127,10 +132,20 @@ Namespace ReportsTests
             Protected_(ex.TreeView, "OnDragDrop", New DragEventArgs(New DataObject(moved), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
             Assert.Contains("TreeFolder:Clerks\Done", File.ReadAllText(data))
 
-            ex.TreeView.SelectedNode = FindNode(ex.TreeView.Nodes, "Clerks\Done\Claims clerks")
+            ' A folder dragged onto another takes its reports along.
+            ex.TreeView.SelectedNode = Nothing
+            InputText = "Archive"
+            ex.ToolStripMenuItem4.PerformClick()
+            target = FindNode(ex.TreeView.Nodes, "Archive")
+            at = ex.TreeView.PointToScreen(New Drawing.Point(target.Bounds.X + 2, target.Bounds.Y + 2))
+            Protected_(ex.TreeView, "OnDragDrop", New DragEventArgs(New DataObject(FindNode(ex.TreeView.Nodes, "Clerks\Done")), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+            Assert.Contains("TreeFolder:Archive\Done", File.ReadAllText(data))
+            Assert.NotNull(FindNode(ex.TreeView.Nodes, "Archive\Done\Claims clerks"))
+
+            ex.TreeView.SelectedNode = FindNode(ex.TreeView.Nodes, "Archive\Done\Claims clerks")
             ex.mnuDeleteReportTemplate.PerformClick()
             Assert.DoesNotContain("ReportName", File.ReadAllText(data))
-            Assert.Null(FindNode(ex.TreeView.Nodes, "Clerks\Done\Claims clerks"))
+            Assert.Null(FindNode(ex.TreeView.Nodes, "Archive\Done\Claims clerks"))
         End Sub
 
         ' Permission reports (menu Reports, bit 256): by user, by application and the summary list
