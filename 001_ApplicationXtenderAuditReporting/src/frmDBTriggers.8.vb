@@ -100,11 +100,11 @@ Partial Public Class frmDBTriggers
                 ' A delete has only :old values, so the deleted row's docid and IdxID are queued.
                 _SQL = _SQL & "if (:old.docid is not null) THEN " & vbCrLf
                 If _DbVersion.Major > 7 Then
-                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck([ID],[AppId],[DocID],[IndxId],[Reason],[Status],[Tstamp] )"
-                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:old.DocID,:old.IdxID,0,0,SYSDATE)"
+                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck(ID,AppId,DocID,IndxId,Reason,Status,Tstamp )"
+                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:old.DocID,:old.IdxID,0,0,SYSDATE);" & vbCrLf
                 Else
-                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck([ID],[AppId],[DocID],[Reason],[Status],[Tstamp] )"
-                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:old.DocID,0,0,SYSDATE)"
+                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck(ID,AppId,DocID,Reason,Status,Tstamp )"
+                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:old.DocID,0,0,SYSDATE);" & vbCrLf
                 End If
                 _SQL = _SQL & "END IF;" & vbCrLf
                 _SQL = _SQL & "end;"
@@ -195,11 +195,11 @@ Partial Public Class frmDBTriggers
                 ' An insert has only :new values to read.
                 _SQL = _SQL & "if (:new.docid is not null) THEN " & vbCrLf
                 If _DbVersion.Major > 7 Then
-                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck([ID],[AppId],[DocID],[IndxId],[Reason],[Status],[Tstamp] )"
-                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:new.DocID,:new.IdxID,1,0,SYSDATE)"
+                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck(ID,AppId,DocID,IndxId,Reason,Status,Tstamp )"
+                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:new.DocID,:new.IdxID,1,0,SYSDATE);" & vbCrLf
                 Else
-                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck([ID],[AppId],[DocID],[Reason],[Status],[Tstamp] )"
-                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:new.DocID,1,0,SYSDATE)"
+                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck(ID,AppId,DocID,Reason,Status,Tstamp )"
+                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:new.DocID,1,0,SYSDATE);" & vbCrLf
                 End If
                 _SQL = _SQL & "END IF;" & vbCrLf
                 _SQL = _SQL & "end;"
@@ -288,11 +288,11 @@ Partial Public Class frmDBTriggers
                 ' Reads :new, matching the SQL Server branch, which also reads the updated values.
                 _SQL = _SQL & "if (:new.docid is not null) THEN " & vbCrLf
                 If _DbVersion.Major > 7 Then
-                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck([ID],[AppId],[DocID],[IndxId],[Reason],[Status],[Tstamp] )"
-                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:new.DocID,:new.IdxID,2,0,SYSDATE)"
+                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck(ID,AppId,DocID,IndxId,Reason,Status,Tstamp )"
+                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:new.DocID,:new.IdxID,2,0,SYSDATE);" & vbCrLf
                 Else
-                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck([ID],[AppId],[DocID],[Reason],[Status],[Tstamp] )"
-                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:new.DocID,2,0,SYSDATE)"
+                    _SQL = _SQL & "    INSERT INTO IM_WfToCheck(ID,AppId,DocID,Reason,Status,Tstamp )"
+                    _SQL = _SQL & "    VALUES (IM_WfToCheck_seq.NEXTVAL," & AppId.ToString() & " ,:new.DocID,2,0,SYSDATE);" & vbCrLf
                 End If
                 _SQL = _SQL & "END IF;" & vbCrLf
                 _SQL = _SQL & "end;"
