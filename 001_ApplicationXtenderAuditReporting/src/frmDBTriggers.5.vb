@@ -241,16 +241,16 @@ Partial Public Class frmDBTriggers
                     End Try
                 Case modMain.DBTypes.Oracle
                     sql = "CREATE TABLE IM_WFTasks ("
-                    sql &= "[ID] NUMBER(18, 0) NOT NULL ,"
-                    sql &= " [AppID] NUMBER(18, 0) NOT NULL ,"
-                    sql &= " [DocID] NUMBER(18, 0) NOT NULL ,"
-                    sql &= " [WFID] NUMBER(18, 0) NOT NULL ,"
-                    sql &= " [ActionID] NUMBER(18, 0) NOT NULL ,"
-                    sql &= " [Status] NUMBER(18, 0) NOT NULL ,"
-                    sql &= " [Details] VARCHAR2(500) NULL,"
-                    sql &= " [ModifiedBy] VARCHAR2(50) NULL,"
-                    sql &= " [LastCheckin] TIMESTAMP NULL,"
-                    sql &= " [Workstation] VARCHAR2(50) NULL"
+                    sql &= "ID NUMBER(18, 0) NOT NULL ,"
+                    sql &= " AppID NUMBER(18, 0) NOT NULL ,"
+                    sql &= " DocID NUMBER(18, 0) NOT NULL ,"
+                    sql &= " WFID NUMBER(18, 0) NOT NULL ,"
+                    sql &= " ActionID NUMBER(18, 0) NOT NULL ,"
+                    sql &= " Status NUMBER(18, 0) NOT NULL ,"
+                    sql &= " Details VARCHAR2(500) NULL,"
+                    sql &= " ModifiedBy VARCHAR2(50) NULL,"
+                    sql &= " LastCheckin TIMESTAMP NULL,"
+                    sql &= " Workstation VARCHAR2(50) NULL"
                     sql &= ")"
                     Try
                         _DBCon.Execute(sql)
@@ -325,18 +325,18 @@ Partial Public Class frmDBTriggers
                         Return
                     End Try
                 Case modMain.DBTypes.Oracle
-                    sql = "CREATE TABLE [IM_WfToCheck]("
-                    sql &= " [ID] NUMBER(18, 0) NOT NULL,"
-                    sql &= " [APPID] NUMBER(18, 0) NOT NULL,"
-                    sql &= " [DocID] NUMBER(18, 0) NOT NULL,"
-                    sql &= " [Reason] NUMBER(18, 0) NOT NULL,"
+                    sql = "CREATE TABLE IM_WfToCheck("
+                    sql &= " ID NUMBER(18, 0) NOT NULL,"
+                    sql &= " APPID NUMBER(18, 0) NOT NULL,"
+                    sql &= " DocID NUMBER(18, 0) NOT NULL,"
+                    sql &= " Reason NUMBER(18, 0) NOT NULL,"
                     ' This uses the same version test as the SQL Server branch, so both database
                     ' types get the same columns.
                     If _DbVersion.Major > 7 Then
-                        sql &= " [IndxId] NUMBER(18, 0) NULL,"
+                        sql &= " IndxId NUMBER(18, 0) NULL,"
                     End If
-                    sql &= " [Status] NUMBER(18, 0) NULL,"
-                    sql &= " [Tstamp] TIMESTAMP NULL"
+                    sql &= " Status NUMBER(18, 0) NULL,"
+                    sql &= " Tstamp TIMESTAMP NULL"
                     sql &= " )"
                     Try
                         _DBCon.Execute(sql)
