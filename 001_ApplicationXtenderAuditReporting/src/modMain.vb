@@ -376,7 +376,7 @@ Module modMain
             For Each sAppID In _AppIDsToName.AllKeys
                 Dim Key2 As Integer = CInt(sAppID)
                 Try
-                    Dim oAudiSetting As AuditPurgeSettings
+                    Dim oAudiSetting As AuditPurgeSettings = New AuditPurgeSettings
                     Try
                         oRs = _AdoCon.Execute("select * from IM_AuditSettings where key2=" & Key2.ToString)
                     Catch ex As Exception
@@ -1036,7 +1036,7 @@ CloseRecordset:
             Case DBTypes.SQL
                 SQL = "SELECT * FROM sysobjects where lower(name) = '" & TriggerName.ToLower.Replace("'", "''") & "' AND type = 'TR'"
             Case DBTypes.Oracle
-                SQL = "select trigger_name,status from user_triggers where lower(trigger_name) = '" & TriggerName.ToLower.Replace("'", "''") & "';"
+                SQL = "select trigger_name,status from user_triggers where lower(trigger_name) = '" & TriggerName.ToLower.Replace("'", "''") & "'"
 
             Case Else
                 Return False
@@ -1076,7 +1076,7 @@ CloseRecordset:
                 Case DBTypes.SQL
                     SQL = "drop trigger " & TriggerName
                 Case DBTypes.Oracle
-                    SQL = "drop trigger " & TriggerName & ";"
+                    SQL = "drop trigger " & TriggerName
 
             End Select
             Try
