@@ -188,5 +188,24 @@ Namespace AdminTests
             Assert.DoesNotContain("im_retentiontrigger_2", Triggers())
             Assert.Empty(answers)
         End Sub
+
+        ' A failed read of the app flags after the rename gives ae_dl2 its name back, drops the
+        ' new ae_dlsd2 and leaves ae_apps pointing at ae_dl2.
+        <Fact>
+        Public Sub RetentionFlagsFailureRestoresTheOriginalTable()
+            LoadAdminDb("ALTER TABLE ae_apps CHANGE flags flagsx int NOT NULL DEFAULT 0")
+            Dim answers = AnswerMessageBoxes("Yes")
+            DBScheme = ""
+            ConnectionString = AdminConString
+            _DbType = GetDBType()
+            Dim f As New frmDBTriggers
+            f.DBCon = _AdoCon
+            Dim pages As String = Query("select count(*) from ae_dl2")
+            CallPrivate(f, "EnableRetentionOnApp", 2)
+            Assert.Equal(pages, Query("select count(*) from ae_dl2"))
+            Assert.Equal("", Query("show tables like 'ae_dlsd2'"))
+            Assert.Equal("ae_dl2", Query("select dlname from ae_apps where appid=2"))
+            Assert.Contains("getting application flags", String.Join("|", answers))
+        End Sub
     End Class
 End Namespace

@@ -44,6 +44,25 @@ Namespace StartTests
             Assert.Equal(ConString, CType(ConStrings("T001"), AdoConnection).ConString)
         End Sub
 
+        ' Modify shows a saved profile's scheme and Save keeps it.
+        <Fact>
+        Public Sub ModifyAndSaveKeepTheProfilesScheme()
+            LoadDb()
+            SaveProfile("Other", "x")
+            ConStrings.Add(New AdoConnection With {.Name = "T001", .Type = "Microsoft SQL Server", .Server = "127.0.0.1", .User = "axar", .Password = "axar-stand-in", .Dbase = DbName, .Scheme = "dbo", .ConString = ConString}, "T001")
+            Dim answers = AnswerMessageBoxes("Yes")
+            Dim frm As New frmConnectionProperties
+            frm.Show()
+            frm.lstProfiles.SelectedItem = "T001"
+            frm.cmdModify.PerformClick()
+            Assert.Equal("dbo", frm.txtScheme.Text)
+            frm.cmdSave.PerformClick()
+            frm.cmdSaveAndClose.PerformClick()
+            Assert.Empty(answers)
+            LoadConStrings()
+            Assert.Equal("dbo", CType(ConStrings("T001"), AdoConnection).Scheme)
+        End Sub
+
         ' Login: the main window opens with the welcome panel inside, its menus and the welcome
         ' buttons set from the permission bits of the user's group (IM_Perms), and the login closes.
         <Fact>
