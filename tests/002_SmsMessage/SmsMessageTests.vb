@@ -48,6 +48,22 @@ Public Class SmsMessageTests
     End Sub
 
     <Fact>
+    Public Sub SendMessage_HtmlBodyKeepsNonAsciiText()
+        Dim peer = MailPeer.Smtp()
+        Dim sms = NewMessage(peer)
+        sms.To = "ops@example.org"
+        sms.MailUser = "mailer"
+        sms.IsHtml = True
+        sms.Msg = "<b>Caf" & ChrW(233) & "</b> " & ChrW(8211) & " M" & ChrW(252) & "ller"
+        sms.SendMessage()
+        peer.Finish()
+
+        Assert.Contains("RCPT TO:<ops@example.org>", peer.Commands)
+        Dim body = peer.Data.Substring(peer.Data.IndexOf(vbCrLf & vbCrLf)).Trim()
+        Assert.Equal(sms.Msg, Encoding.Unicode.GetString(Convert.FromBase64String(body)))
+    End Sub
+
+    <Fact>
     Public Sub SendMessage_WrapsAFailureWithTheRecipient()
         Dim sms As New SmsMessage.SmsMessage With {.MailServer = "127.0.0.1", .OutboundPort = 1, .From = "a@example.org", .To = "b@example.org", .Subject = "s", .Msg = "m"}
         Dim ex = Assert.Throws(Of Exception)(Sub() sms.SendMessage())

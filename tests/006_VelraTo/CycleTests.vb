@@ -213,6 +213,8 @@ Public Class CycleTests
         Next
         cn.Execute("insert into IM_WfToCheck (APPID, DocID, Reason, Status, Tstamp) values (1, 2, 1, 0, getutcdate()), (1, 1, 2, 0, getutcdate()), (1, 3, 0, 0, getutcdate())")
         cn.Execute("insert into IM_WFTasks (AppID, DocID, WFID, ActionID, Status, LastCheckin) values (1, 3, 1, 2, 1, getutcdate() - INTERVAL 2 HOUR)")
+        ' A finished task sent back to pending: action -1 fails outside any single action.
+        cn.Execute("insert into IM_WFTasks (AppID, DocID, WFID, ActionID, Status, LastCheckin) values (1, 3, 1, -1, 0, getutcdate() - INTERVAL 2 HOUR)")
 
         Dim count As Func(Of String, Integer) = Function(sql) CInt(StandInDb.Scalar(cn, "select count(*) from " & sql))
         Using server As New AxWebServer.AxServer(port, "Server=127.0.0.1;User ID=axar;Password=axar-stand-in"), mail As New SmtpServer(mailPort)
@@ -222,6 +224,7 @@ Public Class CycleTests
             Assert.Equal(0, count("IM_WfToCheck"))
             Assert.Equal(2, count("IM_WFTasks where Status=0 and ActionID=0"))
             Assert.Equal(1, count("IM_WFTasks where DocID=3 and Status=-2 and Details like 'Timout occured performing action # 2%'"))
+            Assert.Equal(1, count("IM_WFTasks where DocID=3 and Status=-2 and ActionID=-1"))
             cn.Execute("update IM_WFTasks set LastCheckin = LastCheckin - INTERVAL 1 MINUTE where Status=0")
             svc.Tick()
             svc.Stop()

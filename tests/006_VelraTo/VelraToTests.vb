@@ -55,7 +55,8 @@ Public Class VelraToTests
         cn.Execute("CREATE TABLE [IM_AppFlags] ([ID] [numeric](18, 0) IDENTITY (1, 1) NOT NULL ,[AppID] [numeric](18, 0) NOT NULL ,[DeleteExtended] [bit] NOT NULL ,[IndexingExtended] [bit] NOT NULL ,[RetentionEnabled] [bit] NOT NULL ,[FileChecksumEnabled] [bit] NOT NULL ,[WorkflowEnabled] [bit] NOT NULL ) ON [PRIMARY]")
         cn.Execute("CREATE TABLE [IM_IndexMod_1] (" & vbTab & "[ID] [numeric](18, 0) IDENTITY (1, 1) NOT NULL , [DocID] [numeric](18, 0) NOT NULL , [Tsstamp] [datetime] NOT NULL , [PrevValue1] [varchar] (255) COLLATE SQL_Latin1_General_CP1_CI_AS NULL) ON [PRIMARY]")
         ' CLAIMS (app 1): auto purge on; page views (8) and index changes (7) after 30 days (19, 17).
-        For Each row In New String() {"1,1,'yes'", "8,1,'yes'", "19,1,'30'", "7,1,'yes'", "17,1,'30'"}
+        ' INVOICES (app 2): auto purge on, no category, so its 120-day page view stays.
+        For Each row In New String() {"1,1,'yes'", "8,1,'yes'", "19,1,'30'", "7,1,'yes'", "17,1,'30'", "1,2,'yes'"}
             cn.Execute("insert into IM_AuditSettings (Key1, Key2, Value) values (" & row & ")")
         Next
         cn.Execute("insert into IM_AppFlags (AppID, DeleteExtended, IndexingExtended, RetentionEnabled, FileChecksumEnabled, WorkflowEnabled) values (1, 0, 1, 0, 1, 0)")
@@ -78,7 +79,7 @@ Public Class VelraToTests
         Assert.Equal(0, left("appid=1 and eventid in (15, 18) and tsstamp < getutcdate() - INTERVAL 30 DAY"))
         Assert.Equal(2, left("appid=1 and eventid in (15, 18)"))       ' the recent ones stay
         Assert.Equal(1, left("appid=1 and eventid=13 and tsstamp < getutcdate() - INTERVAL 30 DAY")) ' Add is off
-        Assert.Equal(4, left("appid=2"))                               ' no settings: untouched
+        Assert.Equal(4, left("appid=2"))                               ' no category on: untouched
         Assert.Equal("new", StandInDb.Scalar(cn, "select group_concat(PrevValue1) from IM_IndexMod_1"))
         cn.Close()
     End Sub
