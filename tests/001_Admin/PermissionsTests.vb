@@ -57,5 +57,29 @@ Namespace AdminTests
             Assert.False(WelcomeForm.cmdConfigureDB.Visible)
             Assert.False(main.ToolStripMenuItem10.Enabled)
         End Sub
+
+        ' Boxes ticked with one member selected stay with that member when a second is selected
+        ' too (the save prompt answered Yes), not with the first of the selection.
+        <Fact>
+        Public Sub EditsStayWithTheirMemberWhenASecondIsSelected()
+            LoadAdminDb()
+            Dim answers = AnswerMessageBoxes("Yes")
+            Login()
+            RunDialog(Of frmPermissions)(Sub() WelcomeForm.cmdPermissions_Click(Nothing, EventArgs.Empty),
+                Sub(f)
+                    For Each name In {"root", "sys"}
+                        f.txtMemberName.Text = name
+                        f.cmdAddMember.PerformClick()
+                    Next
+                    f.lstMembers.ClearSelected()
+                    f.lstMembers.SetSelected(f.lstMembers.Items.IndexOf("sys"), True)
+                    answers.Clear()
+                    f.optPurging.Checked = True
+                    f.lstMembers.SetSelected(f.lstMembers.Items.IndexOf("root"), True)
+                    Assert.Contains("Do you want to save the permission changes?", answers.Single())
+                    f.cmdSave.PerformClick()
+                End Sub)
+            Assert.Equal("root 0|sys 16", Query("select MemberName, PermFlags from IM_Perms order by MemberName"))
+        End Sub
     End Class
 End Namespace

@@ -132,6 +132,49 @@ Namespace DocToolsTests
                          answers.Where(Function(a) Not a.Contains("Are you sure") AndAlso Not a.Contains("file date")).Select(Function(a) a.Trim).ToArray)
         End Sub
 
+        ' Fix dates skips a day past the month's end (31 April) and goes on to the later rows.
+        <Fact>
+        Public Sub FixDatesSkipsADayPastTheMonthsEnd()
+            LoadDocDb("UPDATE ae_dt1 SET field3='31-04-19' WHERE docid=1; UPDATE ae_dt1 SET field3='25-12-19' WHERE docid=2;")
+            Dim answers = AnswerMessageBoxes("OK")
+            Dim f = OpenTools()
+            f.optFixDates.Checked = True
+            f.cmdNext.PerformClick()
+            f.txtApplication.SelectedItem = "CLAIMS"
+            f.cmdNext.PerformClick()
+            f.lstField.SelectedItem = "CLAIM DATE"
+            f.cmdNext.PerformClick()
+            f.optFixDates_DDMMYYYY.Checked = True
+            f.optStart_DateFix.PerformClick()
+            Assert.Equal("31-04-19|2019-12-25", Query("select field3 from ae_dt1 where docid in (1,2) order by docid"))
+            Assert.Equal("This process is complete.  There where 3 records inspected, and 1 records modified.", answers.Single().Trim)
+        End Sub
+
+        ' Find and replace with a NULL in another index field of a matching row: the preview
+        ' lists it (blank there) and Start replaces it, and the controls are enabled again.
+        <Fact>
+        Public Sub FindReplaceToleratesANullInAnotherField()
+            LoadDocDb("UPDATE ae_dt1 SET field4=NULL WHERE docid=3;")
+            Dim answers = AnswerMessageBoxes("Yes")
+            Dim f = OpenTools()
+            f.cmdPerformFindReplace.Checked = True
+            f.cmdNext.PerformClick()
+            f.txtApplication.SelectedItem = "CLAIMS"
+            f.cmdNext.PerformClick()
+            f.lstField.SelectedItem = "CLAIMANT"
+            f.cmdNext.PerformClick()
+            f.txtFindReplace_SearchString.Text = "ACME"
+            f.txtFindReplace_ReplaceValue.Text = "APEX"
+            f.cmdFindReplace_Preview.PerformClick()
+            Dim results = Application.OpenForms.OfType(Of frmResults).Single()
+            Assert.Equal("1 C-1001 APEX LTD 2019-03-02 CLOSED|3 C-1003 APEX LTD 2026-12-01 ", Rows(results.lstResults))
+            Assert.True(f.cmdStartFindReplace.Enabled AndAlso f.cmdNewTask.Enabled)
+            f.cmdStartFindReplace.PerformClick()
+            Assert.Equal("1 APEX LTD|2 BLUE SKY INC|3 APEX LTD", Query("select docid, field2 from ae_dt1 order by docid"))
+            Assert.True(f.cmdFindReplace_Preview.Enabled AndAlso f.cmdNewTask.Enabled AndAlso f.cmdStartFindReplace.Text = "Start")
+            Assert.Equal("There where 2 records updated.", answers.Last().Trim)
+        End Sub
+
         ' Recover from the XE table: the documents ae_dt lacks are copied with their page rows and
         ' counted; compared without the document ID, a copy with the same index values is skipped.
         <Fact>
