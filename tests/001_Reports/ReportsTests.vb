@@ -173,6 +173,26 @@ Namespace ReportsTests
             Next
         End Sub
 
+        ' A login in two groups with rights for the same application gets both groups' rights there,
+        ' and its own row for an application keeps its own rights and adds the groups' ones: the
+        ' same in all three permission reports.
+        <Fact>
+        Public Sub PermissionReportsMergeEveryGroupAndTheLoginsOwnApplicationRights()
+            Dim ex As Explorer1 = OpenAuditReports("INSERT INTO ae_als VALUES (3, 'Auditors'); INSERT INTO ae_amap VALUES (3, 2, 'JSMITH'); INSERT INTO ae_perms (appid, usrid, access1, access2, mask1, mask2, licgroup, permflags) VALUES (1, -3, 8, 0, 32, 0, 1, 0), (2, 2, 16, 0, 64, 0, 1, 0)")
+            Dim rights = Function(s As String) s.Split({" "c, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(w) w <> "Right").Select(Function(n) "Right " & n).OrderBy(Function(r) r).ToArray()
+            For Each item In {ex.ByUserToolStripMenuItem, ex.ByApplicationToolStripMenuItem, ex.SummaryReportToolStripMenuItem}
+                item.PerformClick()
+                Dim jane = ReportRows(ex).Rows.Cast(Of DataRow).Where(Function(r) CStr(r("usrnam")) = "Jane Smith (2)").ToDictionary(Function(r) CStr(r("AppName")))
+                Assert.Equal({"(Global Profile)", "CLAIMS", "INVOICES"}, jane.Keys.OrderBy(Function(k) k))
+                Assert.Equal({"Right 1"}, rights(CStr(jane("(Global Profile)")("Permissions"))))
+                Assert.Equal({"Auditors", "Clerks"}, CStr(jane("CLAIMS")("GroupName")).Split({" "c, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).OrderBy(Function(g) g))
+                Assert.Equal({"Right 1", "Right 2", "Right 4"}, rights(CStr(jane("CLAIMS")("Permissions"))))
+                Assert.Equal({"Right 6"}, rights(CStr(jane("CLAIMS")("Disallowed"))))
+                Assert.Equal({"Right 1", "Right 5"}, rights(CStr(jane("INVOICES")("Permissions"))))
+                Assert.Equal({"Right 7"}, rights(CStr(jane("INVOICES")("Disallowed"))))
+            Next
+        End Sub
+
         ' In directory-group mode (ae_cfg 30 = 2) each report adds rows for the members of each
         ' "domain\alias" group (no directory here: the program's error message, then the signed-in user,
         ' who is in that role) with usrid 0 and no licence group, as they have no login.
