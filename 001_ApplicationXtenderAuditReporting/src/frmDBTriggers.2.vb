@@ -74,121 +74,121 @@ Partial Public Class frmDBTriggers
         CreateScriptsTable()
 
 
-        For Each Xx As AppSetting In AppSettings
+        For Each setting As AppSetting In AppSettings
             ' Applications the user did not touch are skipped entirely, so their triggers and
             ' their IM_AppFlags rows stay as they are.
-            If Not ModifiedAppIds.Contains(Xx.AppID) Then
+            If Not ModifiedAppIds.Contains(setting.AppID) Then
                 Continue For
             End If
 
             Try
                 'Retention
-                If Xx.RetentionEnabled Then
+                If setting.RetentionEnabled Then
                     ' Each feature acts only when its state changes. Unchanged settings cause no
                     ' calls, so running Apply again does not rebuild anything.
-                    If Not Xx.HadRetention Then
-                        EnableRetentionOnApp(Xx.AppID)
+                    If Not setting.HadRetention Then
+                        EnableRetentionOnApp(setting.AppID)
                     End If
                 Else
-                    If Xx.HadRetention Then
-                        DisableRetentionOnApp(Xx.AppID)
+                    If setting.HadRetention Then
+                        DisableRetentionOnApp(setting.AppID)
                     End If
                 End If
 
 
                 'Workflow
-                If Xx.WorkflowEnabled Then
-                    If Not Xx.HadWorkflow Then
-                        EnableWorkflowOnApp(Xx.AppID)
+                If setting.WorkflowEnabled Then
+                    If Not setting.HadWorkflow Then
+                        EnableWorkflowOnApp(setting.AppID)
                     End If
                 Else
-                    If Xx.HadWorkflow Then
-                        DisableWorkflowOnApp(Xx.AppID)
+                    If setting.HadWorkflow Then
+                        DisableWorkflowOnApp(setting.AppID)
                     End If
                 End If
 
                 'File Checksum
-                If Xx.FileChecksumMonitoring Then
+                If setting.FileChecksumMonitoring Then
                     ' Turning checksum monitoring off makes no change here. Only the flags row
                     ' below records it.
-                    If Not Xx.HadChecksumMonitoring Then
-                        CreateDLCheckSumTable(Xx.AppID)
+                    If Not setting.HadChecksumMonitoring Then
+                        CreateDLCheckSumTable(setting.AppID)
                     End If
                 End If
 
                 'Create audit tables for delete and/or index auditing
-                If Not Xx.EnableDeleteAuditing Then
-                    If Xx.HadDeleteAudititing Then
-                        DisableDeleteAuditing(Xx.AppID)
+                If Not setting.EnableDeleteAuditing Then
+                    If setting.HadDeleteAudititing Then
+                        DisableDeleteAuditing(setting.AppID)
                     End If
                 Else
-                    If Not Xx.HadDeleteAudititing Then
+                    If Not setting.HadDeleteAudititing Then
                         ' Delete auditing is passed the retention flag, so retention must already
                         ' be settled above.
-                        EnableDeleteAuditing(Xx.AppID, Xx.RetentionEnabled)
+                        EnableDeleteAuditing(setting.AppID, setting.RetentionEnabled)
                     End If
                 End If
-                If Not Xx.EnableIndexAuditing Then
-                    If Xx.HadIndexAuditing Then
-                        DisableIndexAuditing(Xx.AppID)
+                If Not setting.EnableIndexAuditing Then
+                    If setting.HadIndexAuditing Then
+                        DisableIndexAuditing(setting.AppID)
                     End If
                 Else
-                    If Not Xx.HadIndexAuditing Then
-                        EnableIndexAuditing(Xx.AppID)
+                    If Not setting.HadIndexAuditing Then
+                        EnableIndexAuditing(setting.AppID)
                     End If
                 End If
 
                 'Create the last accessed trigger
-                If Xx.OldAccessedDateField <> Xx.AccessedDateField Then
+                If setting.OldAccessedDateField <> setting.AccessedDateField Then
                     Try
-                        _AdoCon.Execute("delete from IM_Config where Key2=" & Xx.AppID.ToString & " and Key1=2")
+                        _AdoCon.Execute("delete from IM_Config where Key2=" & setting.AppID.ToString & " and Key1=2")
 
-                        DropTrigger("IM_FieldTrigger_" & Xx.AppID.ToString & "_Accessed")
+                        DropTrigger("IM_FieldTrigger_" & setting.AppID.ToString & "_Accessed")
                     Catch ex As Exception
-                        LogEvent("Error occured dropping trigger [IM_FieldTrigger_" & Xx.AppID.ToString & "_Accessed]. " + vbCrLf + "SQL: " & SQLStr + vbCrLf + "Description= " & ex.Message + vbCrLf + "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
-                        MsgBox("Failed to drop trigger [IM_FieldTrigger_" & Xx.AppID.ToString & "_Accessed]. Description=" + ex.Message)
+                        LogEvent("Error occured dropping trigger [IM_FieldTrigger_" & setting.AppID.ToString & "_Accessed]. " + vbCrLf + "SQL: " & SQLStr + vbCrLf + "Description= " & ex.Message + vbCrLf + "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
+                        MsgBox("Failed to drop trigger [IM_FieldTrigger_" & setting.AppID.ToString & "_Accessed]. Description=" + ex.Message)
                     End Try
 
                     ' Only a non-empty field sets added, which switches the closing message to the
                     ' View Page auditing notice.
-                    If Not Xx.AccessedDateField Is Nothing AndAlso Xx.AccessedDateField.Length > 0 Then
-                        CreateDocAccessTrigger(Xx.AppID, GetFieldId(Xx.AppID, Xx.AccessedDateField), Xx.AccessedDateField, True, Xx.RetentionEnabled)
+                    If Not setting.AccessedDateField Is Nothing AndAlso setting.AccessedDateField.Length > 0 Then
+                        CreateDocAccessTrigger(setting.AppID, GetFieldId(setting.AppID, setting.AccessedDateField), setting.AccessedDateField, True, setting.RetentionEnabled)
                         added = True
                     Else
-                        CreateDocAccessTrigger(Xx.AppID, GetFieldId(Xx.AppID, Xx.AccessedDateField), Xx.AccessedDateField, False, Xx.RetentionEnabled)
+                        CreateDocAccessTrigger(setting.AppID, GetFieldId(setting.AppID, setting.AccessedDateField), setting.AccessedDateField, False, setting.RetentionEnabled)
                     End If
                 End If
 
                 'Create the modified date field trigger
-                If Xx.OldModifiedDateField <> Xx.ModifyDateField Then
+                If setting.OldModifiedDateField <> setting.ModifyDateField Then
                     ' This delete sits outside the inner Try, so its failure goes to the outer
                     ' handler and skips the modified-date trigger for this app.
-                    _AdoCon.Execute("delete from IM_Config where Key2=" & Xx.AppID.ToString & " and Key1=3")
+                    _AdoCon.Execute("delete from IM_Config where Key2=" & setting.AppID.ToString & " and Key1=3")
                     Try
-                        DropTrigger("IM_FieldTrigger_" & Xx.AppID.ToString & "_Modified")
+                        DropTrigger("IM_FieldTrigger_" & setting.AppID.ToString & "_Modified")
                     Catch ex As Exception
-                        LogEvent("Error occured dropping trigger [IM_FieldTrigger_" & Xx.AppID.ToString & "_Modified]. " + vbCrLf + "SQL: " & SQLStr + vbCrLf + "Description= " & ex.Message + vbCrLf + "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
-                        MsgBox("Failed to drop trigger [IM_FieldTrigger_" & Xx.AppID.ToString & "_Modified]. Description=" + ex.Message)
+                        LogEvent("Error occured dropping trigger [IM_FieldTrigger_" & setting.AppID.ToString & "_Modified]. " + vbCrLf + "SQL: " & SQLStr + vbCrLf + "Description= " & ex.Message + vbCrLf + "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
+                        MsgBox("Failed to drop trigger [IM_FieldTrigger_" & setting.AppID.ToString & "_Modified]. Description=" + ex.Message)
                     End Try
 
                     ' With no field chosen, the old trigger is dropped and nothing replaces it.
-                    If Not Xx.ModifyDateField Is Nothing AndAlso Xx.ModifyDateField.Length > 0 Then
-                        CreateModifiedDateField(Xx.AppID, GetFieldId(Xx.AppID, Xx.ModifyDateField), Xx.ModifyDateField)
+                    If Not setting.ModifyDateField Is Nothing AndAlso setting.ModifyDateField.Length > 0 Then
+                        CreateModifiedDateField(setting.AppID, GetFieldId(setting.AppID, setting.ModifyDateField), setting.ModifyDateField)
                     End If
                 End If
             Catch ex As Exception
                 ' Only the date-field block reaches here: each feature routine above handles its own
                 ' errors. The flags row below is still rewritten; this app's date-field triggers are
                 ' tried again on the next OK.
-                MsgBox("Failed to apply database settings for App [" & AppIDsToName(Xx.AppID.ToString()) & "] (" & Xx.AppID.ToString & "). Description=" & ex.Message)
-                failedApps.Add(Xx.AppID)
+                MsgBox("Failed to apply database settings for App [" & AppIDsToName(setting.AppID.ToString()) & "] (" & setting.AppID.ToString & "). Description=" & ex.Message)
+                failedApps.Add(setting.AppID)
             End Try
 
             'Reset IMAppFlags table
             Try
                 ' Errors are ignored so the insert is still tried, for example when the app has no
                 ' row yet.
-                _DBCon.Execute("delete from IM_AppFlags where AppID=" & Xx.AppID.ToString)
+                _DBCon.Execute("delete from IM_AppFlags where AppID=" & setting.AppID.ToString)
             Catch ex As Exception
             End Try
 
@@ -201,17 +201,17 @@ Partial Public Class frmDBTriggers
             End If
             ' Each flag is written as 1 or 0. For example, AppID 12 with delete auditing and
             ' retention on gives Values(12,1,0,1,0,0).
-            SQLStr = SQLStr & Xx.AppID.ToString & ","
-            SQLStr = SQLStr & IIf(Xx.EnableDeleteAuditing, "1", "0") & ","
-            SQLStr = SQLStr & IIf(Xx.EnableIndexAuditing, "1", "0") & ","
-            SQLStr = SQLStr & IIf(Xx.RetentionEnabled, "1", "0") & ","
-            SQLStr = SQLStr & IIf(Xx.FileChecksumMonitoring, "1", "0") & ","
-            SQLStr = SQLStr & IIf(Xx.WorkflowEnabled, "1", "0") & ")"
+            SQLStr = SQLStr & setting.AppID.ToString & ","
+            SQLStr = SQLStr & IIf(setting.EnableDeleteAuditing, "1", "0") & ","
+            SQLStr = SQLStr & IIf(setting.EnableIndexAuditing, "1", "0") & ","
+            SQLStr = SQLStr & IIf(setting.RetentionEnabled, "1", "0") & ","
+            SQLStr = SQLStr & IIf(setting.FileChecksumMonitoring, "1", "0") & ","
+            SQLStr = SQLStr & IIf(setting.WorkflowEnabled, "1", "0") & ")"
 
             Try
                 _DBCon.Execute(SQLStr)
             Catch ex As Exception
-                MsgBox("Failed to store database settings for AppID " & Xx.AppID.ToString & ". Description=" & ex.Message)
+                MsgBox("Failed to store database settings for AppID " & setting.AppID.ToString & ". Description=" & ex.Message)
             End Try
         Next
 
@@ -221,23 +221,23 @@ Partial Public Class frmDBTriggers
         Dim NewAppSettings As New List(Of AppSetting)
         ' The current values become the "had" and "old" baseline, so the next Apply compares only
         ' against later edits. Apps whose date-field triggers failed keep their old date fields.
-        For Each Xx As AppSetting In AppSettings
-            Xx.HadChecksumMonitoring = Xx.FileChecksumMonitoring
-            Xx.HadDeleteAudititing = Xx.EnableDeleteAuditing
-            Xx.HadIndexAuditing = Xx.EnableIndexAuditing
-            Xx.HadRetention = Xx.RetentionEnabled
-            If Not failedApps.Contains(Xx.AppID) Then
-                Xx.OldAccessedDateField = Xx.AccessedDateField
-                Xx.OldModifiedDateField = Xx.ModifyDateField
+        For Each setting As AppSetting In AppSettings
+            setting.HadChecksumMonitoring = setting.FileChecksumMonitoring
+            setting.HadDeleteAudititing = setting.EnableDeleteAuditing
+            setting.HadIndexAuditing = setting.EnableIndexAuditing
+            setting.HadRetention = setting.RetentionEnabled
+            If Not failedApps.Contains(setting.AppID) Then
+                setting.OldAccessedDateField = setting.AccessedDateField
+                setting.OldModifiedDateField = setting.ModifyDateField
             End If
-            Xx.HadWorkflow = Xx.WorkflowEnabled
-            NewAppSettings.Add(Xx)
+            setting.HadWorkflow = setting.WorkflowEnabled
+            NewAppSettings.Add(setting)
         Next
 
         ' Rebuilt with the same AppID string keys so lookups by key keep working.
         AppSettings.Clear()
-        For Each Xx As AppSetting In NewAppSettings
-            AppSettings.Add(Xx, Xx.AppID.ToString)
+        For Each setting As AppSetting In NewAppSettings
+            AppSettings.Add(setting, setting.AppID.ToString)
         Next
         ' Cleared so the next Apply does nothing until the user changes an app again, except for
         ' apps whose date-field triggers failed, which are tried again.
