@@ -132,17 +132,17 @@ Partial Public Class AXAR_Service
                 WF = Nothing
             End If
 
-            Dim cutof As String
+            Dim cutoff As String
             If DbConnection.DBType = AXAR_Service.DBTypes.Access Then
                 ' The timeout is added as it stands. With -30, running tasks last checked in more
                 ' than 30 minutes ago are caught, while a positive value puts the cutoff in the
                 ' future. All timestamps are UTC, and MMM and tt follow the current culture.
-                cutof = " and lastcheckin<#" & Now.AddMinutes(WorkflowActionTimeout).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "#"
+                cutoff = " and lastcheckin<#" & Now.AddMinutes(WorkflowActionTimeout).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "#"
             Else
                 If DbConnection.DBType = DBTypes.Oracle Then
-                    cutof = " and lastcheckin<'" & Now.AddMinutes(WorkflowActionTimeout).ToUniversalTime.ToString("dd-MMM-yyyy hh.mm.ss tt") & "'"
+                    cutoff = " and lastcheckin<'" & Now.AddMinutes(WorkflowActionTimeout).ToUniversalTime.ToString("dd-MMM-yyyy hh.mm.ss tt") & "'"
                 Else
-                    cutof = " and lastcheckin<'" & Now.AddMinutes(WorkflowActionTimeout).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                    cutoff = " and lastcheckin<'" & Now.AddMinutes(WorkflowActionTimeout).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "'"
                 End If
             End If
 
@@ -150,9 +150,9 @@ Partial Public Class AXAR_Service
             ' pass.
             Try
                 If DbConnection.DBType = DBTypes.Oracle Then
-                    WF = DbConnection.DbCon.Execute("select * from im_wftasks where status>0 " & cutof & " and ROWNUM<=" & TrickleSize.ToString)
+                    WF = DbConnection.DbCon.Execute("select * from im_wftasks where status>0 " & cutoff & " and ROWNUM<=" & TrickleSize.ToString)
                 Else
-                    WF = DbConnection.DbCon.Execute("select top " & TrickleSize.ToString & " * from im_wftasks where status>0 " & cutof)
+                    WF = DbConnection.DbCon.Execute("select top " & TrickleSize.ToString & " * from im_wftasks where status>0 " & cutoff)
                 End If
                 Do Until WF.EOF
                     Try
@@ -178,20 +178,20 @@ Partial Public Class AXAR_Service
             If DbConnection.DBType = AXAR_Service.DBTypes.Access Then
                 ' A pending task is only picked up once its last check-in is at least 20 seconds
                 ' old, so a task created by StartWorkflow waits that long.
-                cutof = "#" & Now.AddSeconds(-20).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "#"
+                cutoff = "#" & Now.AddSeconds(-20).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "#"
             Else
                 If DbConnection.DBType = DBTypes.Oracle Then
-                    cutof = "'" & Now.AddSeconds(-20).ToUniversalTime.ToString("dd-MMM-yyyy hh.mm.ss tt") & "'"
+                    cutoff = "'" & Now.AddSeconds(-20).ToUniversalTime.ToString("dd-MMM-yyyy hh.mm.ss tt") & "'"
                 Else
-                    cutof = "'" & Now.AddSeconds(-20).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                    cutoff = "'" & Now.AddSeconds(-20).ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "'"
                 End If
 
             End If
 
             If DbConnection.DBType = DBTypes.Oracle Then
-                WF = DbConnection.DbCon.Execute("select * from im_wftasks where status=0 and lastcheckin<" & cutof & " and ROWNUM<=" & TrickleSize.ToString)
+                WF = DbConnection.DbCon.Execute("select * from im_wftasks where status=0 and lastcheckin<" & cutoff & " and ROWNUM<=" & TrickleSize.ToString)
             Else
-                WF = DbConnection.DbCon.Execute("select top " & TrickleSize.ToString & " * from im_wftasks where status=0 and lastcheckin<" & cutof)
+                WF = DbConnection.DbCon.Execute("select top " & TrickleSize.ToString & " * from im_wftasks where status=0 and lastcheckin<" & cutoff)
             End If
 
             ' This value is computed once per pass, so every check-in in the pass carries the same
@@ -208,12 +208,12 @@ Partial Public Class AXAR_Service
 
             End If
 
-            Dim foo As Integer
+            Dim taskID As Integer
             Dim actionID As Integer
             Dim WorkflowID As Integer
             Dim failure As Boolean
             Do Until WF.EOF
-                foo = WF("id").Value
+                taskID = WF("id").Value
                 AppID = WF("appid").Value
                 DID = WF("docid").Value
                 WorkflowID = WF("WFID").Value
@@ -223,7 +223,7 @@ Partial Public Class AXAR_Service
                 If LockDocument(DbConnection, AppID, DID) Then
                     'This document has been locked to this process.
 
-                    DbConnection.DbCon.Execute("update im_wftasks set status=1, workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
+                    DbConnection.DbCon.Execute("update im_wftasks set status=1, workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & taskID.ToString)
 
                     ' The task was set to running before any action, so if the process dies
                     ' mid-task the stale check later marks it failed.
@@ -288,17 +288,17 @@ Partial Public Class AXAR_Service
                                         'Record restart to that actionid.
                                         actionID += 1
 
-                                        DbConnection.DbCon.Execute("update im_wftasks set ActionID=" & actionID.ToString & ", status=1, workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
+                                        DbConnection.DbCon.Execute("update im_wftasks set ActionID=" & actionID.ToString & ", status=1, workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & taskID.ToString)
 
                                     Catch ex As Exception
-                                        LogEvent("Exception occured processing workflow item ID " & foo.ToString & ". Description=" & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.ErrorOnly)
+                                        LogEvent("Exception occured processing workflow item ID " & taskID.ToString & ". Description=" & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.ErrorOnly)
                                         ' The text is cut to 500 characters and its single quotes
                                         ' are doubled so that it fits inside the SQL string
                                         ' literal.
                                         If ex.Message.Length > 500 Then
-                                            DbConnection.DbCon.Execute("update im_wftasks set ActionID=" & actionID.ToString & ", status=-2, Details='" & ex.Message.Substring(0, 500).Replace("'", "''") & "', workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
+                                            DbConnection.DbCon.Execute("update im_wftasks set ActionID=" & actionID.ToString & ", status=-2, Details='" & ex.Message.Substring(0, 500).Replace("'", "''") & "', workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & taskID.ToString)
                                         Else
-                                            DbConnection.DbCon.Execute("update im_wftasks set ActionID=" & actionID.ToString & ", status=-2, Details='" & ex.Message.ToString.Replace("'", "''") & "', workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
+                                            DbConnection.DbCon.Execute("update im_wftasks set ActionID=" & actionID.ToString & ", status=-2, Details='" & ex.Message.ToString.Replace("'", "''") & "', workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & taskID.ToString)
                                         End If
                                         ' A failed action stops the task. The task stays at -2
                                         ' with ActionID pointing at that action.
@@ -309,7 +309,7 @@ Partial Public Class AXAR_Service
                                 ' If no workflow has this WorkflowID, no final update is made. The
                                 ' task stays at status 1 until the stale check marks it -2.
                                 If Not failure Then
-                                    DbConnection.DbCon.Execute("update im_wftasks set ActionID=-1, status=-1, workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
+                                    DbConnection.DbCon.Execute("update im_wftasks set ActionID=-1, status=-1, workstation='" & My.Computer.Name & "',LastCheckin=" & nowstring & " where ID=" & taskID.ToString)
                                 End If
                                 ' Only the first workflow with a matching ID is run.
                                 Exit For
@@ -318,18 +318,18 @@ Partial Public Class AXAR_Service
                     Catch ex As Exception
                         ' This catches errors outside a single action, for example while
                         ' enumerating workflows.
-                        LogEvent("Exception occured processing workflow item ID " & foo.ToString & ". Description=" & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.ErrorOnly)
+                        LogEvent("Exception occured processing workflow item ID " & taskID.ToString & ". Description=" & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.ErrorOnly)
                         If ex.Message.Length > 500 Then
-                            DbConnection.DbCon.Execute("update im_wftasks set status=-2, ActionID=" & actionID.ToString & ", Details='" & ex.Message.Substring(0, 500).Replace("'", "''") & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
+                            DbConnection.DbCon.Execute("update im_wftasks set status=-2, ActionID=" & actionID.ToString & ", Details='" & ex.Message.Substring(0, 500).Replace("'", "''") & "',LastCheckin=" & nowstring & " where ID=" & taskID.ToString)
                         Else
-                            DbConnection.DbCon.Execute("update im_wftasks set status=-2, ActionID=" & actionID.ToString & ",Details='" & ex.Message.Replace("'", "''") & "',LastCheckin=" & nowstring & " where ID=" & foo.ToString)
+                            DbConnection.DbCon.Execute("update im_wftasks set status=-2, ActionID=" & actionID.ToString & ",Details='" & ex.Message.Replace("'", "''") & "',LastCheckin=" & nowstring & " where ID=" & taskID.ToString)
                         End If
                     End Try
                     ' Runs after both success and a caught failure, but is skipped if an update
                     ' inside a catch throws.
                     UnlockDocument(DbConnection.DbCon, AppID, DID)
                 Else
-                    LogEvent("   Skipping workflow task ID " & foo.ToString & " on document id " & DID.ToString & " of app id " & AppID.ToString & ". Reason=Could not lock AX document.", LogLevel.Standard)
+                    LogEvent("   Skipping workflow task ID " & taskID.ToString & " on document id " & DID.ToString & " of app id " & AppID.ToString & ". Reason=Could not lock AX document.", LogLevel.Standard)
                 End If
                 ' An error reading row fields or setting the running status is not caught inside
                 ' this loop. It ends the rest of the pass.
@@ -362,14 +362,14 @@ Partial Public Class AXAR_Service
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
         Dim str As String
-        Dim Stmp As String
+        Dim nowstring As String
         If dbCon.DBType = DBTypes.Access Then
-            Stmp = "#" & Now.ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "#"
+            nowstring = "#" & Now.ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "#"
         Else
             If dbCon.DBType = DBTypes.Oracle Then
-                Stmp = "'" & Now.ToUniversalTime.ToString("dd-MMM-yyyy hh.mm.ss tt") & "'"
+                nowstring = "'" & Now.ToUniversalTime.ToString("dd-MMM-yyyy hh.mm.ss tt") & "'"
             Else
-                Stmp = "'" & Now.ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                nowstring = "'" & Now.ToUniversalTime.ToString("yyyy-MM-dd HH:mm:ss") & "'"
             End If
         End If
 
@@ -384,7 +384,7 @@ Partial Public Class AXAR_Service
         End If
 
         ' Single quotes in the computer name are doubled to keep the string literal valid.
-        str &= appid.ToString & "," & docid.ToString & "," & Workflow.WorkflowID.ToString & ",0,0,'Workflow Created',''," & Stmp & ",'" & My.Computer.Name.Replace("'", "''") & "')"
+        str &= appid.ToString & "," & docid.ToString & "," & Workflow.WorkflowID.ToString & ",0,0,'Workflow Created',''," & nowstring & ",'" & My.Computer.Name.Replace("'", "''") & "')"
         dbCon.DbCon.Execute(str)
     End Sub
 
