@@ -292,23 +292,23 @@ Partial Public Class AXAR_Service
     Public Function ComputeBinPath(ByVal ObjectID As Long) As String
         ' Based on the passed object Id
         ' compute the 1/2/3/16 path to the Bin
-        Dim Thetemp As Integer
-        Dim Hulk As Integer
+        Dim intFolder As Integer
+        Dim intObjectID As Integer
 
         ' CInt throws OverflowException for IDs outside the Integer range, so this function
         ' accepts only IDs up to 2,147,483,647.
-        Hulk = CInt(ObjectID)
+        intObjectID = CInt(ObjectID)
 
         ' Fix truncates toward zero, so each 1,048,576 IDs share a first folder. For ObjectID
         ' 3,000,000 the first folder is 2, the second is Fix(902,848 / 1024) = 881, and the path
         ' is "2\881\3000000.bin".
-        Thetemp = Fix(Hulk / (1024 * 1024)) ' First Folder
-        ComputeBinPath = CStr(Thetemp)
+        intFolder = Fix(intObjectID / (1024 * 1024)) ' First Folder
+        ComputeBinPath = CStr(intFolder)
         ' The first-folder IDs are subtracted before dividing by 1024, so the second folder always
         ' falls in 0 to 1023 for non-negative IDs.
-        Thetemp = Fix((Hulk - Thetemp * 1024 * 1024) / 1024) ' Second Folder
-        ComputeBinPath = ComputeBinPath & "\" & CStr(Thetemp)
-        ComputeBinPath = ComputeBinPath & "\" & CStr(Hulk) & ".bin"
+        intFolder = Fix((intObjectID - intFolder * 1024 * 1024) / 1024) ' Second Folder
+        ComputeBinPath = ComputeBinPath & "\" & CStr(intFolder)
+        ComputeBinPath = ComputeBinPath & "\" & CStr(intObjectID) & ".bin"
          
     End Function
 
