@@ -85,14 +85,14 @@ Public Class clsUrlParser
         ' with it. Title is the text up to the next '<'. With no other groups, Url is group 1 and
         ' Title group 2.
         strTitleRegEx = "<a\s.*?href\s*=\s*(?<Url>.*?)>(?<Title>.*?)<[ /a>]*?"
-        Dim strReg As New System.Text.RegularExpressions.Regex(strTitleRegEx, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-        Dim regg As System.Text.RegularExpressions.Match = strReg.Match(strHtmlFull) 'Perform match on title portion
+        Dim anchorRegex As New System.Text.RegularExpressions.Regex(strTitleRegEx, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+        Dim anchorMatch As System.Text.RegularExpressions.Match = anchorRegex.Match(strHtmlFull) 'Perform match on title portion
 
-        While regg.Success
+        While anchorMatch.Success
 
-            strTitleAndAnchor = regg.Groups(0).Captures(0).ToString
-            strUrl = regg.Groups(1).Captures(0).ToString  'get string from match group 1
-            strTitle = regg.Groups(2).Captures(0).ToString
+            strTitleAndAnchor = anchorMatch.Groups(0).Captures(0).ToString
+            strUrl = anchorMatch.Groups(1).Captures(0).ToString  'get string from match group 1
+            strTitle = anchorMatch.Groups(2).Captures(0).ToString
 
             SplitUrl(strUrl, strTitleAndAnchor, strUrl, strTitleAndAnchor)
 
@@ -214,7 +214,7 @@ Public Class clsUrlParser
                 End If
 
             End If
-            regg = regg.NextMatch() 'NextMatch
+            anchorMatch = anchorMatch.NextMatch() 'NextMatch
         End While
 
         ParseUrls = True
