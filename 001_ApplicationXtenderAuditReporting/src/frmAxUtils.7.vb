@@ -17,7 +17,7 @@ Partial Public Class frmAxUtils
         Dim FieldValid As Boolean
         Dim liMonth As Integer
         Dim liDay As Integer
-        Dim lngNvs As Integer
+        Dim liYear As Integer
         Dim liDiv As Integer = 1
         Dim CurPos As Long = 0
         Dim ValsChanged As Long
@@ -83,25 +83,25 @@ Partial Public Class frmAxUtils
                         If optFixDates_DDMMYYYY.Checked Then
                             liDay = CInt(DtSplit(0))
                             liMonth = CInt(DtSplit(1))
-                            lngNvs = CInt(DtSplit(2))
+                            liYear = CInt(DtSplit(2))
                         Else
                             liMonth = CInt(DtSplit(0))
                             liDay = CInt(DtSplit(1))
-                            lngNvs = CInt(DtSplit(2))
+                            liYear = CInt(DtSplit(2))
                         End If
 
                         ' A year of one or two digits (0..99) is widened by the cutoff rule. "05"
                         ' parses to 5 and is widened too, while a four-digit year is kept as is.
-                        If lngNvs.ToString.Length <= 2 Then lngNvs = Fix2DigitYear(lngNvs)
+                        If liYear.ToString.Length <= 2 Then liYear = Fix2DigitYear(liYear)
 
                         ' Day and month are checked against 1..31 and 1..12, and the day is then
                         ' checked against the length of that month, so a date such as 31 April
                         ' is skipped.
-                        FieldValid = (liDay > 0 And liDay < 32) And (liMonth > 0 And liMonth < 13) AndAlso liDay <= Date.DaysInMonth(lngNvs, liMonth)
+                        FieldValid = (liDay > 0 And liDay < 32) And (liMonth > 0 And liMonth < 13) AndAlso liDay <= Date.DaysInMonth(liYear, liMonth)
 
                         If FieldValid Then
 
-                            Dim DateVal As Date = New Date(lngNvs, liMonth, liDay)
+                            Dim DateVal As Date = New Date(liYear, liMonth, liDay)
 
                             ' For example, "25-12-2019" with day-first selected becomes
                             ' "2019-12-25".
