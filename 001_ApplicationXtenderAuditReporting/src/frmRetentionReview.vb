@@ -20,7 +20,7 @@ Public Class frmRetentionReview
         End Try
     End Sub
 
-    Friend Sub RefreshDocList(Optional ByVal SearchCrireria As String = Nothing)
+    Friend Sub RefreshDocList(Optional ByVal SearchCriteria As String = Nothing)
         Dim NewRs As Recordset
         Dim RsInner As Recordset
 
@@ -81,20 +81,20 @@ Public Class frmRetentionReview
         Try
             Select Case GetDBType()
                 Case Is = DBTypes.SQL, DBTypes.Access
-                    If Not SearchCrireria Is Nothing AndAlso SearchCrireria.Length > 0 Then
-                        NewRs = _AdoCon.Execute("select top 2000 * from IM_RetentionReview as tbl1 inner join ae_dt" & AppId.ToString & " as tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and " & SearchCrireria)
+                    If Not SearchCriteria Is Nothing AndAlso SearchCriteria.Length > 0 Then
+                        NewRs = _AdoCon.Execute("select top 2000 * from IM_RetentionReview as tbl1 inner join ae_dt" & AppId.ToString & " as tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and " & SearchCriteria)
                     Else
                         NewRs = _AdoCon.Execute("select top 2000 * from IM_RetentionReview as tbl1 inner join ae_dt" & AppId.ToString & " as tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3")
                     End If
                 Case Is = DBTypes.Oracle
-                    If Not SearchCrireria Is Nothing AndAlso SearchCrireria.Length Then
-                        NewRs = _AdoCon.Execute("select * from IM_RetentionReview tbl1 inner join ae_dt" & AppId.ToString & " tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and " & SearchCrireria & " and ROWNUM<=2000")
+                    If Not SearchCriteria Is Nothing AndAlso SearchCriteria.Length Then
+                        NewRs = _AdoCon.Execute("select * from IM_RetentionReview tbl1 inner join ae_dt" & AppId.ToString & " tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and " & SearchCriteria & " and ROWNUM<=2000")
                     Else
                         NewRs = _AdoCon.Execute("select * from IM_RetentionReview tbl1 inner join ae_dt" & AppId.ToString & " tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and ROWNUM<=2000")
                     End If
                 Case Is = DBTypes.MySql
-                    If Not SearchCrireria Is Nothing AndAlso SearchCrireria.Length Then
-                        NewRs = _AdoCon.Execute("select * from IM_RetentionReview as tbl1 inner join ae_dt" & AppId.ToString & " as tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and " & SearchCrireria & " LIMIT 2000;")
+                    If Not SearchCriteria Is Nothing AndAlso SearchCriteria.Length Then
+                        NewRs = _AdoCon.Execute("select * from IM_RetentionReview as tbl1 inner join ae_dt" & AppId.ToString & " as tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 and " & SearchCriteria & " LIMIT 2000;")
                     Else
                         NewRs = _AdoCon.Execute("select * from IM_RetentionReview as tbl1 inner join ae_dt" & AppId.ToString & " as tbl2 on tbl2.docid=tbl1.docid where tbl1.appid=" & AppId.ToString & " and tbl1.reason=3 LIMIT 2000;")
                     End If
