@@ -547,13 +547,13 @@ Partial Public Class Explorer1
   Private Sub mnuDeleteReportTemplate_Click(sender As Object, e As EventArgs) Handles mnuDeleteReportTemplate.Click
     ' Only an explicit No stops the delete, since the dialog offers just Yes and No.
     If MsgBox("Are you sure you wish to permentantly delete the selected report template?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation) = MsgBoxResult.No Then Return
-    For Each zReport As ReportData In _Reports
+    For Each report As ReportData In _Reports
       ' Tree nodes are named with the report ID text, which is how the selected template is
       ' matched.
-      If zReport.ID.ToString = TreeView.SelectedNode.Name Then
+      If report.ID.ToString = TreeView.SelectedNode.Name Then
         ' Exit For must follow Remove, because changing _Reports inside For Each makes the next
         ' loop step throw.
-        _Reports.Remove(zReport)
+        _Reports.Remove(report)
         SaveReports()
         LoadTree()
         MsgBox("Report template has been deleted.")
