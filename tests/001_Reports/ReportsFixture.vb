@@ -93,7 +93,7 @@ Namespace ReportsTests
         Sub RunNode(ex As Explorer1, fullPath As String)
             ex.TreeView.SelectedNode = FindNode(ex.TreeView.Nodes, fullPath)
             Assert.NotNull(ex.TreeView.SelectedNode)
-            Protected_(ex.TreeView, "OnDoubleClick", EventArgs.Empty)
+            CallProtected(ex.TreeView, "OnDoubleClick", EventArgs.Empty)
         End Sub
 
         Function FindNode(nodes As TreeNodeCollection, fullPath As String) As TreeNode
@@ -105,7 +105,7 @@ Namespace ReportsTests
             Return Nothing
         End Function
 
-        Sub Protected_(target As Object, method As String, ParamArray args As Object())
+        Sub CallProtected(target As Object, method As String, ParamArray args As Object())
             Dim t As Type = target.GetType
             While t.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly) Is Nothing
                 t = t.BaseType
@@ -133,7 +133,7 @@ Namespace ReportsTests
             Dim page As New Drawing.Bitmap(850, 1100)
             GetType(Explorer1).GetField("_PrintSettings", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(ex, settings)
             GetType(Explorer1).GetField("_PrintGraph", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(ex, Not settings)
-            Protected_(ex.PrintDocument1, "OnPrintPage", New Drawing.Printing.PrintPageEventArgs(Drawing.Graphics.FromImage(page), New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), New Drawing.Printing.PageSettings()))
+            CallProtected(ex.PrintDocument1, "OnPrintPage", New Drawing.Printing.PrintPageEventArgs(Drawing.Graphics.FromImage(page), New Drawing.Rectangle(50, 50, 750, 1000), New Drawing.Rectangle(0, 0, 850, 1100), New Drawing.Printing.PageSettings()))
             Return page
         End Function
 

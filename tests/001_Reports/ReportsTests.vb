@@ -129,7 +129,7 @@ Namespace ReportsTests
             Dim target As TreeNode = FindNode(ex.TreeView.Nodes, "Clerks\Done")
             Dim moved As TreeNode = FindNode(ex.TreeView.Nodes, "Clerks\Claims clerks")
             Dim at As Drawing.Point = ex.TreeView.PointToScreen(New Drawing.Point(target.Bounds.X + 2, target.Bounds.Y + 2))
-            Protected_(ex.TreeView, "OnDragDrop", New DragEventArgs(New DataObject(moved), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+            CallProtected(ex.TreeView, "OnDragDrop", New DragEventArgs(New DataObject(moved), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
             Assert.Contains("TreeFolder:Clerks\Done", File.ReadAllText(data))
 
             ' A folder dragged onto another takes its reports along.
@@ -138,7 +138,7 @@ Namespace ReportsTests
             ex.ToolStripMenuItem4.PerformClick()
             target = FindNode(ex.TreeView.Nodes, "Archive")
             at = ex.TreeView.PointToScreen(New Drawing.Point(target.Bounds.X + 2, target.Bounds.Y + 2))
-            Protected_(ex.TreeView, "OnDragDrop", New DragEventArgs(New DataObject(FindNode(ex.TreeView.Nodes, "Clerks\Done")), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+            CallProtected(ex.TreeView, "OnDragDrop", New DragEventArgs(New DataObject(FindNode(ex.TreeView.Nodes, "Clerks\Done")), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
             Assert.Contains("TreeFolder:Archive\Done", File.ReadAllText(data))
             Assert.NotNull(FindNode(ex.TreeView.Nodes, "Archive\Done\Claims clerks"))
 
@@ -219,9 +219,9 @@ Namespace ReportsTests
             Assert.Equal(7, ex.ListView1.Items.Count)
             Assert.Equal({"Login=1", "Logout=1", "Modify Index=1", "New Document=2", "Open Page=2"}, ChartPoints(ex).OrderBy(Function(p) p))
 
-            Protected_(ex.ListView1, "OnColumnClick", New ColumnClickEventArgs(1))
+            CallProtected(ex.ListView1, "OnColumnClick", New ColumnClickEventArgs(1))
             Assert.Equal({"Login", "Logout", "Modify Index", "New Document", "New Document", "Open Page", "Open Page"}, ex.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
-            Protected_(ex.ListView1, "OnColumnClick", New ColumnClickEventArgs(1))
+            CallProtected(ex.ListView1, "OnColumnClick", New ColumnClickEventArgs(1))
             Assert.Equal("< Event ID", ex.ListView1.Columns(1).Text)
             Assert.Equal("Open Page", ex.ListView1.Items(0).SubItems(1).Text)
 
