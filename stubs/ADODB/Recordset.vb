@@ -79,7 +79,7 @@ Public Class Recordset
             If schema IsNot Nothing AndAlso schema.Columns.Contains("ColumnSize") AndAlso Not IsDBNull(schema.Rows(i)("ColumnSize")) Then
                 size = CInt(schema.Rows(i)("ColumnSize"))
             End If
-            _fields.Add(New Field(Me, i, reader.GetName(i), TypeOf_(reader.GetDataTypeName(i), reader.GetFieldType(i)), size))
+            _fields.Add(New Field(Me, i, reader.GetName(i), DataTypeOf(reader.GetDataTypeName(i), reader.GetFieldType(i)), size))
         Next
         While reader.Read()
             Dim row(reader.FieldCount - 1) As Object
@@ -90,7 +90,7 @@ Public Class Recordset
         _state = ObjectStateEnum.adStateOpen
     End Sub
 
-    Private Shared Function TypeOf_(ByVal dbName As String, ByVal t As Type) As DataTypeEnum
+    Private Shared Function DataTypeOf(ByVal dbName As String, ByVal t As Type) As DataTypeEnum
         Dim n As String = If(dbName, "").ToUpperInvariant()
         If n = "CHAR" Then Return DataTypeEnum.adChar
         Select Case t
