@@ -89,8 +89,6 @@ Partial Public Class Explorer1
       If _CurrentReport.ShowGraph Then
         g.DrawString("This report returns a graphic version of the data.", ListView1.Font, Brushes.Black, X + 50, Y)
         Y += f.Height + 2
-        Dim GraphT As Integer
-        GraphT = _CurrentReport.GraphType
       End If
       If _CurrentReport.EventsToInclude Is Nothing OrElse _CurrentReport.EventsToInclude.Count = 0 Then
         'print All Events
@@ -379,7 +377,6 @@ Partial Public Class Explorer1
   End Function
 
   Public Shared Function IsAccountActive(ByVal DomainName As String, ByVal UserName As String) As Boolean
-    Dim mnum As Integer
     'Combine the LDAP reference to connect to the correct domain mapping
     Dim entry As System.DirectoryServices.DirectoryEntry = New DirectoryServices.DirectoryEntry()
     If String.IsNullOrEmpty(DomainName) Then
@@ -388,12 +385,11 @@ Partial Public Class Explorer1
       entry.Path = "LDAP://" & DomainName & "/" & UserName
     End If
     'Mask off bit 2 (2 in decimal) result to verify if disabled or not
-    mnum = Convert.ToInt32(2)
 
     ' Bit 2 of userAccountControl is the account-disabled flag. Any account with it set counts as
     ' inactive.
     Try
-      If CInt(entry.Properties("userAccountControl").Value And mnum) > 0 Then
+      If CInt(entry.Properties("userAccountControl").Value And ADAccountOptions.UF_ACCOUNTDISABLE) > 0 Then
         Return False
       Else
         Return True
