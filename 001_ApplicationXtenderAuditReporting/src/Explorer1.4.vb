@@ -24,7 +24,7 @@ Partial Public Class Explorer1
 
         Dim multiUser As Boolean = False
         Dim sSQL As String
-        Dim bUsingLDPA As Boolean
+        Dim bUsingLDAP As Boolean
         Dim AdoRs As New ADODB.Recordset
         Dim AdoRs2 As New ADODB.Recordset
         Dim AdoRs3 As ADODB.Recordset
@@ -64,9 +64,9 @@ Partial Public Class Explorer1
         ' A value of 2 selects LDAP mode and anything else selects alias mode. A null or
         ' non-numeric value makes Integer.Parse throw.
         If Integer.Parse(AdoRs.Fields(0).Value) = 2 Then
-            bUsingLDPA = True
+            bUsingLDAP = True
         Else
-            bUsingLDPA = False
+            bUsingLDAP = False
         End If
 
         'get list of all aliases
@@ -75,7 +75,7 @@ Partial Public Class Explorer1
         AdoRs = _AdoCon.Execute(sSQL)
         While Not AdoRs.EOF
             Dim domName As String
-            If Not bUsingLDPA Then
+            If Not bUsingLDAP Then
                 domName = AdoRs.Fields("aliasname").Value.ToString.Trim
             Else
                 ' In LDAP mode the key is "domain\alias". The same key is used for aliasNames and
@@ -160,7 +160,7 @@ Partial Public Class Explorer1
             userId = Long.Parse(AdoRs.Fields("usrid").Value)
             row(0) = userId.ToString
 
-            If bUsingLDPA Then
+            If bUsingLDAP Then
                 'gather the full login name if it exists
                 If Not IsDBNull(AdoRs.Fields("domnam").Value) AndAlso AdoRs.Fields("domnam").Value.ToString.Trim.Length > 0 Then
                     userName = AdoRs.Fields("domnam").Value.ToString.Trim & "\" & AdoRs.Fields("usrnam").Value.ToString.Trim & " (" & userId.ToString & ")"
@@ -345,7 +345,7 @@ Partial Public Class Explorer1
 
         ' Directory group members are only listed in LDAP mode. In alias mode the report holds
         ' login rows only.
-        If bUsingLDPA Then
+        If bUsingLDAP Then
             For Each aliasName As String In aliasNames
                 ' Item cannot miss here, because every name in aliasNames was added to both
                 ' dictionaries in the alias loop.

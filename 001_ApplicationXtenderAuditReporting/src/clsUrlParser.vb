@@ -58,7 +58,7 @@ Public Class clsUrlParser
         End Try
     End Function
 
-    Public Function ParseUrls(ByVal strRelativePath As String, ByVal InHtml As String, Optional ByVal FollowExtenalLinks As Integer = 0, Optional ByVal AlsoParseEmails As Boolean = True, Optional ByVal IncludeOtherFiles As Boolean = False, Optional ByVal DontDoQueryStrings As Boolean = False) As Boolean
+    Public Function ParseUrls(ByVal strRelativePath As String, ByVal InHtml As String, Optional ByVal FollowExternalLinks As Integer = 0, Optional ByVal AlsoParseEmails As Boolean = True, Optional ByVal IncludeOtherFiles As Boolean = False, Optional ByVal DontDoQueryStrings As Boolean = False) As Boolean
         Dim strUrl As String
         Dim strTitle As String
         Dim strTitleAndAnchor As String

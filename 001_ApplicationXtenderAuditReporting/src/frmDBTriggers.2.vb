@@ -118,11 +118,11 @@ Partial Public Class frmDBTriggers
 
                 'Create audit tables for delete and/or index auditing
                 If Not setting.EnableDeleteAuditing Then
-                    If setting.HadDeleteAudititing Then
+                    If setting.HadDeleteAuditing Then
                         DisableDeleteAuditing(setting.AppID)
                     End If
                 Else
-                    If Not setting.HadDeleteAudititing Then
+                    If Not setting.HadDeleteAuditing Then
                         ' Delete auditing is passed the retention flag, so retention must already
                         ' be settled above.
                         EnableDeleteAuditing(setting.AppID, setting.RetentionEnabled)
@@ -223,7 +223,7 @@ Partial Public Class frmDBTriggers
         ' against later edits. Apps whose date-field triggers failed keep their old date fields.
         For Each setting As AppSetting In AppSettings
             setting.HadChecksumMonitoring = setting.FileChecksumMonitoring
-            setting.HadDeleteAudititing = setting.EnableDeleteAuditing
+            setting.HadDeleteAuditing = setting.EnableDeleteAuditing
             setting.HadIndexAuditing = setting.EnableIndexAuditing
             setting.HadRetention = setting.RetentionEnabled
             If Not failedApps.Contains(setting.AppID) Then

@@ -99,7 +99,7 @@ Partial Public Class frmDBTriggers
                         ' These keep the values as loaded from the database, so they can be
                         ' compared with the edited values later.
                         s.HadChecksumMonitoring = s.FileChecksumMonitoring
-                        s.HadDeleteAudititing = s.EnableDeleteAuditing
+                        s.HadDeleteAuditing = s.EnableDeleteAuditing
                         s.HadIndexAuditing = s.EnableIndexAuditing
                         s.HadWorkflow = s.WorkflowEnabled
                         s.HadRetention = s.RetentionEnabled
@@ -318,7 +318,7 @@ LoadAppNames:
                     s.AppID = AppNamesToID(ListView1.SelectedItems(0).Text)
 
                     s.HadChecksumMonitoring = False
-                    s.HadDeleteAudititing = False
+                    s.HadDeleteAuditing = False
                     s.HadIndexAuditing = False
                     s.HadRetention = False
                     s.HadWorkflow = False

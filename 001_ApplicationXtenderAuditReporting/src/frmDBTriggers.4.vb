@@ -324,7 +324,7 @@ Partial Public Class frmDBTriggers
     End Sub
 
     ''' <summary>
-    ''' Sets _HasExtendedAuding to True only after every creation step succeeds. Any failure sets it
+    ''' Sets _HasExtendedAuditing to True only after every creation step succeeds. Any failure sets it
     ''' to False and leaves the method. When im_appflags already exists, the flag is not changed.
     ''' </summary>
     Private Sub CreateIMAppFlagsTable()
@@ -349,13 +349,13 @@ Partial Public Class frmDBTriggers
 
                     Try
                         _DBCon.Execute(strSQL)
-                        _HasExtendedAuding = True
+                        _HasExtendedAuditing = True
                     Catch ex As Exception
                         LogEvent("Error occured creating required table [IM_AppFlags]. " & ControlChars.NewLine & _
                             "SQL: " & strSQL & ControlChars.NewLine & "Description= " & ex.Message & ControlChars.NewLine & "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
 
                         MsgBox("Failed to create required table [IM_AppFlags]. Description=" & ex.Message)
-                        _HasExtendedAuding = False
+                        _HasExtendedAuditing = False
                         ' Leaving here means no other step runs after the table could not be
                         ' created.
                         Exit Sub
@@ -380,7 +380,7 @@ Partial Public Class frmDBTriggers
                             "SQL: " & strSQL & ControlChars.NewLine & "Description= " & ex.Message & ControlChars.NewLine & "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
 
                         MsgBox("Failed to create table [IM_AppFlags]. Description=" & ex.Message)
-                        _HasExtendedAuding = False
+                        _HasExtendedAuditing = False
                         Exit Sub
                     End Try
 
@@ -395,7 +395,7 @@ Partial Public Class frmDBTriggers
                             "SQL: " & strSQL & ControlChars.NewLine & "Description= " & ex.Message & ControlChars.NewLine & "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
 
                         MsgBox("Failed to set primary key for table [IM_AppFlags]. Description=" & ex.Message)
-                        _HasExtendedAuding = False
+                        _HasExtendedAuditing = False
                         Exit Sub
                     End Try
 
@@ -408,12 +408,12 @@ Partial Public Class frmDBTriggers
                             "SQL: " & strSQL & ControlChars.NewLine & "Description= " & ex.Message & ControlChars.NewLine & "Stack: " & ex.StackTrace, modLogging.LogLevel.Standard)
 
                         MsgBox("Failed to create id sequence for table [IM_AppFlags]. Description=" & ex.Message)
-                        _HasExtendedAuding = False
+                        _HasExtendedAuditing = False
                         Exit Sub
                     End Try
                     ' Reached only when the table, its primary key and its sequence were all
                     ' created.
-                    _HasExtendedAuding = True
+                    _HasExtendedAuditing = True
 
             End Select
         End If

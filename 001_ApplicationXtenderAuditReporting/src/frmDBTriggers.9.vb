@@ -10,7 +10,7 @@ Partial Public Class frmDBTriggers
         Public EnableIndexAuditing As Boolean
         Public HadIndexAuditing As Boolean
         Public EnableDeleteAuditing As Boolean
-        Public HadDeleteAudititing As Boolean
+        Public HadDeleteAuditing As Boolean
         Public RetentionEnabled As Boolean
         Public HadRetention As Boolean
         Public ModifyDateField As String

@@ -136,7 +136,7 @@ Public Class frmOptions
             txtApplication.Items.Add(key)
         Next
 
-        If _HasExtendedAuding = False Then
+        If _HasExtendedAuditing = False Then
             ' Tab 0 is the Audit Purging page; removed when extended auditing is off.
             TabControl1.TabPages.RemoveAt(0)
         End If

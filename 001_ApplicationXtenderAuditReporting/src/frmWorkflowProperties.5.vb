@@ -305,7 +305,7 @@ Partial Public Class frmWorkflowProperties
     ''' Obj is typed as Object, so the Write overload is picked at run time from the actual type.
     ''' Only types that BinaryWriter has an overload for can be written.
     ''' </summary>
-    Public Function Object2Btyes(ByVal Obj As Object) As Byte()
+    Public Function Object2Bytes(ByVal Obj As Object) As Byte()
         Using mstream As New System.IO.MemoryStream
             Using binWriter As New System.IO.BinaryWriter(mstream)
                 binWriter.Write(Obj)

@@ -15,7 +15,7 @@ Module modMain
     Public RetentionLicensed As Boolean
     Public AuditingLicensed As Boolean
     Public WorkflowLicensed As Boolean
-    Public _HasExtendedAuding As Boolean
+    Public _HasExtendedAuditing As Boolean
     Public _AppsWithExtendedDeleteAuditing As List(Of Integer)
     Public _AppsWithExtendedIndexAuditing As List(Of Integer)
     Public _AppsWithRetention As List(Of Integer)
@@ -288,10 +288,10 @@ Module modMain
 
             Try
                 oRs = _AdoCon.Execute("select * from IM_AppFlags")
-                ' With no rows, or when the table cannot be read, _HasExtendedAuding is False and
+                ' With no rows, or when the table cannot be read, _HasExtendedAuditing is False and
                 ' the four lists are not rebuilt. Check the flag before using the lists.
                 If Not oRs.EOF Then
-                    _HasExtendedAuding = True
+                    _HasExtendedAuditing = True
 
                     _AppsWithExtendedDeleteAuditing = New List(Of Integer)
                     _AppsWithExtendedIndexAuditing = New List(Of Integer)
@@ -322,13 +322,13 @@ Module modMain
 
                     oRs.Close()
                 Else
-                    _HasExtendedAuding = False
+                    _HasExtendedAuditing = False
                 End If
 
 
             Catch ex As Exception
                 LogEvent("Error occured loading application flags. Description= " & ex.Message & vbNewLine & "Stack: " & ex.StackTrace, LogLevel.Standard)
-                _HasExtendedAuding = False
+                _HasExtendedAuditing = False
             End Try
 
             Try
@@ -353,10 +353,10 @@ Module modMain
                 Catch ex As Exception
                     LogEvent("Error occured loading configuration settings. Description= " & ex.Message & vbNewLine & "Stack: " & ex.StackTrace, LogLevel.Standard)
                     ' A config read failure also turns off extended auditing.
-                    _HasExtendedAuding = False
+                    _HasExtendedAuditing = False
                 End Try
             Catch ex As Exception
-                _HasExtendedAuding = False
+                _HasExtendedAuditing = False
             End Try
             ' If the query above failed, oRs still refers to the earlier recordset, so its state
             ' is checked before closing.
@@ -376,11 +376,11 @@ Module modMain
             For Each sAppID In _AppIDsToName.AllKeys
                 Dim Key2 As Integer = CInt(sAppID)
                 Try
-                    Dim oAudiSetting As AuditPurgeSettings = New AuditPurgeSettings
+                    Dim oAuditSetting As AuditPurgeSettings = New AuditPurgeSettings
                     Try
                         oRs = _AdoCon.Execute("select * from IM_AuditSettings where key2=" & Key2.ToString)
                     Catch ex As Exception
-                        _HasExtendedAuding = False
+                        _HasExtendedAuditing = False
                         If oRs IsNot Nothing AndAlso Not oRs.State = 0 Then
                             oRs.Close()
                         End If
@@ -420,43 +420,43 @@ Module modMain
 
                             Select Case CType(oRs.Fields("key1").Value, SettingsKey)
                                 Case SettingsKey.AutoPurgeRecords
-                                    oAudiSetting.AutoPurgeRecords = ConfigValue
+                                    oAuditSetting.AutoPurgeRecords = ConfigValue
                                 Case SettingsKey.Purge_Add
-                                    oAudiSetting.Purge_Add = ConfigValue
+                                    oAuditSetting.Purge_Add = ConfigValue
                                 Case SettingsKey.Purge_AdminAccess
-                                    oAudiSetting.Purge_AdminAccess = ConfigValue
+                                    oAuditSetting.Purge_AdminAccess = ConfigValue
                                 Case SettingsKey.purge_allothers
-                                    oAudiSetting.Purge_AllOthers = ConfigValue
+                                    oAuditSetting.Purge_AllOthers = ConfigValue
                                 Case SettingsKey.Purge_Delete
-                                    oAudiSetting.Purge_Delete = ConfigValue
+                                    oAuditSetting.Purge_Delete = ConfigValue
                                 Case SettingsKey.Purge_Hippa
-                                    oAudiSetting.Purge_Hippa = ConfigValue
+                                    oAuditSetting.Purge_Hippa = ConfigValue
                                 Case SettingsKey.Purge_Login
-                                    oAudiSetting.Purge_Login = ConfigValue
+                                    oAuditSetting.Purge_Login = ConfigValue
                                 Case SettingsKey.Purge_ModifyIndex
-                                    oAudiSetting.Purge_ModifyIndex = ConfigValue
+                                    oAuditSetting.Purge_ModifyIndex = ConfigValue
                                 Case SettingsKey.Purge_PageView
-                                    oAudiSetting.Purge_PageView = ConfigValue
+                                    oAuditSetting.Purge_PageView = ConfigValue
                                 Case SettingsKey.Purge_Retention
-                                    oAudiSetting.Purge_Retention = ConfigValue
+                                    oAuditSetting.Purge_Retention = ConfigValue
                                 Case SettingsKey.timespan_Add
-                                    oAudiSetting.timespan_Add = SettingTimespan
+                                    oAuditSetting.timespan_Add = SettingTimespan
                                 Case SettingsKey.timespan_Admin
-                                    oAudiSetting.timespan_Admin = SettingTimespan
+                                    oAuditSetting.timespan_Admin = SettingTimespan
                                 Case SettingsKey.timespan_AllOthers
-                                    oAudiSetting.timespan_AllOthers = SettingTimespan
+                                    oAuditSetting.timespan_AllOthers = SettingTimespan
                                 Case SettingsKey.timespan_Delete
-                                    oAudiSetting.timespan_Delete = SettingTimespan
+                                    oAuditSetting.timespan_Delete = SettingTimespan
                                 Case SettingsKey.timespan_Hippa
-                                    oAudiSetting.timespan_Hippa = SettingTimespan
+                                    oAuditSetting.timespan_Hippa = SettingTimespan
                                 Case SettingsKey.timespan_Login
-                                    oAudiSetting.timespan_Login = SettingTimespan
+                                    oAuditSetting.timespan_Login = SettingTimespan
                                 Case SettingsKey.timespan_Modify
-                                    oAudiSetting.timespan_Modify = SettingTimespan
+                                    oAuditSetting.timespan_Modify = SettingTimespan
                                 Case SettingsKey.timespan_Retention
-                                    oAudiSetting.timespan_Retention = SettingTimespan
+                                    oAuditSetting.timespan_Retention = SettingTimespan
                                 Case SettingsKey.timespan_View
-                                    oAudiSetting.timespan_View = SettingTimespan
+                                    oAuditSetting.timespan_View = SettingTimespan
                             End Select
 
                             oRs.MoveNext()
@@ -465,7 +465,7 @@ Module modMain
                         ' whose names differ only in case collide here. Collection.Add then
                         ' throws, the catch below logs it, and that application's settings are
                         ' lost. Only applications with at least one settings row get an entry.
-                        _AuditPurgeSettings.Add(oAudiSetting, _AppIDsToName(Key2.ToString))
+                        _AuditPurgeSettings.Add(oAuditSetting, _AppIDsToName(Key2.ToString))
                     Else
                         ' DoEvents keeps the window responsive while each application is loaded.
                         Application.DoEvents()

@@ -274,9 +274,9 @@ Skip_Check:
 
                     Dim rsExtendedFlags As ADODB.Recordset = cfg.DbCon.Execute("select * from IM_AppFlags")
                     ' An IM_AppFlags table with no rows, or any error reading it, leaves
-                    ' _HasExtendedAuding False. All four app lists then stay empty.
+                    ' _HasExtendedAuditing False. All four app lists then stay empty.
                     If Not rsExtendedFlags.EOF Then
-                        cfg._HasExtendedAuding = True
+                        cfg._HasExtendedAuditing = True
 
                         Do Until rsExtendedFlags.EOF
                             ' The licence flags gate only the delete-audit and retention lists.
@@ -302,11 +302,11 @@ Skip_Check:
                         Loop
                         rsExtendedFlags.Close()
                     Else
-                        cfg._HasExtendedAuding = False
+                        cfg._HasExtendedAuditing = False
                     End If
 
                 Catch ex As Exception
-                    cfg._HasExtendedAuding = False
+                    cfg._HasExtendedAuditing = False
                 End Try
 
                 'Load Purge Settings

@@ -103,7 +103,7 @@ Partial Public Class AXAR_Service
         Public DBType As AXAR_Service.DBTypes
         Public DbCon As ADODB.Connection
         Public DbVersion As System.Version
-        Public _HasExtendedAuding As Boolean
+        Public _HasExtendedAuditing As Boolean
         Public _AppsWithExtendedDeleteAuditing As System.Collections.Generic.List(Of Integer)
         Public _AppsWithExtendedIndexAuditing As System.Collections.Generic.List(Of Integer)
         Public _AppsWithFileChecksumMonitoring As System.Collections.Generic.List(Of Integer)
