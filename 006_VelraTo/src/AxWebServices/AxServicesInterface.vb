@@ -8,7 +8,7 @@ Namespace AxWebServices
 
     ''' <summary>
     ''' SOAP client proxy of the document system's web services, beside its generated pieces
-    ''' (Reference.vb, Reference.2.vb): only the operations the service calls (DeleteAxDoc,
+    ''' (Reference.vb, Reference.CompletedEventArgs.vb): only the operations the service calls (DeleteAxDoc,
     ''' MoveAxDoc). Url, Discover and Dispose come from SoapHttpClientProtocol.
     ''' </summary>
     <WebServiceBinding(Name:="AxServicesInterfaceSoap")>
