@@ -33,8 +33,7 @@ Partial Public Class AXAR_Service
             End If
 
             For Each x As AdoConnection In ConStrings
-                Dim xcs As AdoConnection = ConStrings.Item(x.Name)
-                Dim dbcs As String = xcs.ConString
+                Dim dbcs As String = x.ConString
 
                 Dim cfg As New DbConfig
                 Try
