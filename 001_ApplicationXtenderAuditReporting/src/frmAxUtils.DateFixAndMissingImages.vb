@@ -173,7 +173,7 @@ Partial Public Class frmAxUtils
         ' The example label shows the two years on either side of the boundary, yy+cutoff and
         ' yy+cutoff+1, so the user can see where the split falls.
         Dim LowYear As Integer = CInt(Format(Now.Date, "yy")) + Convert.ToDouble(txtFixDates_YearCutoff.Value)
-        Dim HighYear As Integer = CInt(CInt(Format(Now.Date, "yy")) + Convert.ToDouble(txtFixDates_YearCutoff.Value)) + 1
+        Dim HighYear As Integer = LowYear + 1
 
         Label41.Text = "IE: " & LowYear.ToString("00") & " = " & Fix2DigitYear(LowYear) & ", " & HighYear.ToString("00") & " = " & Fix2DigitYear(HighYear)
     End Sub
