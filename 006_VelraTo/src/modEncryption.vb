@@ -137,8 +137,6 @@ Module modEncryption
         Dim StopAt As Integer
         Dim Index As Integer
 
-        ' Rnd is reseeded from the current time on every call.
-        Randomize(Now.ToOADate)
         ' A non-empty KeyFormat takes precedence over KeyType. Without one, only KeyType 0 assigns
         ' a result.
         If KeyFormat = "" Then
