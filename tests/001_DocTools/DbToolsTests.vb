@@ -19,6 +19,19 @@ Namespace DocToolsTests
             Return main.MdiChildren.OfType(Of frmAxUtils).Single()
         End Function
 
+        ' A new task on CLAIMS: the task, then the application, then the field when one is given.
+        Private Shared Sub Start(f As frmAxUtils, task As RadioButton, field As String)
+            f.cmdNewTask.PerformClick()
+            task.Checked = True
+            f.cmdNext.PerformClick()
+            f.txtApplication.SelectedItem = "CLAIMS"
+            f.cmdNext.PerformClick()
+            If field <> "" Then
+                f.lstField.SelectedItem = field
+                f.cmdNext.PerformClick()
+            End If
+        End Sub
+
         ' Lock list: back on Application Locks it lists the locked (negative ID) application; New
         ' Task goes back to the task choice; the hidden List Duplicated Indexes leads nowhere near
         ' the delete task; Check for Missing Images lists the page whose file is gone.
@@ -77,23 +90,12 @@ Namespace DocToolsTests
             IO.File.SetLastWriteTime(Path.Combine(Pages, "CLAIMS", "0", "0", "1002.bin"), New Date(2020, 5, 6, 12, 0, 0))
             Dim answers = AnswerMessageBoxes("Yes")
             Dim f = OpenTools()
-            Dim Start = Sub(task As RadioButton, field As String)
-                            f.cmdNewTask.PerformClick()
-                            task.Checked = True
-                            f.cmdNext.PerformClick()
-                            f.txtApplication.SelectedItem = "CLAIMS"
-                            f.cmdNext.PerformClick()
-                            If field <> "" Then
-                                f.lstField.SelectedItem = field
-                                f.cmdNext.PerformClick()
-                            End If
-                        End Sub
-            Start(f.cmdFindDocBasedOnId, "")
+            Start(f, f.cmdFindDocBasedOnId, "")
             f.txtLookupDocID_DocID.Text = "2"
             f.cmdLookupDocID_Lookup.PerformClick()
             Assert.Equal("C-1002 BLUE SKY INC 2025-11-20 OPEN", Rows(f.lstLookupDocID_Indexes))
 
-            Start(f.cmdPerformFindReplace, "CLAIMANT")
+            Start(f, f.cmdPerformFindReplace, "CLAIMANT")
             f.txtFindReplace_SearchString.Text = "ACME"
             f.txtFindReplace_ReplaceValue.Text = "APEX"
             f.cmdFindReplace_Preview.PerformClick()
@@ -102,12 +104,12 @@ Namespace DocToolsTests
             f.cmdStartFindReplace.PerformClick()
             Assert.Equal("1 APEX LTD|2 BLUE SKY INC|3 APEX LTD", Query("select docid, field2 from ae_dt1 order by docid"))
 
-            Start(f.optFixDates, "CLAIM DATE")
+            Start(f, f.optFixDates, "CLAIM DATE")
             f.optFixDates_DDMMYYYY.Checked = True
             f.optStart_DateFix.PerformClick()
             Assert.Equal("2019-12-25", Query("select field3 from ae_dt1 where docid=1"))
 
-            Start(f.optUpdateFieldWithFileDate, "STATUS")
+            Start(f, f.optUpdateFieldWithFileDate, "STATUS")
             Assert.True(f.pnlUpdateFieldWithFileDate.Visible)
             f.optGetFileDate_FirstPage.Checked = True
             f.optGetFileDate_Modified.Checked = True
@@ -115,14 +117,14 @@ Namespace DocToolsTests
             Assert.Equal("2020-05-06", Query("select field4 from ae_dt1 where docid=2"))
             IO.File.Delete(Directory.GetFiles(Application.StartupPath, "log_updatefieldwithfiledate_CLAIMS.*").Single())
 
-            Start(f.optCheckForMissingDocs, "")
+            Start(f, f.optCheckForMissingDocs, "")
             f.cmdFindMissingDocs.PerformClick()
             Assert.Contains("DocID: 2" & vbNewLine & "     DT Page Count: 5" & vbNewLine & "     DL Page Count: 2", f.txtMissingDocsReport.Text)
             Dim log = Directory.GetFiles(Application.StartupPath, "log_missing_docs_pages_CLAIMS.*").Single()
             Assert.Contains("DL Page Count: 2", IO.File.ReadAllText(log))
             IO.File.Delete(log)
 
-            Start(f.optDeleteDocsByDocId, "")
+            Start(f, f.optDeleteDocsByDocId, "")
             f.txtDeleteDocs_NewDocID.Text = "2"
             f.cmdDeleteDocs_AddDocId.PerformClick()
             f.cmdDeleteDocsByID_Start.PerformClick()
@@ -138,12 +140,7 @@ Namespace DocToolsTests
             LoadDocDb("UPDATE ae_dt1 SET field3='31-04-19' WHERE docid=1; UPDATE ae_dt1 SET field3='25-12-19' WHERE docid=2;")
             Dim answers = AnswerMessageBoxes("OK")
             Dim f = OpenTools()
-            f.optFixDates.Checked = True
-            f.cmdNext.PerformClick()
-            f.txtApplication.SelectedItem = "CLAIMS"
-            f.cmdNext.PerformClick()
-            f.lstField.SelectedItem = "CLAIM DATE"
-            f.cmdNext.PerformClick()
+            Start(f, f.optFixDates, "CLAIM DATE")
             f.optFixDates_DDMMYYYY.Checked = True
             f.optStart_DateFix.PerformClick()
             Assert.Equal("31-04-19|2019-12-25", Query("select field3 from ae_dt1 where docid in (1,2) order by docid"))
@@ -157,12 +154,7 @@ Namespace DocToolsTests
             LoadDocDb("UPDATE ae_dt1 SET field4=NULL WHERE docid=3;")
             Dim answers = AnswerMessageBoxes("Yes")
             Dim f = OpenTools()
-            f.cmdPerformFindReplace.Checked = True
-            f.cmdNext.PerformClick()
-            f.txtApplication.SelectedItem = "CLAIMS"
-            f.cmdNext.PerformClick()
-            f.lstField.SelectedItem = "CLAIMANT"
-            f.cmdNext.PerformClick()
+            Start(f, f.cmdPerformFindReplace, "CLAIMANT")
             f.txtFindReplace_SearchString.Text = "ACME"
             f.txtFindReplace_ReplaceValue.Text = "APEX"
             f.cmdFindReplace_Preview.PerformClick()
