@@ -165,11 +165,7 @@ Namespace AdminTests
             LoadAdminDb()
             Dim answers = AnswerMessageBoxes("Yes")
             Assert.False(RetentionLicensed)
-            DBScheme = ""
-            ConnectionString = AdminConString
-            _DbType = GetDBType()
-            Dim f As New frmDBTriggers
-            f.DBCon = _AdoCon
+            Dim f As frmDBTriggers = ConnectedTriggersForm()
             Dim pages As String = Query("select count(*) from ae_dl2")
             CallPrivate(f, "EnableRetentionOnApp", 2)
             Dim backup As String = "old-ae_dl2-" & Now.ToString("yy-MM-dd")
@@ -189,17 +185,23 @@ Namespace AdminTests
             Assert.Empty(answers)
         End Sub
 
+        ' frmDBTriggers on the admin database, connected as the program connects it.
+        Private Function ConnectedTriggersForm() As frmDBTriggers
+            DBScheme = ""
+            ConnectionString = AdminConString
+            _DbType = GetDBType()
+            Dim f As New frmDBTriggers
+            f.DBCon = _AdoCon
+            Return f
+        End Function
+
         ' A failed read of the app flags after the rename gives ae_dl2 its name back, drops the
         ' new ae_dlsd2 and leaves ae_apps pointing at ae_dl2.
         <Fact>
         Public Sub RetentionFlagsFailureRestoresTheOriginalTable()
             LoadAdminDb("ALTER TABLE ae_apps CHANGE flags flagsx int NOT NULL DEFAULT 0")
             Dim answers = AnswerMessageBoxes("Yes")
-            DBScheme = ""
-            ConnectionString = AdminConString
-            _DbType = GetDBType()
-            Dim f As New frmDBTriggers
-            f.DBCon = _AdoCon
+            Dim f As frmDBTriggers = ConnectedTriggersForm()
             Dim pages As String = Query("select count(*) from ae_dl2")
             CallPrivate(f, "EnableRetentionOnApp", 2)
             Assert.Equal(pages, Query("select count(*) from ae_dl2"))
