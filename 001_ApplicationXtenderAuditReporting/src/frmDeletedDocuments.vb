@@ -784,6 +784,9 @@ Public Class frmDeletedDocuments
 
                                 End If
 
+                                ' The restored page leaves the deleted-files table, as a restored document does
+                                Query("delete from IM_DeleteMod_" & AppID.ToString & "_Files where docid=? and pagenum=? and pagever=?", LockDocID, lsPage, lsPagever)
+
                                 SQL = "delete from ae_lock where usrid=0 and sessionid=0 and seqnum=1 and keytype=2 and keyid1=" & AppID.ToString & " and keyid2=" & LockDocID.ToString
                                 _AdoCon.Execute(SQL)
                                 MadeLock = False

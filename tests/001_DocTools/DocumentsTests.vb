@@ -35,8 +35,9 @@ Namespace DocToolsTests
         ' Deleted documents: delete auditing turned on for CLAIMS in Configure Database Triggers, then
         ' rows kept as its delete triggers write them (the stand-in runs no trigger body): reason 1
         ' for doc 1, 2 (a retention purge's session) for doc 2. A search with two criteria finds the
-        ' one matching both; restore puts the document and its page back; purge deletes the page
-        ' files of the copy and the kept rows, under a lock it then removes.
+        ' one matching both; restore puts the document and its page back, and in page view a lone
+        ' deleted page (doc 3's) back, its kept row gone; purge deletes the page files of the copy
+        ' and the kept rows, under a lock it then removes.
         <Fact>
         Public Sub DeletedDocumentsSearchRestoreAndPurge()
             LoadDocDb("UPDATE IM_AppFlags SET DeleteExtended=0 WHERE AppID=1")
@@ -50,8 +51,8 @@ Namespace DocToolsTests
                     t.OK_Button.PerformClick()
                 End Sub)
             Query("INSERT INTO IM_DeleteMod_1_Index SELECT *, UTC_TIMESTAMP(), docid FROM ae_dt1 WHERE docid IN (1,2);" &
-                  "INSERT INTO IM_DeleteMod_1_Files SELECT *, UTC_TIMESTAMP(), docid FROM ae_dl1 WHERE docid IN (1,2);" &
-                  "DELETE FROM ae_dt1 WHERE docid IN (1,2); DELETE FROM ae_dl1 WHERE docid IN (1,2);")
+                  "INSERT INTO IM_DeleteMod_1_Files SELECT *, UTC_TIMESTAMP(), docid FROM ae_dl1 WHERE docid IN (1,2,3);" &
+                  "DELETE FROM ae_dt1 WHERE docid IN (1,2); DELETE FROM ae_dl1 WHERE docid IN (1,2,3);")
             answers.Clear()
             WelcomeForm.cmdDeletedDocs_Click(Nothing, EventArgs.Empty)
             Dim f = Application.OpenForms.OfType(Of frmDeletedDocuments).Single()
@@ -68,6 +69,13 @@ Namespace DocToolsTests
             Assert.Equal("1 1 1001 1", Query("select docid, pagenum, objectid, formatid from ae_dl1 where docid=1"))
             Assert.Equal("2", Query("select group_concat(docid) from IM_DeleteMod_1_Index"))
 
+            f.tbShowPages.PerformClick()
+            f.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = "3").Checked = True
+            f.tbUndeleteDocument.PerformClick()
+            Assert.Equal("3 1 1004", Query("select docid, pagenum, objectid from ae_dl1 where docid=3"))
+            Assert.Equal("2,2", Query("select group_concat(docid) from IM_DeleteMod_1_Files"))
+            f.tbShowDocs.PerformClick()
+
             f.ToolStripButton3.PerformClick()
             f.ListView1.Items(0).Checked = True
             f.tbDeleteDocument.PerformClick()
@@ -75,7 +83,7 @@ Namespace DocToolsTests
             Assert.True(IO.File.Exists(Path.Combine(Pages, "CLAIMS", "0", "0", "1001.bin")))
             Assert.Equal("0 0 0", Query("select (select count(*) from IM_DeleteMod_1_Index), (select count(*) from IM_DeleteMod_1_Files), (select count(*) from ae_lock)"))
             Assert.Empty(f.ListView1.Items)
-            Assert.Equal({"Items have been restored."}, answers.Where(Function(a) Not a.Contains("Are you sure")).Select(Function(a) a.Trim).ToArray)
+            Assert.Equal({"Items have been restored.", "Items have been restored."}, answers.Where(Function(a) Not a.Contains("Are you sure")).Select(Function(a) a.Trim).ToArray)
         End Sub
 
         ' Document history: a search, the selected document's audit events and index changes (the
