@@ -428,6 +428,7 @@ Public Class frmDeletedDocuments
                         Catch ex As Exception
                             If MsgBox("Failed to login as account [" & ImpersonationAccount.Domain & "\" & ImpersonationAccount.Name & "]. Error=" & ex.Message & vbCrLf & vbCrLf & "Do you wish to continue under your account?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
                                 RS.Close() : RS = Nothing
+                                Query("delete from ae_lock where usrid=0 and sessionid=0 and seqnum=1 and keytype=2 and keyid1=? and keyid2=?", AppID, DocID)
                                 txtDetails.Text = "--{ Please select an item for more details }--"
                                 RefreshDocList()
                                 Me.Enabled = True
