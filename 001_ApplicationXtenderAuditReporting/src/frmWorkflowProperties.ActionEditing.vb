@@ -355,6 +355,7 @@ Partial Public Class frmWorkflowProperties
         Me.optAction_AppendDocument.Checked = False
         Me.optAction_ReplaceDocument.Checked = False
         Me.lstAction_FieldLinks.Items.Clear()
+        Me.lstAction_DestApp.SelectedIndex = -1
         Me.lstAction_ScriptName.Text = ""
         Me.txtAction_EmailTo.Text = ""
         Me.txtAction_EmailSubject.Text = ""

@@ -111,7 +111,8 @@ Namespace WorkflowsTests
                 "1|Script Open claims|Check|Script", "1|Script Open claims|Script|Open claims",
                 "2|Field STATUS|Check|Field", "2|Field STATUS|Comparision|Equal To", "2|Field STATUS|Field|STATUS", "2|Field STATUS|Value1|CLOSED"}, saved)
 
-            ' Edit shows what was saved; a condition and the move are edited in place.
+            ' Edit shows what was saved; a condition and the move are edited in place, and the move
+            ' edited again lists its destination's fields anew.
             Dim shown As New List(Of String)
             WhenShown(Of frmWorkflowProperties)(
                 Sub(p)
@@ -128,6 +129,9 @@ Namespace WorkflowsTests
                     p.lstActions.SelectedIndex = 1 : p.cmdAction_Edit.PerformClick()
                     shown.Add(String.Join("|", p.lstAction_DestApp.Text, p.optAction_AppendEnd.Checked, String.Join(",", p.lstAction_FieldLinks.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & If(i.SubItems.Count > 1, "=" & i.SubItems(1).Text, "")))))
                     p.cmdAction_Apply.PerformClick()
+                    p.lstActions.SelectedIndex = 1 : p.cmdAction_Edit.PerformClick()
+                    shown.Add(String.Join(",", p.lstAction_FieldLinks.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)))
+                    p.cmdAction_Apply.PerformClick()
                     p.cmdSaveAndClose.PerformClick()
                 End Sub)
             wfs.ListView1.Items(0).Selected = True
@@ -139,7 +143,7 @@ Namespace WorkflowsTests
             Assert.Equal({shown(0), "Field CLAIM DATE,Script Open claims", "Field STATUS",
                           "Lock Document,Move Document,Run Script,Send Email,Set Field Value",
                           "Field|CLAIM DATE|Between|2026-01-01|2026-06-30|True", "Field CLAIM DATE,Script Open claims",
-                          "INVOICES|True|INVOICE NUMBER={CLAIM NUMBER},VENDOR,INVOICE DATE"}, shown)
+                          "INVOICES|True|INVOICE NUMBER={CLAIM NUMBER},VENDOR,INVOICE DATE", "INVOICE NUMBER,VENDOR,INVOICE DATE"}, shown)
             Assert.Equal(saved.Select(Function(r) r.Replace("Value2|2026-06-30", "Value2|2026-12-31")), Attributes())
 
             ' The service, beside the program's saved profile, reads the same workflow (the licence
