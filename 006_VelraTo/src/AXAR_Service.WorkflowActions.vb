@@ -440,7 +440,7 @@ Partial Public Class AXAR_Service
         While GetColumnDef.EOF = False
             ' This map runs description to column name, the reverse of the one in GetAxVariables.
             ' A duplicate description throws on Add.
-            ColumnNames.Add(GetColumnDef.Fields(0).Value.ToString, GetColumnDef.Fields(1).Value.ToString.TrimEnd)
+            ColumnNames.Add(GetColumnDef.Fields(0).Value.ToString.TrimEnd, GetColumnDef.Fields(1).Value.ToString.TrimEnd)
             GetColumnDef.MoveNext()
         End While
 

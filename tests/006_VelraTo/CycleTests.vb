@@ -183,7 +183,8 @@ Public Class CycleTests
     ''' <summary>
     ''' Two CLAIMS workflows: "New claim" locks the document, reads its pages through the web
     ''' services (Move Document), runs a script that marks the claimant, mails the claim and sets
-    ''' its STATUS; "Withdrawn claim" deletes the document through the web services. The first pass
+    ''' its STATUS; "Withdrawn claim" deletes the document through the web services. CLAIM DATE's
+    ''' description is stored padded. The first pass
     ''' takes the queue (IM_WfToCheck: a new claim 2, a changed claim 1, a deleted claim 3 that no
     ''' workflow takes) into tasks and fails a task stale for two hours; the next pass, a minute
     ''' on, runs the tasks.
@@ -195,6 +196,7 @@ Public Class CycleTests
         Dim dir As String = TempDir()
         Dim db As String = "axdocs_workflow" & Process.GetCurrentProcess().Id
         Dim cn As ADODB.Connection = Fresh(db, Path.Combine(dir, "pages"))
+        cn.Execute("update ae_adefs set coldesc='CLAIM DATE  ' where appid=1 and colnum=3")
         Dim svc As Host = Licensed("RetentionLicensed", "WorkflowLicensed")
         Dim port As Integer = FreePort(), mailPort As Integer = FreePort()
         For Each setting In {({10, 1, "http://127.0.0.1:" & port & "/AxServicesInterface.asmx"}), ({10, 4, "ADMIN"}), ({10, 5, "secret"}), ({10, 7, db}),
