@@ -354,9 +354,9 @@ Partial Public Class AXAR_Service
         End Try
 
         Try
-            ' Subject and Message are optional flags. When one is absent the value here is
-            ' Nothing, Regex.Match throws, and the failure is reported through the catch below.
-            m = rx.Match(subject)
+            ' Subject and Message are optional flags. When one is absent the value stays
+            ' Nothing and is matched as an empty string, so nothing is replaced.
+            m = rx.Match(If(subject, ""))
             While m.Success
                 temp = m.Value
                 Dim key As String = temp.Substring(2, temp.Length - 4)
@@ -370,7 +370,7 @@ Partial Public Class AXAR_Service
         End Try
 
         Try
-            m = rx.Match(msg)
+            m = rx.Match(If(msg, ""))
             While m.Success
                 temp = m.Value
                 Dim key As String = temp.Substring(2, temp.Length - 4)

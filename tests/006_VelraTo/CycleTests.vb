@@ -183,8 +183,8 @@ Public Class CycleTests
     ''' <summary>
     ''' Two CLAIMS workflows: "New claim" locks the document, reads its pages through the web
     ''' services (Move Document), runs a script that marks the claimant, mails the claim and sets
-    ''' its STATUS; "Withdrawn claim" deletes the document through the web services. CLAIM DATE's
-    ''' description is stored padded. The first pass
+    ''' its STATUS; "Withdrawn claim" deletes the document through the web services and mails a
+    ''' notice with no subject or message. CLAIM DATE's description is stored padded. The first pass
     ''' takes the queue (IM_WfToCheck: a new claim 2, a changed claim 1, a deleted claim 3 that no
     ''' workflow takes) into tasks and fails a task stale for two hours; the next pass, a minute
     ''' on, runs the tasks.
@@ -210,7 +210,7 @@ Public Class CycleTests
         cn.Execute("insert into IM_Workflows (AppID, Name, Enabled, LastModified, [Trigger]) values (1, 'New claim', 1, '2026-01-01', 'New Document'), (1, 'Withdrawn claim', 1, '2026-01-01', 'Index Modified')")
         For Each a In {({1, "Lock Document", "", ""}), ({1, "Move Document", "DestApp", "INVOICES - Accounts Payable"}), ({1, "Run Script", "ScriptName", "Mark claimant"}),
                        ({1, "Send Email", "SendTo", "claims@localhost"}), ({1, "Send Email", "Subject", "Claim {%AxField:CLAIM NUMBER%}"}), ({1, "Send Email", "Message", "{%AxField:CLAIMANT%}, last by {%Ax_LastAccessedBy%}"}),
-                       ({1, "Set Field Value", "Field", "STATUS"}), ({1, "Set Field Value", "Value", "'REVIEWED'"}), ({2, "Delete Document", "DisableUndelete", "True"})}
+                       ({1, "Set Field Value", "Field", "STATUS"}), ({1, "Set Field Value", "Value", "'REVIEWED'"}), ({2, "Delete Document", "DisableUndelete", "True"}), ({2, "Send Email", "SendTo", "claims@localhost"})}
             Exec(cn, "insert into IM_WFAttributes (WorkflowId, Section, ParentName, AttrName, Part, Value) values (?, 0, ?, ?, 0, ?)", a)
         Next
         cn.Execute("insert into IM_WfToCheck (APPID, DocID, Reason, Status, Tstamp) values (1, 2, 1, 0, getutcdate()), (1, 1, 2, 0, getutcdate()), (1, 3, 0, 0, getutcdate())")
@@ -237,7 +237,7 @@ Public Class CycleTests
             Assert.Equal(0, count("ae_dt1 where docid=1") + count("ae_dl1 where docid=1") + count("ae_dlsd1 where docid=1"))
             Assert.False(File.Exists(Path.Combine(dir, "pages", "CLAIMS", "0", "0", "1001.bin")))
             For i As Integer = 1 To 50
-                If mail.Received.ToString.Contains("END MESSAGE") Then Exit For
+                If mail.Received.ToString.Split({"END MESSAGE"}, StringSplitOptions.None).Length > 2 Then Exit For
                 Threading.Thread.Sleep(100)
             Next
             Assert.Contains("Subject: Claim C-1002", mail.Received.ToString)
