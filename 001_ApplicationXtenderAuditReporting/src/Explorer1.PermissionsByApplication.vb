@@ -191,7 +191,7 @@ Partial Public Class Explorer1
 
             Dim allowedPermissions() As String = GetAllowedUserPerms(allowed1, mask1, allowed2, mask2)
             Dim disallowedPermissions() As String = GetDisallowedUserPerms(allowed1, mask1, allowed2, mask2)
-            sql = "select aliasname as GroupName from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als")
+            sql = "select aliasname as GroupName" & IIf(useADGroups, ", " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als") & ".domnam", "") & " from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als")
             sql &= " inner join " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_amap", "ae_amap") & " on " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als") & ".aliasid=" & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_amap", "ae_amap") & ".aliasid"
             sql &= " inner join " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login") & " on " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_amap", "ae_amap") & ".usrid=" & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login") & ".usrid"
             sql &= " where " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login") & ".usrid = " & usrid.ToString
@@ -206,6 +206,8 @@ Partial Public Class Explorer1
             If rsAliases IsNot Nothing AndAlso rsAliases.State Then
                 Do While Not rsAliases.EOF
                     Dim groupName As String = rsAliases.Fields(0).Value.ToString.Trim
+                    ' With directory groups the dictionaries are keyed "domain\alias", as in the alias loop.
+                    If useADGroups Then groupName = rsAliases.Fields(1).Value.ToString.Trim & "\" & groupName
                     userGroups.Add(groupName)
 
 

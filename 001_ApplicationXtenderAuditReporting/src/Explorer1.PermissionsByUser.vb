@@ -200,7 +200,7 @@ Partial Public Class Explorer1
             Dim disallowedPerms() As String = GetDisallowedUserPerms(access1, access3, access2, access4)
 
             'get group names for the user
-            sSQL = "select aliasname as GroupName from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als")
+            sSQL = "select aliasname as GroupName" & IIf(bUsingLDAP, ", " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als") & ".domnam", "") & " from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als")
             sSQL &= " inner join " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_amap", "ae_amap") & " on " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als") & ".aliasid=" & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_amap", "ae_amap") & ".aliasid"
             sSQL &= " inner join " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login") & " on " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_amap", "ae_amap") & ".usrid=" & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login") & ".usrid"
             sSQL &= " where " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login") & ".usrid = " & userId.ToString
@@ -216,6 +216,8 @@ Partial Public Class Explorer1
             If Not AdoRs2 Is Nothing AndAlso AdoRs2.State <> 0 Then
                 While Not AdoRs2.EOF
                     groupName = AdoRs2.Fields(0).Value.ToString.Trim
+                    ' In LDAP mode the dictionaries are keyed "domain\alias", as in the alias loop.
+                    If bUsingLDAP Then groupName = AdoRs2.Fields(1).Value.ToString.Trim & "\" & groupName
                     groupList.Add(groupName)
 
                     ' Group rights are added unless the user's own record denies them. Group

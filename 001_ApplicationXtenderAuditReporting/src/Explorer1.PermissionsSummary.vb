@@ -193,7 +193,7 @@ Partial Public Class Explorer1
             Dim allowed() As String = GetAllowedUserPerms(BaseAccess1, BaseMask1, BaseAccess2, BaseMask2)
             Dim disallowed() As String = GetDisallowedUserPerms(BaseAccess1, BaseMask1, BaseAccess2, BaseMask2)
 
-            strSQL = "select aliasname as GroupName from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als")
+            strSQL = "select aliasname as GroupName" & IIf(IsWindowsUser, ", " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als") & ".domnam", "") & " from " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als")
             strSQL = strSQL & " inner join " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_amap", "ae_amap") & " on " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_als", "ae_als") & ".aliasid=" & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_amap", "ae_amap") & ".aliasid"
             strSQL = strSQL & " inner join " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login") & " on " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_amap", "ae_amap") & ".usrid=" & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login") & ".usrid"
             strSQL = strSQL & " where " & IIf(_DbScheme.Length > 0, _DbScheme & ".ae_login", "ae_login") & ".usrid = " & lngUsrId.ToString
@@ -209,6 +209,8 @@ Partial Public Class Explorer1
             If Not rPerms Is Nothing AndAlso rPerms.State <> 0 Then
                 Do While Not rPerms.EOF
                     Dim str As String = rPerms.Fields(0).Value.ToString.Trim
+                    ' In Windows mode the dictionaries are keyed "domain\aliasname", as in the alias loop.
+                    If IsWindowsUser Then str = rPerms.Fields(1).Value.ToString.Trim & "\" & str
                     linkedGroups.Add(str)
 
                     If LoginPermsSummary.ContainsKey(str) Then

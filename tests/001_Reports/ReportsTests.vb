@@ -195,7 +195,8 @@ Namespace ReportsTests
 
         ' In directory-group mode (ae_cfg 30 = 2) each report adds rows for the members of each
         ' "domain\alias" group (no directory here: the program's error message, then the signed-in user,
-        ' who is in that role) with usrid 0 and no licence group, as they have no login.
+        ' who is in that role) with usrid 0 and no licence group, as they have no login; a login gets
+        ' the rights of its "domain\alias" groups.
         <Fact>
         Public Sub PermissionReportsListDirectoryGroupMembersWithoutLicenceGroup()
             Dim ex As Explorer1 = OpenAuditReports("UPDATE ae_cfg SET cfgvalue = '2' WHERE cfgid = 30; ALTER TABLE ae_als ADD domnam varchar(64) NULL; UPDATE ae_als SET domnam = 'DOM'")
@@ -206,6 +207,8 @@ Namespace ReportsTests
                 Assert.Equal({"* Global Profile * ", "CLAIMS", "INVOICES"}, member.Select(Function(r) CStr(r("AppName"))).OrderBy(Function(a) a))
                 Assert.All(member, Sub(r) Assert.Equal("", CStr(r("LicenseGroup"))))
                 Assert.All(member, Sub(r) Assert.Equal("0", CStr(r("usrid"))))
+                Dim jane = ReportRows(ex).Rows.Cast(Of DataRow).First(Function(r) CStr(r("usrnam")) = "LOCAL\JSMITH (2)" AndAlso CStr(r("AppName")) = "(Global Profile)")
+                Assert.Equal({"DOM\Clerks", "Right 1"}, {CStr(jane("GroupName")).Trim(), CStr(jane("Permissions")).Trim()})
             Next
             Assert.Contains(Messages, Function(m) m.Contains("Error in GetGroupUsers Function"))
         End Sub
