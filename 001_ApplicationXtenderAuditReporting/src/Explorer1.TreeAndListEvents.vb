@@ -188,8 +188,8 @@ Partial Public Class Explorer1
 
         Dim lvwColumnSorter As New ListViewComparer(e.Column, _
                  ThisColumnClickDescending)
-        ' A sorter is only built at drill-down level 0. At deeper levels, Sort uses whichever
-        ' sorter was assigned earlier.
+        ' Column 0 compares as a date only at drill-down level 0. At deeper levels every column
+        ' compares as text.
         Select Case DrillDownLevel
             Case 0
                 ' Sized for four columns. Only column 0 is compared as a date; the rest compare as
@@ -207,9 +207,9 @@ Partial Public Class Explorer1
                 lvwColumnSorter.DateFields(3) = False
 
 
-                sender.ListViewItemSorter = lvwColumnSorter
 
         End Select
+        sender.ListViewItemSorter = lvwColumnSorter
 
         sender.Sort()
 

@@ -236,6 +236,11 @@ Namespace ReportsTests
             Assert.Equal(8, lines.Length)
             Assert.StartsWith("""Hour"",""< Event ID"",""Event Count""", lines(0))
             Assert.EndsWith(",""Open Page"",""1""", lines(1))
+
+            ' After a double-click in the list (one drill-down level) a header click still sorts by it.
+            CallProtected(ex.ListView1, "OnDoubleClick", EventArgs.Empty)
+            CallProtected(ex.ListView1, "OnColumnClick", New ColumnClickEventArgs(1))
+            Assert.Equal({"> Event ID", "Login"}, {ex.ListView1.Columns(1).Text, ex.ListView1.Items(0).SubItems(1).Text})
         End Sub
 
         ' Licence-log analysis: the log (tests/001_Reports/lmgrd.log) gives a row per day, the last
