@@ -57,6 +57,8 @@ Public Class frmLogin
                 Try
                     tRs = _AdoCon.Execute("select * from IM_Perms")
                 Catch ex As Exception
+                    ' Only a missing table means no permissions are defined; any other failure goes to the error path below.
+                    If DoesTableExist("im_perms") Then Throw
                     If Not HasPrompted("Startup-PermTable") Then
                         If MsgBox("This product requires additional tables within the database. Would you like to create these tables now?  You can always create these tables later by using the [Configure DB Triggers and Tables] menu item.", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                             Dim tTriggers As New frmDBTriggers

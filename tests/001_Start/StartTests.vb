@@ -95,6 +95,25 @@ Namespace StartTests
             Assert.True(WelcomeForm.cmdPermissions.Visible)
         End Sub
 
+        ' A permissions table that is there but can't be read (a merge table whose part is missing)
+        ' grants nothing: the login says so and opens the main window with no permission bits.
+        <Fact>
+        Public Sub LoginWithUnreadablePermissionsTableGrantsNothing()
+            LoadDb("CREATE TABLE IM_Perms (ID int, MemberName varchar(255) NOT NULL, PermFlags numeric(18,0) NOT NULL) ENGINE=MRG_MyISAM UNION=(IM_PermsPart)")
+            SaveProfile("T001", ConString)
+            Dim answers = AnswerMessageBoxes("OK")
+            Dim login As New frmLogin
+            login.Show()
+            login.txtProfile.Text = "T001"
+            login.OK.PerformClick()
+
+            Assert.True(answers.Any(Function(a) a.Contains("error loading your permissions")), String.Join("|", answers))
+            Dim main As MDIParent1 = Application.OpenForms.OfType(Of MDIParent1).Single
+            Assert.False(main.ToolStripMenuItem7.Enabled)
+            Assert.False(main.ToolStripMenuItem10.Enabled)
+            Assert.False(WelcomeForm.cmdPermissions.Visible)
+        End Sub
+
         ' A wrong password gives the program's own message and leaves the login open to try again.
         <Fact>
         Public Sub LoginWithWrongPasswordShowsMessageAndStaysOnLogin()
