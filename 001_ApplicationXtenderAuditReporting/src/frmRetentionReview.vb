@@ -278,7 +278,8 @@ Public Class frmRetentionReview
             Next
             inClause = inClause.TrimEnd(","c)
 
-            sql = "SET Context_Info 0x53535" & vbNewLine
+            sql = ""
+            If _DbType = DBTypes.SQL Then sql = "SET Context_Info 0x53535" & vbNewLine
 
             sql = sql & "delete from IM_RetentionReview where Reason=3 and AppID=" & AppId.ToString & " and DocID in (" & inClause & ")"
 
