@@ -67,9 +67,7 @@ Public Class Pop3
             Dim strDataByte() As Byte = System.Text.Encoding.ASCII.GetBytes(strDataChar)
             NetStrm.Write(strDataByte, 0, strDataByte.Length)
 
-            While RdStrm.EndOfStream
-                System.Threading.Thread.Sleep(100)
-            End While
+            If RdStrm.EndOfStream Then Throw New IOException("The POP3 server closed the connection.")
             Dim result As String = RdStrm.ReadLine()
             Debug.WriteLine("POP3 USER Response: " & result)
 
@@ -82,9 +80,7 @@ Public Class Pop3
             strDataByte = System.Text.Encoding.ASCII.GetBytes(strDataChar)
             NetStrm.Write(strDataByte, 0, strDataByte.Length)
 
-            While RdStrm.EndOfStream
-                System.Threading.Thread.Sleep(100)
-            End While
+            If RdStrm.EndOfStream Then Throw New IOException("The POP3 server closed the connection.")
             result = RdStrm.ReadLine()
             Debug.WriteLine("POP3 PASS Response: " & result)
             If result.Substring(0, 4) = "-ERR" Then
@@ -96,9 +92,7 @@ Public Class Pop3
             strDataByte = System.Text.Encoding.ASCII.GetBytes(strDataChar)
             NetStrm.Write(strDataByte, 0, strDataByte.Length)
 
-            While RdStrm.EndOfStream
-                System.Threading.Thread.Sleep(100)
-            End While
+            If RdStrm.EndOfStream Then Throw New IOException("The POP3 server closed the connection.")
             result = RdStrm.ReadLine()
             Debug.WriteLine("POP3 STAT Response: " & result)
 
@@ -111,9 +105,7 @@ Public Class Pop3
             strDataByte = System.Text.Encoding.ASCII.GetBytes(strDataChar)
             NetStrm.Write(strDataByte, 0, strDataByte.Length)
 
-            While RdStrm.EndOfStream
-                System.Threading.Thread.Sleep(100)
-            End While
+            If RdStrm.EndOfStream Then Throw New IOException("The POP3 server closed the connection.")
             result = RdStrm.ReadLine()
             Debug.WriteLine("POP3 Stat Response: " & result)
             If result.Substring(0, 4) = "-ERR" Then
@@ -269,9 +261,7 @@ Public Class Pop3
 
             RdStrm.BaseStream.Flush()
             NetStrm.Write(strDataByte, 0, strDataByte.Length)
-            While RdStrm.EndOfStream
-                System.Threading.Thread.Sleep(100)
-            End While
+            If RdStrm.EndOfStream Then Throw New IOException("The POP3 server closed the connection.")
             Dim strMsgRes As String
 
             'Messages begin with +OK MESSAGE FOLLOWS or variations... This
@@ -291,9 +281,7 @@ Public Class Pop3
                 While strMsgRes <> "."
                     result = result & strMsgRes & vbCrLf
                     ' Read from the stream 
-                    While RdStrm.EndOfStream
-                        System.Threading.Thread.Sleep(100)
-                    End While
+                    If RdStrm.EndOfStream Then Throw New IOException("The POP3 server closed the connection.")
                     strMsgRes = RdStrm.ReadLine()
                 End While
             End If
@@ -301,6 +289,8 @@ Public Class Pop3
             MsgBox("Message retrieval failed: " & vbCrLf & Err.ToString)
         Catch e As Exception
             Debug.WriteLine("ERROR: Message retrieval failed. Description=" & e.Message)
+            ' A message cut off, e.g. by the server closing the connection, is not returned as whole
+            result = ""
         End Try
 
         Debug.WriteLine(vbTab & "(Done Reading)")

@@ -76,8 +76,9 @@ Public Class MailPeer
     End Function
 
     ' Greets, then answers each command with one status line, as Pop3 reads them; RETR sends the given
-    ' message as messages 1 and 2, and -ERR for any other.
-    Public Shared Function Pop3(passReply As String, message As String) As MailPeer
+    ' message as messages 1 and 2, and -ERR for any other. At the command hangUp it closes the connection
+    ' unanswered, or for a RETR after the message's text, without its ending ".".
+    Public Shared Function Pop3(passReply As String, message As String, Optional hangUp As String = Nothing) As MailPeer
         Dim peer As MailPeer = Nothing
         peer = New MailPeer(110, Sub(r, w)
                                      w.WriteLine("+OK POP3 ready")
@@ -85,6 +86,10 @@ Public Class MailPeer
                                          Dim line = r.ReadLine()
                                          If line Is Nothing Then Exit Do
                                          peer.Commands.Add(line)
+                                         If line = hangUp Then
+                                             If line.StartsWith("RETR") Then w.WriteLine("+OK message follows") : w.Write(message)
+                                             Exit Do
+                                         End If
                                          Select Case line.Split(" "c)(0).ToUpper()
                                              Case "PASS" : w.WriteLine(passReply)
                                              Case "STAT" : w.WriteLine("+OK 2 " & message.Length * 2)

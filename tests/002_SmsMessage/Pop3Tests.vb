@@ -33,4 +33,22 @@ Public Class Pop3Tests
         Assert.Equal(-1, New SmsMessage.Pop3 With {.ServerAddress = "127.0.0.1"}.connect())
     End Sub
 
+    ' A server that closes the connection, at login or inside a message, ends the call as a failure.
+    <Fact>
+    Public Sub AClosedConnectionEndsTheCallAsAFailure()
+        Using peer = MailPeer.Pop3("+OK logged in", Mail, "PASS pw")
+            Dim connecting = Threading.Tasks.Task.Run(Function() New SmsMessage.Pop3 With {.ServerAddress = "127.0.0.1", .Username = "ops", .Password = "pw"}.connect())
+            Assert.True(connecting.Wait(10000), "connect did not return")
+            Assert.Equal(-9, connecting.Result)
+            peer.Finish()
+        End Using
+        Using peer = MailPeer.Pop3("+OK logged in", Mail, "RETR 1")
+            Dim pop As New SmsMessage.Pop3 With {.ServerAddress = "127.0.0.1", .Username = "ops", .Password = "pw"}
+            Assert.Equal(2, pop.connect())
+            Dim reading = Threading.Tasks.Task.Run(Function() pop.GetMessage(1))
+            Assert.Equal("Invalid Message Format", Assert.Throws(Of AggregateException)(Sub() reading.Wait(10000)).InnerException.Message)
+            peer.Finish()
+        End Using
+    End Sub
+
 End Class
