@@ -111,6 +111,11 @@ Public Class Pop3
             If result.Substring(0, 4) = "-ERR" Then
                 Return -5
             End If
+            ' The listing lines follow up to a lone "."; read them so that later replies are each command's own
+            Dim listLine As String = RdStrm.ReadLine()
+            While listLine IsNot Nothing AndAlso listLine <> "."
+                listLine = RdStrm.ReadLine()
+            End While
 
             'Get Mail Count
             Dim resultItems() As String

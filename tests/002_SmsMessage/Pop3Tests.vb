@@ -33,6 +33,17 @@ Public Class Pop3Tests
         Assert.Equal(-1, New SmsMessage.Pop3 With {.ServerAddress = "127.0.0.1"}.connect())
     End Sub
 
+    ' Connect reads the whole message listing, so the next command reads its own reply.
+    <Fact>
+    Public Sub ConnectReadsTheWholeListing()
+        Using peer = MailPeer.Pop3("+OK logged in", Mail)
+            Dim pop As New SmsMessage.Pop3 With {.ServerAddress = "127.0.0.1", .Username = "ops", .Password = "pw"}
+            Assert.Equal(2, pop.connect())
+            Assert.Equal("+OK bye", pop.Quit())
+            peer.Finish()
+        End Using
+    End Sub
+
     ' A server that closes the connection, at login or inside a message, ends the call as a failure.
     <Fact>
     Public Sub AClosedConnectionEndsTheCallAsAFailure()
