@@ -352,7 +352,12 @@ Partial Public Class ScriptEditorObject
         StatusLabel1.Text = "Compiling script"
 
         ' Compile self for testing
-        Dim bWasSuccessful As Boolean = myHost.CompileScript(myHost.ScriptType, TextEditorControl1.Text)
+        Dim bWasSuccessful As Boolean = False, strCompileError As String = ""
+        Try
+            bWasSuccessful = myHost.CompileScript(myHost.ScriptType, TextEditorControl1.Text)
+        Catch Err As Exception
+            strCompileError = " Error: " & Err.Message
+        End Try
 
         If bWasSuccessful Then
             ' Run script for testing
@@ -371,7 +376,7 @@ Partial Public Class ScriptEditorObject
                 StatusLabel1.Text = "Failed to run script. Error: " & Err.Message
             End Try
         Else
-            StatusLabel1.Text = "Failed to compile script."
+            StatusLabel1.Text = "Failed to compile script." & strCompileError
             ShowScriptErrors()
         End If
         Me.Enabled = True

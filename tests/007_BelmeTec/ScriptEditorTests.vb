@@ -97,6 +97,34 @@ End Class")
             File.Delete(mark)
         End Sub
 
+        ' A Test Run whose compile throws, here in the script's constructor, says so and gives the editor back.
+        <Fact>
+        Public Sub EditorTestRunReportsACompileThatThrows()
+            PutVbncOnPath()
+            Dim e As New ScriptEngine(ScriptLanguage.VB) With {.ScriptType = ScriptTypeEnum.ReleaseScript, .ScriptCode = "Public Class S : Implements BelmeTec.ReleaseScript
+    Public Sub New()
+        Throw New System.InvalidOperationException(""not ready"")
+    End Sub
+    Public Sub ReleaseScript(ByVal Host As BelmeTec.IHost) Implements BelmeTec.ReleaseScript.ReleaseScript
+    End Sub
+End Class"}
+            Dim status As String = Nothing, ready As Boolean = False
+            UiDriver.OnShown(Of ScriptEditorObject)(
+                Sub(ed)
+                    Try
+                        ed.TestRunToolStripMenuItem.PerformClick()
+                        status = ed.StatusLabel1.Text
+                    Catch ex As Exception
+                        status = "escaped: " & ex.Message
+                    End Try
+                    ready = ed.Enabled AndAlso ed.Cursor Is Cursors.Default
+                    ed.ParentForm.Close()
+                End Sub)
+            e.ShowEditor()
+            Assert.StartsWith("Failed to compile script. Error: ", status)
+            Assert.True(ready)
+        End Sub
+
         ' A script with errors lists them with their lines in the editor and disables Test Run.
         <Fact>
         Public Sub EditorListsCompileErrorsWithTheirLines()
