@@ -289,9 +289,10 @@ Public Class clsDocRetentionRunner
                 adoRecordset.MoveNext()
             End While
         Catch ex As Exception
-            ' After a logged exception, the flags set so far are kept and the events below still
-            ' fire.
+            ' After a logged exception the flags set so far are not acted on: DocNeedsRetention
+            ' does not fire, and only a lock taken for this run is handed back below.
             LogEvent("Exception occured for during checking document for retention. Configuration Name = '" & _Config.Name & "'. Error=" & ex.Message & vbCrLf & "Stack: " & ex.StackTrace, LogLevel.ErrorOnly)
+            bOverrideWithUnlock = False
         Finally
             If Not adoRecordset Is Nothing Then
                 If adoRecordset.State <> ADODB.ObjectStateEnum.adStateClosed Then adoRecordset.Close()

@@ -181,6 +181,30 @@ Public Class CycleTests
     End Sub
 
     ''' <summary>
+    ''' A policy that fails on the document (its criterion names a field CLAIMS does not have) stops
+    ''' the evaluation: the delete that the first policy had decided is not carried out, and the
+    ''' service's lock is released.
+    ''' </summary>
+    <Fact>
+    Public Sub Retention_FailedEvaluation_ActsOnNoPartialDecision()
+        Dim dir As String = TempDir()
+        Dim db As String = "axdocs_retfail" & Process.GetCurrentProcess().Id
+        Dim cn As ADODB.Connection = Fresh(db, Path.Combine(dir, "pages"))
+        cn.Execute("update ae_dt1 set field3='2020-01-01'")
+        cn.Execute("insert into IM_Retentions (AppID, PolicyName, LinkedFieldName, LinkedFieldID, Enabled, RequireReview, OverridesAll, LockDocuments, PurgeDocuments, BackupDocuments, CanBeOverridden, BackupLocation, LockTimespan, DeleteTimespan) values (1, 'Claims', 'CLAIM DATE', 3, 1, 0, 0, 1, 1, 0, 0, NULL, '30.00:00:00', '365.00:00:00'), (1, 'Open claims', 'CLAIM DATE', 3, 1, 1, 1, 0, 1, 0, 0, NULL, NULL, '365.00:00:00')")
+        cn.Execute("insert into IM_RetentionCriteria (PolicyID, LinkedFieldName, LinkedFieldID, SearchCriteria) values (2, 'field5', 5, 'EqualTo|OPEN')")
+
+        Dim svc As Host = Licensed("RetentionLicensed")
+        svc.Start()
+        svc.Tick()
+        svc.Stop()
+
+        Assert.Equal(3, CInt(StandInDb.Scalar(cn, "select count(*) from ae_dt1")))
+        Assert.Equal(0, CInt(StandInDb.Scalar(cn, "select count(*) from ae_lock")))
+        Drop(cn, db, dir)
+    End Sub
+
+    ''' <summary>
     ''' Two CLAIMS workflows: "New claim" locks the document, reads its pages through the web
     ''' services (Move Document), runs a script that marks the claimant, mails the claim and sets
     ''' its STATUS; "Withdrawn claim" deletes the document through the web services and mails a
