@@ -390,6 +390,7 @@ Public Class clsDocRetentionRunner
 
                     ' Matches if the field equals any listed value, using the same date-or-text
                     ' rule as EqualTo.
+                    bReturnValue = False
                     For Each s As String In qry.QueryData
                         If IsDate(sFValue) And IsDate(s) Then
                             If Date.Parse(sFValue).Date = Date.Parse(s).Date Then
