@@ -210,9 +210,9 @@ Public Class clsDocRetentionRunner
 
                     'Run Criteria and Setup Date:
                     If Not lResultPolicy.QueryData Is Nothing AndAlso lResultPolicy.QueryData.Count > 0 Then
-                        ' A failed criteria test leaves the For loop entirely, so the remaining
-                        ' policies are not tested for this row.
-                        If Not TestDocumentCriteria(adoRecordset, lResultPolicy.QueryData) Then Exit For
+                        ' A failed criteria test skips only this policy; the remaining policies are
+                        ' still tested for this row.
+                        If Not TestDocumentCriteria(adoRecordset, lResultPolicy.QueryData) Then Continue For
                     End If
                     ' A null linked field skips only this policy and moves on to the next one.
                     If IsDBNull(adoRecordset.Fields("field" & lResultPolicy.LinkedFieldId).Value) Then Continue For
