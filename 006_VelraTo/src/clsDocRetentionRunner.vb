@@ -412,15 +412,15 @@ Public Class clsDocRetentionRunner
                     sHighValue = qry.QueryData(0).ToString.ToLower.Trim
                     sLowValue = qry.QueryData(1).ToString.ToLower.Trim
                     ' The choice between date, number or text depends on the bounds, and the field
-                    ' is then parsed the same way.
+                    ' is then parsed the same way; a field that does not parse so does not match.
                     If IsDate(sHighValue) And IsDate(sLowValue) Then
-                        If Date.Parse(sFValue).Date < Date.Parse(sLowValue).Date AndAlso Date.Parse(sFValue).Date > Date.Parse(sHighValue).Date Then
+                        If IsDate(sFValue) AndAlso Date.Parse(sFValue).Date < Date.Parse(sLowValue).Date AndAlso Date.Parse(sFValue).Date > Date.Parse(sHighValue).Date Then
                             bReturnValue = True
                         Else
                             Return False
                         End If
                     ElseIf IsNumeric(sLowValue) And IsNumeric(sHighValue) Then
-                        If Double.Parse(sFValue) < Double.Parse(sLowValue) AndAlso Double.Parse(sFValue) > Double.Parse(sHighValue) Then
+                        If IsNumeric(sFValue) AndAlso Double.Parse(sFValue) < Double.Parse(sLowValue) AndAlso Double.Parse(sFValue) > Double.Parse(sHighValue) Then
                             bReturnValue = True
                         Else
                             Return False

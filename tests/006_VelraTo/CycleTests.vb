@@ -181,6 +181,33 @@ Public Class CycleTests
     End Sub
 
     ''' <summary>
+    ''' Three policies in turn, all claims past their CLAIM DATE spans: open ACME claims go to review,
+    ''' claims closed (CLOSED ON, field5) within the dates go to review, all claims are deleted.
+    ''' Claim 1 (closed, ACME) fails the first and is taken by the second; claim 2 (open, BLUE SKY,
+    ''' no CLOSED ON) matches neither, as its claimant is not in the list and it has no closing date,
+    ''' so it is deleted; claim 3 (open, ACME) goes to review.
+    ''' </summary>
+    <Fact>
+    Public Sub Retention_CriteriaThatFail_SkipOnlyTheirPolicy()
+        Dim dir As String = TempDir()
+        Dim db As String = "axdocs_retcrit" & Process.GetCurrentProcess().Id
+        Dim cn As ADODB.Connection = Fresh(db, Path.Combine(dir, "pages"))
+        cn.Execute("alter table ae_dt1 add field5 varchar(40) null")
+        cn.Execute("update ae_dt1 set field3='2020-01-01', field5=case docid when 1 then '2021-06-30' end")
+        cn.Execute("insert into IM_Retentions (AppID, PolicyName, LinkedFieldName, LinkedFieldID, Enabled, RequireReview, OverridesAll, LockDocuments, PurgeDocuments, BackupDocuments, CanBeOverridden, BackupLocation, LockTimespan, DeleteTimespan) values (1, 'Open ACME claims', 'CLAIM DATE', 3, 1, 1, 1, 0, 1, 0, 0, NULL, NULL, '365.00:00:00'), (1, 'Closed claims', 'CLAIM DATE', 3, 1, 1, 1, 0, 1, 0, 0, NULL, NULL, '365.00:00:00'), (1, 'Claims', 'CLAIM DATE', 3, 1, 0, 0, 1, 1, 0, 0, NULL, '30.00:00:00', '365.00:00:00')")
+        cn.Execute("insert into IM_RetentionCriteria (PolicyID, LinkedFieldName, LinkedFieldID, SearchCriteria) values (1, 'field4', 4, 'EqualTo|OPEN'), (1, 'field2', 2, 'InList|ACME LTD|ACME INC'), (2, 'field5', 5, 'Between|2000-01-01|2100-01-01')")
+
+        Dim svc As Host = Licensed("RetentionLicensed")
+        svc.Start()
+        svc.Tick()
+        svc.Stop()
+
+        Assert.Equal("1,3", StandInDb.Scalar(cn, "select group_concat(DocID order by DocID) from IM_RetentionReview"))
+        Assert.Equal("1,3", StandInDb.Scalar(cn, "select group_concat(docid order by docid) from ae_dt1"))
+        Drop(cn, db, dir)
+    End Sub
+
+    ''' <summary>
     ''' A policy that fails on the document (its criterion names a field CLAIMS does not have) stops
     ''' the evaluation: the delete that the first policy had decided is not carried out, and the
     ''' service's lock is released.
