@@ -461,12 +461,12 @@ Partial Public Class AXAR_Service
     End Sub
 
     ''' <summary>
-    ''' Returns False when a matching ae_lock row already exists or the insert fails. Returns True
-    ''' only after a lock row was inserted. The inserted row uses user 0, session 0, keytype 2,
-    ''' seqnum 1 and a UTC timestamp.
+    ''' Returns False when the document already has a lock row (keytype 2 on this AppId and DocId,
+    ''' whoever holds it) or the insert fails. Returns True only after a lock row was inserted. The
+    ''' inserted row uses user 0, session 0, keytype 2, seqnum 1 and a UTC timestamp.
     ''' </summary>
     Private Function LockDocument(ByRef dbCon As DbConfig, ByVal AppId As Integer, ByVal DocId As Long) As Boolean
-        Dim strChk As String = "select * from ae_lock where keytype=0 and keyid1=0 and keyid2=" & AppId.ToString & " and keyid3=" & DocId.ToString()
+        Dim strChk As String = "select * from ae_lock where keytype=2 and keyid1=" & AppId.ToString & " and keyid2=" & DocId.ToString()
         Dim Results As ADODB.Recordset = dbCon.DbCon.Execute(strChk)
         Dim sql As StringBuilder
         If Not Results.EOF Then

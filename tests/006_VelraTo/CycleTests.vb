@@ -135,7 +135,8 @@ Public Class CycleTests
     ''' CLAIMS has two policies on its CLAIM DATE (field3): claims lock after 30 days and are
     ''' deleted after a year with a backup; open claims (criterion STATUS = OPEN) go to review
     ''' instead, over the first. Claim 1 (closed, 400 days) is deleted, claim 2 (open, 400 days) is
-    ''' locked and queued, claim 3 (open, 10 days) is unlocked and left.
+    ''' locked and queued (keeping the one lock row that the service's earlier pass left), claim 3
+    ''' (open, 10 days) is unlocked and left.
     ''' </summary>
     <Fact>
     Public Sub Retention_DeletesWhatIsDue_QueuesReview_UnlocksTheRest()
@@ -152,6 +153,7 @@ Public Class CycleTests
         Exec(cn, "insert into IM_Retentions (AppID, PolicyName, LinkedFieldName, LinkedFieldID, Enabled, RequireReview, OverridesAll, LockDocuments, PurgeDocuments, BackupDocuments, CanBeOverridden, BackupLocation, LockTimespan, DeleteTimespan) values (1, 'Claims', 'CLAIM DATE', 3, 1, 0, 0, 1, 1, 1, 0, ?, '30.00:00:00', '365.00:00:00')", backup)
         cn.Execute("insert into IM_Retentions (AppID, PolicyName, LinkedFieldName, LinkedFieldID, Enabled, RequireReview, OverridesAll, LockDocuments, PurgeDocuments, BackupDocuments, CanBeOverridden, BackupLocation, LockTimespan, DeleteTimespan) values (1, 'Open claims', 'CLAIM DATE', 3, 1, 1, 1, 0, 1, 0, 0, NULL, NULL, '365.00:00:00')")
         cn.Execute("insert into IM_RetentionCriteria (PolicyID, LinkedFieldName, LinkedFieldID, SearchCriteria) values (2, 'field4', 4, 'EqualTo|OPEN')")
+        cn.Execute("insert into ae_lock (usrid, sessionid, keytype, keyid1, keyid2, keyid3, keyid4, seqnum, ts, locktype, flags) values (0, 0, 2, 1, 2, 0, 0, 1, getutcdate(), 1, 0)")
 
         Dim svc As Host = Licensed("RetentionLicensed")
         svc.Start()
@@ -173,6 +175,7 @@ Public Class CycleTests
         Assert.Equal(1, count("IM_RetentionReview where AppID=1 and DocID=2 and Reason=3"))
         Assert.Equal(136, CInt(StandInDb.Scalar(cn, "select iscom from ae_dt1 where docid=2")))
         Assert.Equal(2, count("ae_dlsd1 where docid=2"))
+        Assert.Equal(1, count("ae_lock where keyid1=1 and keyid2=2"))
         ' Claim 3: the service's lock row removed, the document left as it was.
         Assert.Equal(0, count("ae_lock where keyid1=1 and keyid2=3"))
         Assert.Equal(0, CInt(StandInDb.Scalar(cn, "select iscom from ae_dt1 where docid=3")))
