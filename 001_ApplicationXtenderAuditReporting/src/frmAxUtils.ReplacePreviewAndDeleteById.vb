@@ -354,41 +354,54 @@ MoveResultsToListBox:
         ' The ae_dl rows must be read here, before they are deleted below, because they are the
         ' only source of the objectid and pathid for each stored file.
         rstGetObjectIds = _AdoCon.Execute(strCommand & strCriteria)
-        If Me.optDeleteDocsByID_UseDX.Checked Then
-            While Not rstGetObjectIds.EOF
-                lngObjectId = rstGetObjectIds.Fields("objectid").Value
-                strFileToDelete = Me.txtDeleteDocsByID_DxPath.Text
-                strFileToDelete &= txtApplication.Text & "\"
-                ' Stored files sit under root\application\(objectid \ 1024^2)\(objectid \
-                ' 1024)\objectid.bin, and Fix truncates toward zero. For objectid 3000000 that
-                ' gives 3000000 / 1048576 = 2.86 -> 2 and 3000000 / 1024 = 2929.69 -> 2929, so the
-                ' path is root\App\2\2929\3000000.bin.
-                strFileToDelete &= Fix(lngObjectId / 1024 ^ 2)
-                strFileToDelete &= "\" & Fix(lngObjectId / 1024)
-                strFileToDelete &= "\" & lngObjectId & ".bin"
-                ' Files are removed before any index rows, so an error raised here ends the
-                ' procedure with every ae_dl and ae_dt row still present.
-                Kill(strFileToDelete)
-                Me.pbDeleteDocuments.Value += 1
-                rstGetObjectIds.MoveNext()
-            End While
-        Else
-            While Not rstGetObjectIds.EOF
-                lngObjectId = rstGetObjectIds.Fields("objectid").Value
-                strFileToDelete = dctPaths.Item(CStr(rstGetObjectIds.Fields("pathid").Value))
-                ' Stored roots may lack a trailing backslash, so one is added before appending.
-                If Not strFileToDelete.EndsWith("\") Then
-                    strFileToDelete &= "\"
-                End If
-                strFileToDelete &= txtApplication.Text & "\"
-                strFileToDelete &= Fix(lngObjectId / 1024 ^ 2)
-                strFileToDelete &= "\" & Fix(lngObjectId / 1024)
-                strFileToDelete &= "\" & lngObjectId & ".bin"
-                Kill(strFileToDelete)
-                Me.pbDeleteDocuments.Value += 1
-                rstGetObjectIds.MoveNext()
-            End While
-        End If
+        Try
+            If Me.optDeleteDocsByID_UseDX.Checked Then
+                While Not rstGetObjectIds.EOF
+                    lngObjectId = rstGetObjectIds.Fields("objectid").Value
+                    strFileToDelete = Me.txtDeleteDocsByID_DxPath.Text
+                    strFileToDelete &= txtApplication.Text & "\"
+                    ' Stored files sit under root\application\(objectid \ 1024^2)\(objectid \
+                    ' 1024)\objectid.bin, and Fix truncates toward zero. For objectid 3000000 that
+                    ' gives 3000000 / 1048576 = 2.86 -> 2 and 3000000 / 1024 = 2929.69 -> 2929, so the
+                    ' path is root\App\2\2929\3000000.bin.
+                    strFileToDelete &= Fix(lngObjectId / 1024 ^ 2)
+                    strFileToDelete &= "\" & Fix(lngObjectId / 1024)
+                    strFileToDelete &= "\" & lngObjectId & ".bin"
+                    ' Files are removed before any index rows, so an error raised here ends the
+                    ' procedure with every ae_dl and ae_dt row still present. A file already missing
+                    ' is skipped, so Start can be pressed again once a locked file is free.
+                    If IO.File.Exists(strFileToDelete) Then Kill(strFileToDelete)
+                    Me.pbDeleteDocuments.Value += 1
+                    rstGetObjectIds.MoveNext()
+                End While
+            Else
+                While Not rstGetObjectIds.EOF
+                    lngObjectId = rstGetObjectIds.Fields("objectid").Value
+                    strFileToDelete = dctPaths.Item(CStr(rstGetObjectIds.Fields("pathid").Value))
+                    ' Stored roots may lack a trailing backslash, so one is added before appending.
+                    If Not strFileToDelete.EndsWith("\") Then
+                        strFileToDelete &= "\"
+                    End If
+                    strFileToDelete &= txtApplication.Text & "\"
+                    strFileToDelete &= Fix(lngObjectId / 1024 ^ 2)
+                    strFileToDelete &= "\" & Fix(lngObjectId / 1024)
+                    strFileToDelete &= "\" & lngObjectId & ".bin"
+                    If IO.File.Exists(strFileToDelete) Then Kill(strFileToDelete)
+                    Me.pbDeleteDocuments.Value += 1
+                    rstGetObjectIds.MoveNext()
+                End While
+            End If
+        Catch ex As Exception
+            MsgBox("The file " & strFileToDelete & " could not be deleted, so no index rows were deleted. Description=" & ex.Message)
+            rstGetObjectIds.Close()
+            Me.Cursor = Cursors.Default
+            cmdNext.Enabled = True
+            cmdBack.Enabled = True
+            cmdNewTask.Enabled = True
+            Me.pbDeleteDocuments.Visible = False
+            Me.pnlDeleteDocsBasedOnId.Enabled = True
+            Exit Sub
+        End Try
         rstGetObjectIds.Close()
         rstGetObjectIds = Nothing
         Me.pbDeleteDocuments.Value = 1

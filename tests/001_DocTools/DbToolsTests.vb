@@ -127,6 +127,8 @@ Namespace DocToolsTests
             Start(f, f.optDeleteDocsByDocId, "")
             f.txtDeleteDocs_NewDocID.Text = "2"
             f.cmdDeleteDocs_AddDocId.PerformClick()
+            ' One of its page files is already gone: the rest of the deletion still happens.
+            IO.File.Delete(Path.Combine(Pages, "CLAIMS", "0", "0", "1003.bin"))
             f.cmdDeleteDocsByID_Start.PerformClick()
             Assert.False(IO.File.Exists(Path.Combine(Pages, "CLAIMS", "0", "0", "1002.bin")) OrElse IO.File.Exists(Path.Combine(Pages, "CLAIMS", "0", "0", "1003.bin")))
             Assert.Equal("0 0", Query("select (select count(*) from ae_dt1 where docid=2), (select count(*) from ae_dl1 where docid=2)"))
