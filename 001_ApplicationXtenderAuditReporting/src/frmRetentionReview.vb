@@ -242,11 +242,15 @@ Public Class frmRetentionReview
         Else
             InsertSQL = InsertSQL & "'" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "',"
         End If
-        For Each selItem In ListView1.CheckedItems
-            _AdoCon.Execute(InsertSQL & selItem.Tag.ToString & ")")
-            _AdoCon.Execute(sql & selItem.Tag.ToString)
-        Next
-        MsgBox("Items have been marked for purging.")
+        Try
+            For Each selItem In ListView1.CheckedItems
+                _AdoCon.Execute(InsertSQL & selItem.Tag.ToString & ")")
+                _AdoCon.Execute(sql & selItem.Tag.ToString)
+            Next
+            MsgBox("Items have been marked for purging.")
+        Catch ex As Exception
+            MsgBox("An exception occured while marking items for purging. Description=" & ex.Message)
+        End Try
 
         RefreshDocList()
         Me.Cursor = Cursors.Default

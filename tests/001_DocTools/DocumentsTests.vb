@@ -137,10 +137,19 @@ Namespace DocToolsTests
             f.tbViewDoc.PerformClick()
             Assert.Equal({"INVOICES:2"}, DesktopClient.ClientApplication.Opened)
 
+            ' A database error while marking is reported, and the form is usable again.
+            Query("ALTER TABLE IM_RetentionReview ADD CONSTRAINT NoPurge CHECK (Reason < 4)")
+            f.ListView1.Items(0).Checked = True
+            f.tbPurgeDocument.PerformClick()
+            Assert.True(f.Enabled AndAlso f.Cursor Is Cursors.Default)
+            Assert.Equal("2 2 3", Query("select AppID, DocID, Reason from IM_RetentionReview"))
+            Assert.Single(answers, Function(a) a.Contains("An exception occured while marking items for purging."))
+            Query("ALTER TABLE IM_RetentionReview DROP CONSTRAINT NoPurge")
+
             f.ListView1.Items(0).Checked = True
             f.tbPurgeDocument.PerformClick()
             Assert.Equal("2 2 4", Query("select AppID, DocID, Reason from IM_RetentionReview"))
-            Assert.Equal({"Items have been unflagged.", "Items have been marked for purging."}, answers.Where(Function(a) Not a.Contains("Are you sure")).Select(Function(a) a.Trim).ToArray)
+            Assert.Equal({"Items have been unflagged.", "Items have been marked for purging."}, answers.Where(Function(a) Not a.Contains("Are you sure") AndAlso Not a.Contains("An exception")).Select(Function(a) a.Trim).ToArray)
         End Sub
 
         ' Retention policies: a policy added with its criteria, edited and deleted; its rows carry
