@@ -296,7 +296,7 @@ Partial Public Class frmWorkflowProperties
         If Me.InActionAdd Then
             Actions.Add(i)
         ElseIf InActionUpdate Then
-            Actions(Me.lstActions.SelectedIndex) = i
+            Actions(intSelectedAction) = i
         End If
 
         HideActionPanels()
@@ -383,6 +383,7 @@ Partial Public Class frmWorkflowProperties
         End If
         Me.InActionAdd = False
         Me.InActionUpdate = True
+        intSelectedAction = Me.lstActions.SelectedIndex
 
         'Existing action is being edited.
         Dim i As WorkflowItemData = Me.Actions(Me.lstActions.SelectedIndex)

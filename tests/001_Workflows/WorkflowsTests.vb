@@ -131,7 +131,9 @@ Namespace WorkflowsTests
                     p.cmdAction_Apply.PerformClick()
                     p.lstActions.SelectedIndex = 1 : p.cmdAction_Edit.PerformClick()
                     shown.Add(String.Join(",", p.lstAction_FieldLinks.Items.Cast(Of ListViewItem).Select(Function(i) i.Text)))
-                    p.cmdAction_Apply.PerformClick()
+                    ' Another row clicked before Apply: the edited action is the one replaced.
+                    p.lstActions.SelectedIndex = 0 : p.cmdAction_Apply.PerformClick()
+                    shown.Add(String.Join(",", p.lstActions.Items.Cast(Of String)))
                     p.cmdSaveAndClose.PerformClick()
                 End Sub)
             wfs.ListView1.Items(0).Selected = True
@@ -143,7 +145,8 @@ Namespace WorkflowsTests
             Assert.Equal({shown(0), "Field CLAIM DATE,Script Open claims", "Field STATUS",
                           "Lock Document,Move Document,Run Script,Send Email,Set Field Value",
                           "Field|CLAIM DATE|Between|2026-01-01|2026-06-30|True", "Field CLAIM DATE,Script Open claims",
-                          "INVOICES|True|INVOICE NUMBER={CLAIM NUMBER},VENDOR,INVOICE DATE", "INVOICE NUMBER,VENDOR,INVOICE DATE"}, shown)
+                          "INVOICES|True|INVOICE NUMBER={CLAIM NUMBER},VENDOR,INVOICE DATE", "INVOICE NUMBER,VENDOR,INVOICE DATE",
+                          "Lock Document,Move Document,Run Script,Send Email,Set Field Value"}, shown)
             Assert.Equal(saved.Select(Function(r) r.Replace("Value2|2026-06-30", "Value2|2026-12-31")), Attributes())
 
             ' The service, beside the program's saved profile, reads the same workflow (the licence
