@@ -410,6 +410,7 @@ Partial Public Class Explorer1
 
         If Not File.Exists(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & ReportFilename) Then
             MsgBox("The report definition file [" & ReportFilename & "] could not be found. Generic version will be used for now.")
+            ReportFilename = "generic.rdlc"
         End If
 
         Using reportReader As New StreamReader(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & ReportFilename)

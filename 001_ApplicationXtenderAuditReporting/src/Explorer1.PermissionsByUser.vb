@@ -443,6 +443,7 @@ Partial Public Class Explorer1
         Dim report As String = "permissionsbyuser.rdlc"
         If Not System.IO.File.Exists(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & report) Then
             MsgBox("The report definition file [" & report & "] could not be found. Generic version will be used for now.")
+            report = "generic.rdlc"
         End If
         ' The definition is read from the reports folder beside the executable.
         Using reportReader As New StreamReader(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & report)

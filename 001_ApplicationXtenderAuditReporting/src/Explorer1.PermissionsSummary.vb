@@ -453,6 +453,7 @@ Partial Public Class Explorer1
         If Not File.Exists(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & strReportFile) Then
             LogEvent("Could not find report definition file [" & My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & strReportFile & "]. File not found.", LogLevel.Standard)
             MsgBox("The report definition file [" & strReportFile & "] could not be found. Generic version will be used for now.")
+            strReportFile = "generic.rdlc"
         End If
 
         Using reportReader As New StreamReader(My.Application.Info.DirectoryPath.TrimEnd("\"c) & "\reports\" & strReportFile)

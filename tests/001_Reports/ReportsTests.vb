@@ -171,6 +171,18 @@ Namespace ReportsTests
                 Assert.Equal("1", CStr(jane("HR")("LicenseGroup")))
                 Assert.Equal("All", CStr(rows.First(Function(r) CStr(r("usrnam")) = "Administrator (1)")("Permissions")))
             Next
+
+            ' A missing report definition: the program's message, then generic.rdlc.
+            For Each item In {Tuple.Create(ex.ByUserToolStripMenuItem, "permissionsbyuser.rdlc"), Tuple.Create(ex.ByApplicationToolStripMenuItem, "permissionsbyapplication.rdlc"), Tuple.Create(ex.SummaryReportToolStripMenuItem, "PermissionsSummary.rdlc")}
+                Dim rdlc As String = ProgramDir() & "/reports/" & item.Item2
+                File.Move(rdlc, rdlc & ".off")
+                Try
+                    item.Item1.PerformClick()
+                Finally
+                    File.Move(rdlc & ".off", rdlc)
+                End Try
+                Assert.Contains(Messages, Function(m) m.Contains("[" & item.Item2 & "] could not be found. Generic version will be used for now."))
+            Next
         End Sub
 
         ' A login in two groups with rights for the same application gets both groups' rights there,
