@@ -1342,11 +1342,10 @@ CloseRecordset:
 
         If LastSet.Days > 0 Then
             If _Timespan.Days > 1 Then
-                ' Despite its name, "months" holds whole years. It counts the calendar-year
-                ' changes between now and now plus the span, so it depends on today's date.
-                ' Starting in mid-year, 400 days gives 1 year and Fix(400 - 365.4) = 34 days,
+                ' Despite its name, "months" holds whole years of 365.4 days, as the time span
+                ' selector counts them. 400 days gives 1 year and Fix(400 - 365.4) = 34 days,
                 ' shown as "1 years, 34 days".
-                Dim months As Integer = Math.Abs(DateDiff(DateInterval.Year, Now, Now.Add(_Timespan)))
+                Dim months As Integer = Math.Abs(Fix(_Timespan.Days / 365.4))
                 Dim days As Integer = Fix(_Timespan.Days - (months * 365.4))
 
                 If months > 0 Then
