@@ -1520,24 +1520,23 @@ CloseRecordset:
                     Dim sNext As String = CType(oQuery.QueryData, Object())(1).ToString.ToLower.Trim
 
                     If IsDate(sThis) And IsDate(sNext) Then
-                        ' Between is exclusive at both ends here, while ConvertSearchToSQL emits
-                        ' >= and <=. With bounds 1 and 10, a value of 10 fails this test but
-                        ' matches the SQL filter. The bounds alone choose date, number or text
-                        ' comparison. Value is then parsed with that type, so a value that does
-                        ' not parse throws.
-                        If Date.Parse(Value).Date < Date.Parse(sNext).Date AndAlso Date.Parse(Value).Date > Date.Parse(sThis).Date Then
+                        ' Between includes both bounds, as the >= and <= of ConvertSearchToSQL
+                        ' do. With bounds 1 and 10, a value of 10 passes. The bounds alone choose
+                        ' date, number or text comparison. Value is then parsed with that type,
+                        ' so a value that does not parse throws.
+                        If Date.Parse(Value).Date <= Date.Parse(sNext).Date AndAlso Date.Parse(Value).Date >= Date.Parse(sThis).Date Then
                             Result = True
                         Else
                             Return False
                         End If
                     ElseIf IsNumeric(sNext) And IsNumeric(sThis) Then
-                        If Double.Parse(Value) < Double.Parse(sNext) AndAlso Double.Parse(Value) > Double.Parse(sThis) Then
+                        If Double.Parse(Value) <= Double.Parse(sNext) AndAlso Double.Parse(Value) >= Double.Parse(sThis) Then
                             Result = True
                         Else
                             Return False
                         End If
                     Else
-                        If String.Compare(Value.ToLower.Trim, sNext) < 0 AndAlso String.Compare(Value.ToLower.Trim, sThis) > 0 Then
+                        If String.Compare(Value.ToLower.Trim, sNext) <= 0 AndAlso String.Compare(Value.ToLower.Trim, sThis) >= 0 Then
                             Result = True
                         Else
                             Return False

@@ -406,27 +406,27 @@ Public Class clsDocRetentionRunner
                 Case QueryType.Between
                     Dim sLowValue As String
                     Dim sHighValue As String
-                    ' A value matches only when it lies strictly above QueryData(0) and strictly
-                    ' below QueryData(1). For example, with {1, 10}, the value 5 matches while 1
-                    ' and 10 do not.
+                    ' A value matches when it lies from QueryData(0) to QueryData(1), both
+                    ' included, as the >= and <= of the program's search SQL. For example, with
+                    ' {1, 10}, the values 1, 5 and 10 match.
                     sHighValue = qry.QueryData(0).ToString.ToLower.Trim
                     sLowValue = qry.QueryData(1).ToString.ToLower.Trim
                     ' The choice between date, number or text depends on the bounds, and the field
                     ' is then parsed the same way; a field that does not parse so does not match.
                     If IsDate(sHighValue) And IsDate(sLowValue) Then
-                        If IsDate(sFValue) AndAlso Date.Parse(sFValue).Date < Date.Parse(sLowValue).Date AndAlso Date.Parse(sFValue).Date > Date.Parse(sHighValue).Date Then
+                        If IsDate(sFValue) AndAlso Date.Parse(sFValue).Date <= Date.Parse(sLowValue).Date AndAlso Date.Parse(sFValue).Date >= Date.Parse(sHighValue).Date Then
                             bReturnValue = True
                         Else
                             Return False
                         End If
                     ElseIf IsNumeric(sLowValue) And IsNumeric(sHighValue) Then
-                        If IsNumeric(sFValue) AndAlso Double.Parse(sFValue) < Double.Parse(sLowValue) AndAlso Double.Parse(sFValue) > Double.Parse(sHighValue) Then
+                        If IsNumeric(sFValue) AndAlso Double.Parse(sFValue) <= Double.Parse(sLowValue) AndAlso Double.Parse(sFValue) >= Double.Parse(sHighValue) Then
                             bReturnValue = True
                         Else
                             Return False
                         End If
                     Else
-                        If String.Compare(sFValue.ToLower.Trim, sLowValue) < 0 AndAlso String.Compare(sFValue.ToLower.Trim, sHighValue) > 0 Then
+                        If String.Compare(sFValue.ToLower.Trim, sLowValue) <= 0 AndAlso String.Compare(sFValue.ToLower.Trim, sHighValue) >= 0 Then
                             bReturnValue = True
                         Else
                             Return False

@@ -185,7 +185,8 @@ Public Class CycleTests
 
     ''' <summary>
     ''' Three policies in turn, all claims past their CLAIM DATE spans: open ACME claims go to review,
-    ''' claims closed (CLOSED ON, field5) within the dates go to review, all claims are deleted.
+    ''' claims closed (CLOSED ON, field5) within the dates, bounds included, go to review, all claims
+    ''' are deleted.
     ''' Claim 1 (closed, ACME) fails the first and is taken by the second; claim 2 (open, BLUE SKY,
     ''' no CLOSED ON) matches neither, as its claimant is not in the list and it has no closing date,
     ''' so it is deleted; claim 3 (open, ACME) goes to review.
@@ -198,7 +199,7 @@ Public Class CycleTests
         cn.Execute("alter table ae_dt1 add field5 varchar(40) null")
         cn.Execute("update ae_dt1 set field3='2020-01-01', field5=case docid when 1 then '2021-06-30' end")
         cn.Execute("insert into IM_Retentions (AppID, PolicyName, LinkedFieldName, LinkedFieldID, Enabled, RequireReview, OverridesAll, LockDocuments, PurgeDocuments, BackupDocuments, CanBeOverridden, BackupLocation, LockTimespan, DeleteTimespan) values (1, 'Open ACME claims', 'CLAIM DATE', 3, 1, 1, 1, 0, 1, 0, 0, NULL, NULL, '365.00:00:00'), (1, 'Closed claims', 'CLAIM DATE', 3, 1, 1, 1, 0, 1, 0, 0, NULL, NULL, '365.00:00:00'), (1, 'Claims', 'CLAIM DATE', 3, 1, 0, 0, 1, 1, 0, 0, NULL, '30.00:00:00', '365.00:00:00')")
-        cn.Execute("insert into IM_RetentionCriteria (PolicyID, LinkedFieldName, LinkedFieldID, SearchCriteria) values (1, 'field4', 4, 'EqualTo|OPEN'), (1, 'field2', 2, 'InList|ACME LTD|ACME INC'), (2, 'field5', 5, 'Between|2000-01-01|2100-01-01')")
+        cn.Execute("insert into IM_RetentionCriteria (PolicyID, LinkedFieldName, LinkedFieldID, SearchCriteria) values (1, 'field4', 4, 'EqualTo|OPEN'), (1, 'field2', 2, 'InList|ACME LTD|ACME INC'), (2, 'field5', 5, 'Between|2000-01-01|2021-06-30')")
 
         Dim svc As Host = Licensed("RetentionLicensed")
         svc.Start()
