@@ -1523,14 +1523,14 @@ CloseRecordset:
                         ' Between includes both bounds, as the >= and <= of ConvertSearchToSQL
                         ' do. With bounds 1 and 10, a value of 10 passes. The bounds alone choose
                         ' date, number or text comparison. Value is then parsed with that type,
-                        ' so a value that does not parse throws.
-                        If Date.Parse(Value).Date <= Date.Parse(sNext).Date AndAlso Date.Parse(Value).Date >= Date.Parse(sThis).Date Then
+                        ' and a value that does not parse so (an empty field) does not pass.
+                        If IsDate(Value) AndAlso Date.Parse(Value).Date <= Date.Parse(sNext).Date AndAlso Date.Parse(Value).Date >= Date.Parse(sThis).Date Then
                             Result = True
                         Else
                             Return False
                         End If
                     ElseIf IsNumeric(sNext) And IsNumeric(sThis) Then
-                        If Double.Parse(Value) <= Double.Parse(sNext) AndAlso Double.Parse(Value) >= Double.Parse(sThis) Then
+                        If IsNumeric(Value) AndAlso Double.Parse(Value) <= Double.Parse(sNext) AndAlso Double.Parse(Value) >= Double.Parse(sThis) Then
                             Result = True
                         Else
                             Return False
