@@ -533,9 +533,9 @@ Module modMain
                 End If
 
                 Do Until oRs.EOF = True
-                    ' Rows are keyed by workstation name with the id as the value. Only the seed
-                    ' entry "0" is keyed by id.
-                    _WorkstationIdsToName.Add(oRs.Fields("wsname").Value.ToString.TrimEnd(), oRs.Fields("wsid").Value)
+                    ' Rows are keyed by workstation id with the name as the value, as the seed
+                    ' entry "0" is.
+                    _WorkstationIdsToName.Add(oRs.Fields("wsid").Value.ToString, oRs.Fields("wsname").Value.ToString.TrimEnd())
                     oRs.MoveNext()
                 Loop
             Catch ex As Exception
